@@ -1,0 +1,171 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmRangeSearch
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
+        Me.OK_Button = New System.Windows.Forms.Button()
+        Me.Cancel_Button = New System.Windows.Forms.Button()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.optGreaterThan = New System.Windows.Forms.RadioButton()
+        Me.txtMin = New System.Windows.Forms.TextBox()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.txtMax = New System.Windows.Forms.TextBox()
+        Me.optLessThan = New System.Windows.Forms.RadioButton()
+        Me.optBetween = New System.Windows.Forms.RadioButton()
+        Me.TableLayoutPanel1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'TableLayoutPanel1
+        '
+        Me.TableLayoutPanel1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TableLayoutPanel1.ColumnCount = 2
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.Controls.Add(Me.OK_Button, 0, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.Cancel_Button, 1, 0)
+        Me.TableLayoutPanel1.Location = New System.Drawing.Point(71, 129)
+        Me.TableLayoutPanel1.Name = "TableLayoutPanel1"
+        Me.TableLayoutPanel1.RowCount = 1
+        Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.Size = New System.Drawing.Size(146, 29)
+        Me.TableLayoutPanel1.TabIndex = 0
+        '
+        'OK_Button
+        '
+        Me.OK_Button.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.OK_Button.Location = New System.Drawing.Point(3, 3)
+        Me.OK_Button.Name = "OK_Button"
+        Me.OK_Button.Size = New System.Drawing.Size(67, 23)
+        Me.OK_Button.TabIndex = 0
+        Me.OK_Button.Text = "OK"
+        '
+        'Cancel_Button
+        '
+        Me.Cancel_Button.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.Cancel_Button.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Cancel_Button.Location = New System.Drawing.Point(76, 3)
+        Me.Cancel_Button.Name = "Cancel_Button"
+        Me.Cancel_Button.Size = New System.Drawing.Size(67, 23)
+        Me.Cancel_Button.TabIndex = 1
+        Me.Cancel_Button.Text = "Cancel"
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(13, 13)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(34, 13)
+        Me.Label1.TabIndex = 1
+        Me.Label1.Text = "Type:"
+        '
+        'optGreaterThan
+        '
+        Me.optGreaterThan.AutoSize = True
+        Me.optGreaterThan.Location = New System.Drawing.Point(82, 11)
+        Me.optGreaterThan.Name = "optGreaterThan"
+        Me.optGreaterThan.Size = New System.Drawing.Size(88, 17)
+        Me.optGreaterThan.TabIndex = 2
+        Me.optGreaterThan.Text = "Greater Than"
+        Me.optGreaterThan.UseVisualStyleBackColor = True
+        '
+        'txtMin
+        '
+        Me.txtMin.Location = New System.Drawing.Point(16, 55)
+        Me.txtMin.Name = "txtMin"
+        Me.txtMin.Size = New System.Drawing.Size(263, 20)
+        Me.txtMin.TabIndex = 3
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.Location = New System.Drawing.Point(123, 78)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(25, 13)
+        Me.Label2.TabIndex = 4
+        Me.Label2.Text = "and"
+        '
+        'txtMax
+        '
+        Me.txtMax.Location = New System.Drawing.Point(16, 94)
+        Me.txtMax.Name = "txtMax"
+        Me.txtMax.Size = New System.Drawing.Size(263, 20)
+        Me.txtMax.TabIndex = 5
+        '
+        'optLessThan
+        '
+        Me.optLessThan.AutoSize = True
+        Me.optLessThan.Location = New System.Drawing.Point(82, 29)
+        Me.optLessThan.Name = "optLessThan"
+        Me.optLessThan.Size = New System.Drawing.Size(75, 17)
+        Me.optLessThan.TabIndex = 6
+        Me.optLessThan.Text = "Less Than"
+        Me.optLessThan.UseVisualStyleBackColor = True
+        '
+        'optBetween
+        '
+        Me.optBetween.AutoSize = True
+        Me.optBetween.Checked = True
+        Me.optBetween.Location = New System.Drawing.Point(191, 13)
+        Me.optBetween.Name = "optBetween"
+        Me.optBetween.Size = New System.Drawing.Size(67, 17)
+        Me.optBetween.TabIndex = 7
+        Me.optBetween.TabStop = True
+        Me.optBetween.Text = "Between"
+        Me.optBetween.UseVisualStyleBackColor = True
+        '
+        'frmRangeSearch
+        '
+        Me.AcceptButton = Me.OK_Button
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.Cancel_Button
+        Me.ClientSize = New System.Drawing.Size(291, 170)
+        Me.Controls.Add(Me.optBetween)
+        Me.Controls.Add(Me.optLessThan)
+        Me.Controls.Add(Me.txtMax)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.txtMin)
+        Me.Controls.Add(Me.optGreaterThan)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.TableLayoutPanel1)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "frmRangeSearch"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Range Search"
+        Me.TableLayoutPanel1.ResumeLayout(False)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents OK_Button As System.Windows.Forms.Button
+    Friend WithEvents Cancel_Button As System.Windows.Forms.Button
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents optGreaterThan As System.Windows.Forms.RadioButton
+    Friend WithEvents txtMin As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents txtMax As System.Windows.Forms.TextBox
+    Friend WithEvents optLessThan As System.Windows.Forms.RadioButton
+    Friend WithEvents optBetween As System.Windows.Forms.RadioButton
+
+End Class

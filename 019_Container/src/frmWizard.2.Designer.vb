@@ -1,0 +1,53 @@
+Partial Class frmWizard
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents optFolderNaming_FormatExtension As System.Windows.Forms.RadioButton
+    Friend WithEvents txtFolderNaming_CustomValue As System.Windows.Forms.TextBox
+    Friend WithEvents optFolderNaming_Custom As System.Windows.Forms.RadioButton
+    Friend WithEvents lstFolderNaming_Field As System.Windows.Forms.ComboBox
+    Friend WithEvents optFolderNaming_Field As System.Windows.Forms.RadioButton
+    Friend WithEvents optFolderNaming_NumberPages As System.Windows.Forms.RadioButton
+    Friend WithEvents optFolderNaming_PageNumber As System.Windows.Forms.RadioButton
+    Friend WithEvents optFolderNaming_Sequential As System.Windows.Forms.RadioButton
+    Friend WithEvents lnkMoveFolderNamingPartDown As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkMoveFolderNamingPartUp As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkRemoveFolderNamingPart As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkAddFolderNamingPart As System.Windows.Forms.LinkLabel
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents boxMediaFolders As System.Windows.Forms.GroupBox
+    Friend WithEvents txtMediaFolderSize As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lblMediaFolderSize As System.Windows.Forms.Label
+    Friend WithEvents optCreateMediaFolders As System.Windows.Forms.RadioButton
+    Friend WithEvents optDontCreateMediaFolders As System.Windows.Forms.RadioButton
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents pnlImageFileNaming As System.Windows.Forms.Panel
+    Friend WithEvents lstImageNameParts As System.Windows.Forms.ListBox
+    Friend WithEvents boxImageNamePartProperties As System.Windows.Forms.GroupBox
+    Friend WithEvents lnkUpdateNamePart As System.Windows.Forms.LinkLabel
+    Friend WithEvents boxImageNamePartFormat As System.Windows.Forms.GroupBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents optImageNamePartLTrim As System.Windows.Forms.CheckBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents optImageNamePartRTrim As System.Windows.Forms.CheckBox
+    Friend WithEvents optImageNamePart_Format_Pad As System.Windows.Forms.CheckBox
+    Friend WithEvents boxImageNamePartPad As System.Windows.Forms.GroupBox
+    Friend WithEvents txtImageNamePartPadChar As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents optImageNamePart_FormatExtension As System.Windows.Forms.RadioButton
+    Friend WithEvents txtImageNamePart_FixedValue As System.Windows.Forms.TextBox
+    Friend WithEvents optImageNamePart_Fixed As System.Windows.Forms.RadioButton
+    Friend WithEvents lstImageNamePart_Field As System.Windows.Forms.ComboBox
+    Friend WithEvents optImageNamePart_Field As System.Windows.Forms.RadioButton
+    Friend WithEvents optImageNamePart_PageCount As System.Windows.Forms.RadioButton
+    Friend WithEvents optImageNamePart_PageNumber As System.Windows.Forms.RadioButton
+    Friend WithEvents optImageNamePart_Sequential As System.Windows.Forms.RadioButton
+    Friend WithEvents lnkMoveImageNamePartDown As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkMoveImageNamePartUp As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkRemoveImageNamePart As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkAddImageNamePart As System.Windows.Forms.LinkLabel
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents pnlFieldFormating As System.Windows.Forms.Panel
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+End Class

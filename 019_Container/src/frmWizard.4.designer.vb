@@ -1,0 +1,57 @@
+Partial Class frmWizard
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents cmdTestFormatString_FolderNaming As System.Windows.Forms.Button
+    Friend WithEvents txtFormatString_FolderPart As System.Windows.Forms.TextBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents cmdPreviewFilenameFormatString As System.Windows.Forms.Button
+    Friend WithEvents txtFormatString_FilenamePart As System.Windows.Forms.TextBox
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents cmdTestIndexFormatting As System.Windows.Forms.Button
+    Friend WithEvents cmdHelp_FolderNamingFormatString As System.Windows.Forms.Button
+    Friend WithEvents cmdHelp_FilenameFormatString As System.Windows.Forms.Button
+    Friend WithEvents txtOutputFolder As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents cmdBrowse_PrimaryExportFolder As System.Windows.Forms.Button
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents lstEnhancementRules As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents pnlFieldLinks As System.Windows.Forms.Panel
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents lstFieldLinks As System.Windows.Forms.ListView
+    Friend WithEvents cmdAddFieldLink As System.Windows.Forms.Button
+    Friend WithEvents cmdRemoveFieldLink As System.Windows.Forms.Button
+    Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents pnlFieldLinkProps As System.Windows.Forms.GroupBox
+    Friend WithEvents lstFieldLinks_SourceFields As System.Windows.Forms.ComboBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents cmdApplyFieldLinkProperties As System.Windows.Forms.Button
+    Friend WithEvents txtFieldLinks_FormatString As System.Windows.Forms.TextBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents lstFieldLinks_DestinationFields As System.Windows.Forms.ComboBox
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents pnlStatus As System.Windows.Forms.Panel
+    Friend WithEvents lnkAddStaticField As System.Windows.Forms.LinkLabel
+    Friend WithEvents cmdCancelFieldLink As System.Windows.Forms.Button
+    Friend WithEvents optFormatField_Text As System.Windows.Forms.RadioButton
+    Friend WithEvents optFormatField_Date As System.Windows.Forms.RadioButton
+    Friend WithEvents mnuSearch_List As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSearch_Range As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lnkRangeList_Search As System.Windows.Forms.LinkLabel
+    Friend WithEvents MenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents OpeionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ManageHistoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SetHistoryConnectionStringToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pnlHistory As System.Windows.Forms.GroupBox
+    Friend WithEvents optExportEachIndexSeperatly As System.Windows.Forms.CheckBox
+    Friend WithEvents optExportEachVersionSeperate As System.Windows.Forms.CheckBox
+    Friend WithEvents optReexport_Any As System.Windows.Forms.RadioButton
+End Class
