@@ -101,6 +101,24 @@ Partial Public Class UnitTiming
    End Function
 
 
+   'Sum up every finished unit of one name
+   Public Function GetUnitInfo(ByVal UnitName As String) As UnitInfo
+      UnitName = UnitName.ToLower
+      Dim Info As UnitInfo
+      Info.UnitName = UnitName
+      For Each Unit In _AllUnits
+         If Unit.UnitName <> UnitName Then Continue For
+         Dim Time As New TimeSpan(Unit.TotalTicks)
+         If Info.NumberOf = 0 OrElse Time < Info.MinTime Then Info.MinTime = Time
+         If Time > Info.MaxTime Then Info.MaxTime = Time
+         Info.TotalTime += Time
+         Info.NumberOf += 1
+      Next
+      If Info.NumberOf > 0 Then Info.AverageTime = New TimeSpan(Info.TotalTime.Ticks \ Info.NumberOf)
+      Return Info
+   End Function
+
+
    Public ReadOnly Property NumberUnits() As Long
       Get
          Return _AllUnits.Count

@@ -261,6 +261,7 @@ End Sub
 Public Event StatusUpdate(ByVal Message As String, ByVal Level As StatusLevel)
 Public Enum StatusLevel
    [Error]
+   ErrorOnly = [Error]
    Info
    Debugging
 End Enum

@@ -10,6 +10,7 @@ Public Interface HostInterface
         TiffUncompressed = 1
         Jpg = 2
         Bmp = 3
+        Tiff = TiffCompressed
     End Enum
 
 #End Region

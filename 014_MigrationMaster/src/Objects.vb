@@ -13,6 +13,18 @@ Public Class Objects
         GUID
         [Boolean]
         Table
+        SystemFields
+        UserGroup
+        ' The same kinds under the names the parts use.
+        flNone = Text : fldText = Text : Varchar = Text
+        flCodeField = List : fldList = List : fldMultipleChoice = List
+        flLongInteger = [Integer] : fldShortInteger = [Integer] : fldLongInteger = [Integer] : Int = [Integer]
+        flLongNumeric = FloatingPoint : fldFloat = FloatingPoint : fldCurrency = FloatingPoint
+        flVarTime = Time : fldTime = Time
+        flDate = [Date] : fldDate = [Date]
+        flDateTime = DateAndTime : fldTimeDate = DateAndTime
+        flSSN = SSN : flPhoneNumber = Telephone : flZipCode = ZipCode
+        flTrueFalse = [Boolean] : fldBoolean = [Boolean]
     End Enum
 
     ''' <summary>
@@ -64,13 +76,19 @@ Public Class Objects
         Between
         GreaterThan
         LessThan
+        ' The same kinds under the names the parts use.
+        Equal = FixedValue : Exact = FixedValue : IsExactly = FixedValue : ExactMatch = FixedValue : EqualTo = FixedValue : StandardType = FixedValue
+        IsOneOf = List : DiscreteData = List : ListType = List : NonSearch = List
+        Range = Between : RangeExcusive = Between : ExpressionBetween = Between : DataInRange = Between : RangeType = Between
+        Greater = GreaterThan : IsGreaterThan = GreaterThan : ExpressionGreaterThan = GreaterThan : DataGreaterThan = GreaterThan : GreatherThanType = GreaterThan
+        Less = LessThan : IsLessThan = LessThan : ExpressionLessThan = LessThan : DataLessThan = LessThan : LessThanType = LessThan
     End Enum
 
     Structure QueryData
         Public FieldName As String
         Public FieldID As Integer
         Public Type As QueryType
-        Public Values() As Object
+        Public QueryData() As Object
     End Structure
 
     Structure FieldSort
@@ -82,6 +100,7 @@ Public Class Objects
         ImageFile
         TextFile
         BothFiles
+        NativeFile = ImageFile
     End Enum
 
 
@@ -96,6 +115,7 @@ Public Class Objects
         OfficeDoc
         Video
         Audio
+        NativeImage = Image
     End Enum
     Structure File
         Dim ImageFileName As String

@@ -565,6 +565,8 @@ ExitProc:
         [String]
         Numeric
         [Date]
+        Text = [String]
+        DateTime = [Date]
     End Enum
 
     ''' <summary>
