@@ -19,18 +19,18 @@ Public Class BasicIndexExport
 
     Private _LastError As String
     Public Event CancelExport(ByVal Error_Renamed As String) Implements MigrationMaster.ExportModel.CancelExport
-    Public Event UpdateIndex(ByVal leveltype As MigrationMaster.Objects.FieldLevelType, ByVal Fields() As MigrationMaster.Objects.FieldFormat) Implements MigrationMaster.ExportModel.UpdateIndex
+    Public Event UpdateIndex(ByVal FieldName As String, ByVal NewValue As Object) Implements MigrationMaster.ExportModel.UpdateIndex
     Public Event LogEvent(ByVal Log As String) Implements MigrationMaster.ExportModel.LogEvent
 
     Private _HostProcess As HostInterface
 
-    Public ReadOnly Property GCImageTimespan() As System.TimeSpan Implements MigrationMaster.ExportModel.CollectImagesSpan
+    Public ReadOnly Property GCImageTimespan() As System.TimeSpan Implements MigrationMaster.ExportModel.GCImageTimespan
         Get
 
         End Get
     End Property
 
-    Public ReadOnly Property ShouldGCImages() As Boolean Implements MigrationMaster.ExportModel.ShouldCollectImages
+    Public ReadOnly Property ShouldGCImages() As Boolean Implements MigrationMaster.ExportModel.ShouldGCImages
         Get
             Return False
         End Get
@@ -140,6 +140,7 @@ Public Class BasicIndexExport
             ' In this class bFileOpen is set True only here. The first call therefore leaves the
             ' path unchanged, and only later calls move it.
             bFileOpen = True
+            Return True
         Catch ex As Exception
             RaiseEvent LogEvent("ERROR: In Source Model. Failed to create new media folder. Description: " & ex.Message)
             If bFileOpen Then
@@ -282,7 +283,7 @@ Public Class BasicIndexExport
                                 Case "(TAB)"
                                     IndexLine.Append(Chr(9))
                                 Case "(CARET)"
-                                    IndexLine.Append("~")
+                                    IndexLine.Append("^")
                                 Case Else
                                     IndexLine.Append(frmSettings.txtSingeIndex_Delimiter.Text)
                             End Select
@@ -343,7 +344,7 @@ Public Class BasicIndexExport
                         Case "(TAB)"
                             IndexLine.Append(Chr(9))
                         Case "(CARET)"
-                            IndexLine.Append("~")
+                            IndexLine.Append("^")
                         Case Else
                             IndexLine.Append(frmSettings.txtSingeIndex_Delimiter.Text)
                     End Select
@@ -431,7 +432,6 @@ Public Class BasicIndexExport
 
             If Not strLastFileName = .txtSingleIndex_FileName.Text.ToLower And bFileOpen = True Then
 
-                FileClose(intOutHandle)
                 bFileOpen = False
             End If
             ' Stored lowercased, so the comparison on 384 ignores case. The file written is the
@@ -619,12 +619,12 @@ Public Class BasicIndexExport
         End With
     End Sub
 
-    Public ReadOnly Property SupportIndexExport() As Boolean
+    Public ReadOnly Property SupportIndexExport() As Boolean Implements MigrationMaster.ExportModel.SupportIndexExport
         Get
             Return True
         End Get
     End Property
-    Public ReadOnly Property SupportsMultipageImage() As Boolean
+    Public ReadOnly Property SupportsMultipageImage() As Boolean Implements MigrationMaster.ExportModel.SupportsMultipageImage
         Get
             Return True
         End Get

@@ -22,8 +22,8 @@ Public Class ExportModel
     Dim bFileOpen As Boolean = False
     Dim _LastError As String
 
-    Public Event CancelExport() Implements MigrationMaster.ExportModel.CancelExport
-    Public Event UpdateIndex() Implements MigrationMaster.ExportModel.UpdateIndex
+    Public Event CancelExport(ByVal Reason As String) Implements MigrationMaster.ExportModel.CancelExport
+    Public Event UpdateIndex(ByVal FieldName As String, ByVal NewValue As Object) Implements MigrationMaster.ExportModel.UpdateIndex
     Public Event LogEvent(ByVal Message As String) Implements MigrationMaster.ExportModel.LogEvent
 
     Private _HostProcess As HostInterface
@@ -398,7 +398,7 @@ Public Class ExportModel
                         Case "(TAB)"
                             sbIndexString.Append(ControlChars.Tab)
                         Case "(CARET)"
-                            sbIndexString.Append("~")
+                            sbIndexString.Append("^")
                         Case Else
                             sbIndexString.Append(frmSettings.txtSingeIndex_Delimiter.Text)
                     End Select
@@ -483,9 +483,8 @@ Public Class ExportModel
 
             Else
 
-                ' Reached only when DocPages is empty, so DocPages(0) throws and the Catch below
-                ' returns False.
-                If My.Computer.FileSystem.FileExists(DocPages(0).ImageFileName) Then
+                ' Reached only when DocPages is empty, so there is no file to write.
+                If DocPages.Length > 0 AndAlso My.Computer.FileSystem.FileExists(DocPages(0).ImageFileName) Then
 
                     sbIndexString.Append(DocPages(0).ImageFileName & ControlChars.CrLf)
 
