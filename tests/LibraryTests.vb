@@ -44,3 +44,36 @@ Public Class LibraryTests
     End Sub
 
 End Class
+
+Public Class SmartListboxTests
+
+    <Fact>
+    Public Sub ListOperations()
+        Using List As New MigrationMaster.SmartListbox
+            List.Add("Alpha", 7)
+            List.FromDelimitedString("Beta|Gamma", "|", False)
+            Assert.Equal("Alpha,Beta,Gamma", List.AsDelimitedString())
+            Assert.Equal(7, List.Key("Alpha"))
+
+            ' Moving works on the selected item.
+            List.EnsureVisible("gam")
+            List.MoveItemUp(2)
+            Assert.Equal("Alpha;Gamma;Beta", List.AsDelimitedString(";"))
+            List.EnsureVisible(0)
+            List.MoveItemDown(0)
+            Assert.Equal("Gamma,Alpha,Beta", List.AsDelimitedString())
+
+            List.MultiSelect = SelectionMode.MultiExtended
+            List.EnsureVisible(0)
+            List.EnsureVisible(2)
+            Assert.Equal("Gamma,Beta", List.AsDelimitedString(",", True))
+            List.RemoveSelected()
+            Assert.Equal("Alpha", List.AsDelimitedString())
+
+            List.Remove(0)
+            Assert.Equal(0, List.Count)
+            Assert.Equal("", List.AsDelimitedString())
+        End Using
+    End Sub
+
+End Class
