@@ -112,4 +112,85 @@ Public Class ExportPluginTests
         Assert.Equal({"A4^B4", "@@" & Page2, ""}, File.ReadAllLines(Path.Combine(Media, "import.txt")))
     End Sub
 
+    ''' <summary>Answers the next modal dialog (the adjust dialog, a question) as a person would.</summary>
+    Private Shared Sub Answer(ByVal Result As DialogResult)
+        Dim Clock As New Timer With {.Interval = 50}
+        AddHandler Clock.Tick, Sub()
+                                   Dim Dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.Modal)
+                                   If Dialog Is Nothing Then Return
+                                   Clock.Stop()
+                                   Dialog.DialogResult = Result
+                               End Sub
+        Clock.Start()
+    End Sub
+
+    ''' <summary>A white bilevel TIFF page of 8 x 2200 pixels at 200 dpi: 11 inches on paper.</summary>
+    Private Shared Function Page(ByVal FileName As String) As String
+        Using W As New BinaryWriter(File.Create(FileName))
+            W.Write(New Byte() {&H49, &H49, 42, 0}) : W.Write(8UI) : W.Write(CUShort(11))
+            ' Tag, type (3 short, 4 long, 5 rational), value or offset: the resolutions sit at 146, the strip at 162.
+            Dim Entries = {256, 3, 8, 257, 3, 2200, 258, 3, 1, 259, 3, 1, 262, 3, 0, 273, 4, 162, 278, 3, 2200, 279, 4, 2200, 282, 5, 146, 283, 5, 154, 296, 3, 2}
+            For i = 0 To Entries.Length - 1 Step 3
+                W.Write(CUShort(Entries(i))) : W.Write(CUShort(Entries(i + 1))) : W.Write(1UI) : W.Write(CUInt(Entries(i + 2)))
+            Next
+            W.Write(0UI) : W.Write(200UI) : W.Write(1UI) : W.Write(200UI) : W.Write(1UI)
+            W.Write(New Byte(2199) {})
+        End Using
+        Return FileName
+    End Function
+
+    Private Shared Function KodakSettings(ByVal Root As String, ByVal Simplex As Boolean) As String
+        Dim Settings = Path.Combine(Root, "kodak.set")
+        File.WriteAllLines(Settings, {"::BelmeTec::KodakArchiveWriterExport::v1", "SimplexFilm:" & Simplex.ToString, "ExportIndexFile:True",
+            "ExportWithDelimiter:True", "FrameNumber:5", "IndexDelimiter:|", "IndexFilename:" & Path.Combine(Root, "index.txt"),
+            "InterdocumentGap:1", "ListFilePath:" & Path.Combine(Root, "film.lst"), "ReductionRatio:24", "RollLength:0.1", "RollNumber:R7"})
+        Return Settings
+    End Function
+
+    ' Each page is 11 in / 24 + 1 mm = 0.4977 in of film; the roll is 0.1 ft = 1.2 in.
+    <Fact>
+    Public Sub KodakArchiveWriterWritesListAndIndexAndStopsAtRollEnd()
+        Dim Root = NewFolder()
+        Dim Settings = KodakSettings(Root, True)
+        Dim Export = LoadPlugin("KodakArchiveWriterExport.dll", Root)
+        Dim Cancelled As String = Nothing
+        AddHandler Export.CancelExport, Sub(Reason) Cancelled = Reason
+        Answer(DialogResult.OK)
+        Assert.True(Export.LoadSettings(Settings))
+        Assert.True(Export.Connect())
+        Assert.True(Export.StartProcessing())
+        Dim A = Page(Path.Combine(Root, "a.tif")), B = Page(Path.Combine(Root, "b.tif")), C = Page(Path.Combine(Root, "c.tif"))
+        Assert.True(Export.ExportDocument(Fields("X1", "Y1"), Pages(A, B)))
+        Assert.Equal(0.9954, CSng(Export.FieldValue(3)), 3)
+        ' The next document would overrun the roll: the host is told and the answer No keeps it off.
+        Answer(DialogResult.No)
+        Assert.False(Export.ExportDocument(Fields("X2", "Y2"), Pages(C)))
+        Assert.Equal("Max roll length reached.", Cancelled)
+        Assert.True(Export.EndProcessing())
+        Assert.True(Export.Disconnect())
+
+        Assert.Equal({A, "-" & B}, File.ReadAllLines(Path.Combine(Root, "film.lst")))
+        Assert.Equal({"X1|Y1"}, File.ReadAllLines(Path.Combine(Root, "index.txt")))
+        ' The next session resumes at the next frame with what is left of the roll.
+        Dim Saved = File.ReadAllLines(Settings)
+        Assert.Contains("FrameNumber:6", Saved)
+        Assert.Contains("RollLength:0.02", Saved)
+    End Sub
+
+    <Fact>
+    Public Sub KodakArchiveWriterMeasuresDuplexPairsAndRefusesNonImages()
+        Dim Root = NewFolder()
+        Dim Export = LoadPlugin("KodakArchiveWriterExport.dll", Root)
+        Answer(DialogResult.OK)
+        Assert.True(Export.LoadSettings(KodakSettings(Root, False)))
+        Assert.True(Export.Connect())
+        ' Front and back share a frame: of three sides only the one back side adds film.
+        Dim Sides = Pages(Page(Path.Combine(Root, "1.tif")), Page(Path.Combine(Root, "2.tif")), Page(Path.Combine(Root, "3.tif")))
+        Assert.True(Export.ExportDocument(Fields("X1"), Sides))
+        Assert.Equal(0.4977, CSng(Export.FieldValue(3)), 3)
+        Sides(1).FileType = Objects.FileType.Text
+        Assert.False(Export.ExportDocument(Fields("X2"), Sides))
+        Assert.Equal(6, Export.FieldValue(2))
+    End Sub
+
 End Class

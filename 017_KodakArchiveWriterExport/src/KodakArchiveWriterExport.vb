@@ -1,5 +1,4 @@
 Imports MigrationMaster.Objects
-Imports MigrationMaster.ExportModel
 Imports PixTools.PixImaging.PixImageStorage
 
 Public Class KodakArchiveWriterExport
@@ -16,7 +15,7 @@ Public Class KodakArchiveWriterExport
     Private bFileOpen As Boolean = False
     Private SourceFields() As FieldFormat
     Public Event CancelExport(Reason As String) Implements MigrationMaster.ExportModel.CancelExport
-    Public Event UpdateIndex(CurrentIndexValues() As MigrationMaster.Objects.FieldFormat) Implements MigrationMaster.ExportModel.UpdateIndex
+    Public Event UpdateIndex(FieldName As String, NewValue As Object) Implements MigrationMaster.ExportModel.UpdateIndex
     Public Event LogEvent(Information As String) Implements MigrationMaster.ExportModel.LogEvent
 
     Public ReadOnly Property GCImageTimespan As TimeSpan Implements MigrationMaster.ExportModel.GCImageTimespan
@@ -325,7 +324,7 @@ Public Class KodakArchiveWriterExport
             For PageCount = 1 To DocPages.Length - 1
 
 
-                UpdateArchiveWriterListFile(True, DocPages(0).ImageFileName, ListFileHandle)
+                UpdateArchiveWriterListFile(True, DocPages(PageCount).ImageFileName, ListFileHandle)
             Next
 
             FileClose(ListFileHandle)
@@ -686,13 +685,13 @@ Public Class KodakArchiveWriterExport
         frmSettings.Show()
     End Sub
 
-    Public ReadOnly Property SupportIndexExport() As Boolean
+    Public ReadOnly Property SupportIndexExport() As Boolean Implements MigrationMaster.ExportModel.SupportIndexExport
         Get
             Return frmSettings.optSaveIndexFile.Checked
         End Get
     End Property
 
-    Public ReadOnly Property SupportsMultipageImage() As Boolean
+    Public ReadOnly Property SupportsMultipageImage() As Boolean Implements MigrationMaster.ExportModel.SupportsMultipageImage
         Get
             Return True
         End Get
@@ -760,7 +759,7 @@ Public Class KodakArchiveWriterExport
 
                         If IsDuplex Then
                             'Check for front or back side, and add additional margin if needed
-                            If PageNum = 1 Then
+                            If PageNum = 0 Then
                                 bSecondPage = False
                             Else
                                 'alternate the value of bSecondPage
