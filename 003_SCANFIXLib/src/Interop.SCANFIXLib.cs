@@ -3,7 +3,33 @@
 namespace SCANFIXLib {
     
     
-    internal sealed partial class _DScanFixEvents_EventProvider : System.IDisposable {
+    internal sealed partial class _DScanFixEvents_EventProvider : _DScanFixEvents_Event, System.IDisposable {
+        
+        System.Runtime.InteropServices.ComTypes.IConnectionPointContainer m_ConnectionPointContainer;
+        
+        System.Runtime.InteropServices.ComTypes.IConnectionPoint m_ConnectionPoint;
+        
+        System.Collections.ArrayList m_aEventSinkHelpers;
+        
+        /// <summary>
+        /// Unadvises every sink still attached and releases the connection point.
+        /// </summary>
+        void Cleanup() {
+            System.Threading.Monitor.Enter(this);
+            try {
+                if ((this.m_ConnectionPoint != null)) {
+                    foreach (_DScanFixEvents_SinkHelper sinkHelper in this.m_aEventSinkHelpers) {
+                        this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
+            finally {
+                System.Threading.Monitor.Exit(this);
+            }
+        }
         
         void Init() {
             System.Runtime.InteropServices.ComTypes.IConnectionPoint tmp = null;

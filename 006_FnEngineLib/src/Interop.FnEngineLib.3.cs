@@ -17,27 +17,6 @@ namespace FnEngineLib
     }
     
     /// <summary>
-    /// The numeric values are sent to the engine as-is, so keep them at 0 and 1.
-    /// </summary>
-    [Guid("DDA993D9-7BA9-11D2-B44B-008048AE8D99")]
-    public enum CONVERT_DIRECTION
-    {
-        CD_FROM_ENGINE_TO_WINDOWS = 0,
-        CD_FROM_WINDOWS_TO_ENGINE = 1,
-    }
-    
-    [Guid("DDA993DB-7BA9-11D2-B44B-008048AE8D99")]
-    public enum EXPORT_FILE_FORMAT
-    {
-        EFF_PLAIN_TEXT = 0,
-        EFF_FORMATTED_TEXT = 1,
-        EFF_RTF = 2,
-        EFF_EXCEL = 3,
-        EFF_FORMATTED_EXCEL = 4,
-        EFF_HTML = 5,
-    }
-    
-    /// <summary>
     /// TypeLibType 4304 is a flag set copied from the type library. Editing it changes how the
     /// runtime treats the interface, such as dual or dispatch access, and can break late-bound
     /// calls.
@@ -99,6 +78,7 @@ namespace FnEngineLib
     {
         PLT_AUTODETECT = 0,
         PLT_SINGLE_COLUMN = 1,
+        PLT_COLUMN = 1,
     }
     
     [Guid("DDA993D8-7BA9-11D2-B44B-008048AE8D99")]
@@ -133,6 +113,10 @@ namespace FnEngineLib
         TT_MATRIX_PRINTER = 1,
         TT_TYPEWRITER = 2,
         TT_HANDPRINT = 3,
+        TEXT_REGULAR = 0,
+        TEXT_DOT_MATRIX = 1,
+        TEXT_MACHINEPRINTED = 2,
+        TEXT_SCRIPT = 3,
     }
     
     [Guid("DDA993DE-7BA9-11D2-B44B-008048AE8D99")]
@@ -233,6 +217,59 @@ namespace FnEngineLib
         RN_No_Language = 58,
         RN_MultipleLanguage = 59,
         RN_UserLanguage = 60,
+        // The callers' names: the same languages, and after RN_UserLanguage those this list lacks.
+        RL_ENGLISH = RN_English,
+        RL_FRENCH = RN_French,
+        RL_GERMAN = RN_German,
+        RL_ITALIAN = RN_Italian,
+        RL_PORTUGUESE = RN_Portuguese,
+        RL_SPANISH = RN_Spanish,
+        RL_DANISH = RN_Danish,
+        RL_DUTCH = RN_Dutch,
+        RL_NORWEGIAN = RN_Norwegian,
+        RL_SWEDISH = RN_Swedish,
+        RL_FINNISH = RN_Finnish,
+        RL_GREEK = RN_Greek,
+        RL_TURKISH = RN_Turkish,
+        RL_CROATIAN = RN_Croatian,
+        RL_POLISH = RN_Polish,
+        RL_RUSSIAN = RN_Russian,
+        RL_CZECH = RN_Czech,
+        RL_HUNGARIAN = RN_Hungarian,
+        RL_SLOVAK = RN_Slovak,
+        RL_ROMANIAN = RN_Romanian,
+        RL_ESTONIAN = RN_Estonian,
+        RL_SLOVENIAN = RN_Slovenian,
+        RL_LATVIAN = RN_Latvian,
+        RL_LITHUANIAN = RN_Lithuanian,
+        RL_BULGARIAN = RN_Bulgarian,
+        RL_SERBIAN_CYRILLIC = RN_Serbian,
+        RL_UKRAINIAN = RN_Ukrainian,
+        RL_BELARUSSIAN = RN_Byelorussian,
+        RL_ALBANIAN = RN_Albanian,
+        RL_INDONESIAN = RN_Indonesian,
+        RL_BASQUE = RN_Basque,
+        RL_TATAR = RN_Tatar,
+        RL_GAELIC = RN_Irish,
+        RL_BRETON = RN_Breton,
+        RL_CATALAN = RN_Catalan,
+        RL_JAPANESE = 61,
+        RL_KOREAN = 62,
+        RL_CHINESE_SIMPLIFIED = 63,
+        RL_CHINESE_TRADITIONAL = 64,
+        RL_SERBIAN_LATIN = 65,
+        RL_FARSI = 66,
+        RL_THAI = 67,
+        RL_BENGALI = 68,
+        RL_ARMENIAN = 69,
+        RL_DEVANAGARI = 70,
+        RL_ESPERANTO = 71,
+        RL_FAEROESE = 72,
+        RL_MALAY = 73,
+        RL_FRISIAN = 74,
+        RL_LUSATIAN = 75,
+        RL_GALICIAN = 76,
+        RL_WELSH = 77,
     }
     
     [Guid("DDA993E4-7BA9-11D2-B44B-008048AE8D99")]
@@ -389,6 +426,20 @@ namespace FnEngineLib
         
         [DispId(62)]
         void SavePreprocessedImage([In] [MarshalAs(UnmanagedType.BStr)] string fileName, [In] IMAGE_FILE_FORMAT format);
+        
+        /// <summary>
+        /// Recognition settings and the image to read, as the callers set them.
+        /// </summary>
+        string ImageFileName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        bool ShowErrorMessages { get; set; }
+        TEXT_TYPE TextType { get; set; }
+        RECOGNITION_LANGUAGE RecognitionLanguage { get; set; }
+        PAGE_LAYOUT_TYPE LayoutType { get; set; }
+        bool EmptyLineBetweenParagraphs { get; set; }
+        bool ScanMultipage { get; set; }
+        bool DetectPageOrientation { get; set; }
+        bool KeepPictures { get; set; }
+        bool AppendToEnd { get; set; }
     }
     
     /// <summary>

@@ -26,6 +26,35 @@ public interface FnEngineEvents
 [ComVisible(false)]
 public delegate void FnEngineEvents_ReportPercentageEventHandler([In] int percent, [In, Out] ref bool terminate);
 
+[ComEventInterface(typeof(FnEngineLib.FnEngineEvents), typeof(FnEngineLib.FnEngineEvents_EventProvider))]
+[ComVisible(false)]
+[TypeLibType(16)]
+public interface FnEngineEvents_Event
+{
+    event FnEngineEvents_ReportPercentageEventHandler ReportPercentage;
+}
+
+//=========================================================================
+
+/// <summary>
+/// Coclass interfaces: "New FnEngine", "New Block" and "New Blocks" create the classes named in
+/// CoClass, each seen through its default interface.
+/// </summary>
+[ComImport, Guid("DDA99400-7BA9-11D2-B44B-008048AE8D99"), CoClass(typeof(FnEngineClass))]
+public interface FnEngine : IFnEngine, FnEngineEvents_Event
+{
+}
+
+[ComImport, Guid("DDA99403-7BA9-11D2-B44B-008048AE8D99"), CoClass(typeof(BlockClass))]
+public interface Block : IFnBlock
+{
+}
+
+[ComImport, Guid("DDA99402-7BA9-11D2-B44B-008048AE8D99"), CoClass(typeof(BlocksClass))]
+public interface Blocks : IFnBlocks
+{
+}
+
 /// <summary>
 /// Coclass wrapper: creating it activates the COM object registered under this Guid, and
 /// ComSourceInterfaces lets ReportPercentage handlers be attached as .NET events.
@@ -37,6 +66,28 @@ public delegate void FnEngineEvents_ReportPercentageEventHandler([In] int percen
 [TypeLibType(34)]
 public class FnEngineClass : IFnEngine, FnEngine, FnEngineEvents_Event
 {
+    public virtual extern event FnEngineEvents_ReportPercentageEventHandler ReportPercentage;
+
+    public virtual extern string ImageFileName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+
+    public virtual extern bool ShowErrorMessages { get; set; }
+
+    public virtual extern FnEngineLib.TEXT_TYPE TextType { get; set; }
+
+    public virtual extern FnEngineLib.RECOGNITION_LANGUAGE RecognitionLanguage { get; set; }
+
+    public virtual extern FnEngineLib.PAGE_LAYOUT_TYPE LayoutType { get; set; }
+
+    public virtual extern bool EmptyLineBetweenParagraphs { get; set; }
+
+    public virtual extern bool ScanMultipage { get; set; }
+
+    public virtual extern bool DetectPageOrientation { get; set; }
+
+    public virtual extern bool KeepPictures { get; set; }
+
+    public virtual extern bool AppendToEnd { get; set; }
+
     /// <summary>
     /// isFineImage defaults to false, so callers that leave it out get the same call as one passing
     /// false.
@@ -399,6 +450,13 @@ public enum EXPORT_FILE_FORMAT
     EFF_CSV_UNICODE = 7,
     EFF_DBF = 8,
     EFF_HTML = 9,
+    // The same formats under the names the callers use.
+    FF_RTF = 0, FF_TEXT_WINDOWS = 1, FF_TEXT_DOS = 2, FF_TEXT_UNICODE = 3, FF_BIF = 4,
+    FF_CSV = 5, FF_CSV_DOS = 6, FF_CSV_UNICODE = 7, FF_DBASE = 8, FF_HTML_30 = 9,
+    FF_EXPORT_RTF = 0, FF_EXPORT_TXT = 1, FF_EXPORT_TEXT_PAYLOAD_ONLY = 2, FF_SEMI_COLON_SEPARATED_CSV = 3, FF_EXPORT_BIF = 4,
+    FF_EXPORT_DATA_CSV = 5, FF_EXPORT_FULL_CSV = 6, FF_EXPORT_FULL_ROW_CSV = 7, FF_EXPORT_DBF = 8, FF_EXPORT_HTML = 9,
+    EXPORT_FORMAT_RTF = 0, EXPORT_FORMAT_ED = 1, EXPORT_FORMAT_TXT = 2, EXPORT_FORMAT_TOPAZ = 3, EXPORT_FORMAT_WPF = 4,
+    EXPORT_FORMAT_XLS = 5, EXPORT_FORMAT_QBA = 6, EXPORT_FORMAT_WK = 7, EXPORT_FORMAT_DBF = 8, EXPORT_FORMAT_HTML = 9,
 }
 
 [Guid("DDA993DB-7BA9-11D2-B44B-008048AE8D99")]

@@ -32,4 +32,13 @@ namespace IxroVik
 
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     public delegate void _IOcrEngineEvents_OcrProgressEventHandler([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] object vPercent);
+
+    [System.Runtime.InteropServices.ComEventInterface(typeof(_IOcrEngineEvents), typeof(_IOcrEngineEvents_EventProvider))]
+    [System.Runtime.InteropServices.ComVisibleAttribute(false)]
+    public interface _IOcrEngineEvents_Event
+    {
+        event _IOcrEngineEvents_OcrProgressEventHandler OcrProgress;
+
+        event _IOcrEngineEvents_OcrAbortedEventHandler OcrAborted;
+    }
 }

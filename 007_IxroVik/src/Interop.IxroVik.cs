@@ -142,6 +142,16 @@ namespace IxroVik {
             }
         }
 
+        event _IOcrEngineEvents_OcrProgressEventHandler _IOcrEngineEvents_Event.OcrProgress {
+            add { this.add_OcrProgress(value); }
+            remove { this.remove_OcrProgress(value); }
+        }
+
+        event _IOcrEngineEvents_OcrAbortedEventHandler _IOcrEngineEvents_Event.OcrAborted {
+            add { this.add_OcrAborted(value); }
+            remove { this.remove_OcrAborted(value); }
+        }
+
         #endregion
 
         public _IOcrEngineEvents_EventProvider(object container) {
@@ -151,8 +161,28 @@ namespace IxroVik {
         }
 
         public void Dispose() {
-            this.Finalize();
+            this.Cleanup();
             System.GC.SuppressFinalize(this);
+        }
+
+        /// <summary>
+        /// Unadvises every sink still attached and releases the connection point.
+        /// </summary>
+        private void Cleanup() {
+            System.Threading.Monitor.Enter(this);
+            try {
+                if ((this.m_ConnectionPoint != null)) {
+                    foreach (_IOcrEngineEvents_SinkHelper eventSinkHelper in this.m_aEventSinkHelpers) {
+                        this.m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
+            finally {
+                System.Threading.Monitor.Exit(this);
+            }
         }
     }
 }

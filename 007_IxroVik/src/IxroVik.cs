@@ -60,6 +60,10 @@ namespace IxroVik {
     [ComSourceInterfacesAttribute("IxroVik._IOcrEngineEvents\0\0")]
     [ClassInterfaceAttribute(ClassInterfaceType.None)]
     public class FineReaderClass : IOcrEngine, FineReader, _IOcrEngineEvents_Event {
+        public virtual extern event _IOcrEngineEvents_OcrProgressEventHandler OcrProgress;
+
+        public virtual extern event _IOcrEngineEvents_OcrAbortedEventHandler OcrAborted;
+
         /// <summary>
         /// Loads engine settings; the order relative to StartEngine is decided by the COM object.
         /// </summary>
@@ -151,6 +155,10 @@ namespace IxroVik {
     [ComSourceInterfacesAttribute("IxroVik._IOcrEngineEvents\0\0")]
     [ClassInterfaceAttribute(ClassInterfaceType.None)]
     public class FineReaderOcrEngineClass : IOcrEngine, FineReaderOcrEngine, _IOcrEngineEvents_Event {
+        public virtual extern event _IOcrEngineEvents_OcrProgressEventHandler OcrProgress;
+
+        public virtual extern event _IOcrEngineEvents_OcrAbortedEventHandler OcrAborted;
+
         [MethodImplAttribute(MethodImplOptions.InternalCall)]
         [DispIdAttribute(1)]
         public virtual extern void Initialize();
@@ -196,6 +204,39 @@ namespace IxroVik {
         [DispIdAttribute(29)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object GetEnglishString([In()] [MarshalAs(UnmanagedType.Struct)] object localizedStr);
+    }
+    
+    /// <summary>
+    /// Coclass interfaces: each is a class's default interface, and "new" on it creates the class.
+    /// </summary>
+    [ComImportAttribute()]
+    [GuidAttribute("696937FB-5707-11D2-9A6E-00104BAD89A9")]
+    [CoClassAttribute(typeof(FineReaderClass))]
+    public interface FineReader : IOcrEngine, _IOcrEngineEvents_Event {
+    }
+    
+    [ComImportAttribute()]
+    [GuidAttribute("696937FB-5707-11D2-9A6E-00104BAD89A9")]
+    [CoClassAttribute(typeof(FineReaderOcrEngineClass))]
+    public interface FineReaderOcrEngine : IOcrEngine, _IOcrEngineEvents_Event {
+    }
+    
+    [ComImportAttribute()]
+    [GuidAttribute("69693801-5707-11D2-9A6E-00104BAD89A9")]
+    [CoClassAttribute(typeof(OcrEngineEnumClass))]
+    public interface OcrEngineEnum : IOcrEngineEnum {
+    }
+    
+    [ComImportAttribute()]
+    [GuidAttribute("B43F0C46-C027-11D2-9ACA-00104BAD89A9")]
+    [CoClassAttribute(typeof(OcrFormCollectionClass))]
+    public interface OcrFormCollection : IOcrFormCollection {
+    }
+    
+    [ComImportAttribute()]
+    [GuidAttribute("15B7F528-6E31-4C76-9530-A4C6B3020BAE")]
+    [CoClassAttribute(typeof(StringCollectionClass))]
+    public interface StringCollection : IStringCollection {
     }
     
     /// <summary>
