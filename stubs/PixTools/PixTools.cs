@@ -136,9 +136,11 @@ namespace PixTools
             RotateFlipType.RotateNoneFlipY, RotateFlipType.Rotate90FlipY, RotateFlipType.Rotate180FlipY, RotateFlipType.Rotate270FlipY
         };
 
+        /// <summary>Frees the pixels of a TIFF page, which are read again if it is used once more.</summary>
         public void Dispose()
         {
-            if (bitmap != null) bitmap.Dispose();
+            if (bitmap == null || loader == null) return;
+            bitmap.Dispose();
             bitmap = null;
         }
     }
@@ -455,12 +457,13 @@ namespace PixTools.PixImaging
             PixCompression comp = type == PixFileType.PIXTYPE_JPG ? PixCompression.Jpeg : type == PixFileType.PIXTYPE_PNG ? PixCompression.Deflate
                 : type == PixFileType.PIXTYPE_GIF ? PixCompression.LZW : type == PixFileType.PIXTYPE_JP2 ? PixCompression.Jpeg2000 : PixCompression.None;
             PropertyItem[] props = b.PropertyItems;
+            double[] dpi = type == PixFileType.PIXTYPE_BMP ? Density.ReadBmp(path) : new double[] { b.HorizontalResolution, b.VerticalResolution };
             var img = new PixImage
             {
                 Width = b.Width,
                 Height = b.Height,
-                XResolution = Rational.FromDouble(b.HorizontalResolution),
-                YResolution = Rational.FromDouble(b.VerticalResolution),
+                XResolution = Rational.FromDouble(dpi[0]),
+                YResolution = Rational.FromDouble(dpi[1]),
                 ColorFormat = color,
                 StorageInformation = new PixStorageInformation(path, 0, type) { OriginalCompressionSettings = new PixCompressionSettings(color, comp) },
                 tagReader = id => props.Where(p => p.Id == id).Select(p => (ITag)new Tag { Id = id, Value = PropertyValue(p) }).FirstOrDefault()
@@ -527,9 +530,9 @@ namespace PixTools.PixImaging
                 default:
                     using (Bitmap b = Pixels.ToFormat(image.Bitmap, settings.ColorFormat))
                     {
-                        if (image.XResolution.Numerator > 0 && image.YResolution.Numerator > 0) b.SetResolution((float)(double)image.XResolution, (float)(double)image.YResolution);
                         b.Save(fileName, fileType == PixFileType.PIXTYPE_JPG ? ImageFormat.Jpeg : fileType == PixFileType.PIXTYPE_BMP ? ImageFormat.Bmp : ImageFormat.Png);
                     }
+                    if (image.XResolution.Numerator > 0 && image.YResolution.Numerator > 0) Density.Write(fileName, fileType, image.XResolution, image.YResolution);
                     break;
             }
         }
@@ -701,6 +704,63 @@ namespace PixTools.PixImaging
         }
     }
 
+    /// <summary>The resolution in a JPEG's JFIF header, a BMP's header or a PNG's pHYs chunk, which
+    /// libgdiplus's encoders leave out (and its BMP decoder doesn't read).</summary>
+    internal static class Density
+    {
+        public static double[] ReadBmp(string path)
+        {
+            byte[] h = new byte[46];
+            using (FileStream f = File.OpenRead(path)) f.Read(h, 0, h.Length);
+            return new[] { Math.Round(BitConverter.ToInt32(h, 38) * 0.0254, 2), Math.Round(BitConverter.ToInt32(h, 42) * 0.0254, 2) };
+        }
+
+        public static void Write(string path, PixFileType type, double x, double y)
+        {
+            byte[] f = File.ReadAllBytes(path);
+            if (type == PixFileType.PIXTYPE_JPG && f.Length > 18 && f[3] == 0xE0 && f[6] == 'J')
+            {
+                f[13] = 1;
+                f[14] = (byte)((int)x >> 8); f[15] = (byte)x;
+                f[16] = (byte)((int)y >> 8); f[17] = (byte)y;
+            }
+            else if (type == PixFileType.PIXTYPE_BMP)
+            {
+                BitConverter.GetBytes((int)Math.Round(x / 0.0254)).CopyTo(f, 38);
+                BitConverter.GetBytes((int)Math.Round(y / 0.0254)).CopyTo(f, 42);
+            }
+            else if (type == PixFileType.PIXTYPE_PNG)
+            {
+                // A pHYs chunk in pixels per metre goes after the IHDR chunk (the first 33 bytes).
+                byte[] chunk = new byte[21];
+                chunk[3] = 9;
+                System.Text.Encoding.ASCII.GetBytes("pHYs").CopyTo(chunk, 4);
+                BigEndian((uint)Math.Round(x / 0.0254)).CopyTo(chunk, 8);
+                BigEndian((uint)Math.Round(y / 0.0254)).CopyTo(chunk, 12);
+                chunk[16] = 1;
+                BigEndian(Crc(chunk, 4, 13)).CopyTo(chunk, 17);
+                f = f.Take(33).Concat(chunk).Concat(f.Skip(33)).ToArray();
+            }
+            File.WriteAllBytes(path, f);
+        }
+
+        private static byte[] BigEndian(uint v)
+        {
+            return new[] { (byte)(v >> 24), (byte)(v >> 16), (byte)(v >> 8), (byte)v };
+        }
+
+        private static uint Crc(byte[] data, int start, int count)
+        {
+            uint c = 0xFFFFFFFF;
+            for (int i = start; i < start + count; i++)
+            {
+                c ^= data[i];
+                for (int k = 0; k < 8; k++) c = (c & 1) != 0 ? 0xEDB88320 ^ (c >> 1) : c >> 1;
+            }
+            return ~c;
+        }
+    }
+
     /// <summary>JPEG 2000 through OpenJPEG's command-line tools, by way of a PNG file.</summary>
     internal static class Jpeg2000
     {
@@ -715,9 +775,15 @@ namespace PixTools.PixImaging
             try
             {
                 using (Bitmap b = Pixels.ToFormat(image.Bitmap, color == ColorFormat.Gray8 ? ColorFormat.Gray8 : ColorFormat.RGB24)) b.Save(png, ImageFormat.Png);
-                Run("opj_compress", png, path);
+                // opj_compress picks the format by the output's extension.
+                Run("opj_compress", png, png + ".jp2");
+                File.Copy(png + ".jp2", path, true);
             }
-            finally { File.Delete(png); }
+            finally
+            {
+                File.Delete(png);
+                File.Delete(png + ".jp2");
+            }
         }
 
         /// <summary>The file's content as PNG bytes.</summary>
