@@ -195,7 +195,10 @@ Public Class ScanFileSource
             ' The count now includes the three fixed fields, which GetFieldCount reports and
             ' LoadDoc loops over.
             _FieldCount += 3
-
+            ' SetFieldValue finds a field's column through its name.
+            For i = 0 To _FieldCount - 1
+                FieldIds(FieldProperties(i).Name) = FieldProperties(i).InternalName
+            Next
 
         Catch ex As Exception
             _LastError = "ERROR: Failed to connect to ScanFile folder. Description: " & ex.Message
@@ -606,8 +609,7 @@ Public Class ScanFileSource
                     Case "PATH"
                         frmSettings.RefreshScanFileFolders(Parts(1))
                     Case "ALWAYS"
-                        ' Only an ALWAYS line can clear SearchSettings. SaveSettings writes no
-                        ' such line, so files it wrote always lead to the folder prompt below.
+                        ' Only an ALWAYS line can clear SearchSettings.
                         SearchSettings = Parts(1)
                         frmSettings.optAlwaysUseThisFolder.Checked = Not SearchSettings
                     Case "FOLDER"
@@ -681,43 +683,44 @@ Public Class ScanFileSource
 
     ''' <summary>
     ''' Builds one WHERE clause from the conditions, joined by "and". Values are written as quoted
-    ''' strings with single quotes doubled. Columns are named "Field" plus QueryItem.FieldID as
-    ''' given.
+    ''' strings with single quotes doubled. QueryItem.FieldID is the field's slot, and the column
+    ''' is that field's InternalName.
     ''' </summary>
     Public Function Query(ByRef FieldVals() As QueryData) As Boolean Implements SourceModel.Query
         Dim AdoRs As ADODB.Recordset
         Dim QueryCommand As String = "select * from Search where "
         For Each QueryItem As QueryData In FieldVals
+            Dim Column As String = FieldProperties(QueryItem.FieldID).InternalName
             Select Case QueryItem.Type
                 Case QueryType.RangeExcusive
 
-                    QueryCommand &= "(Field" & QueryItem.FieldID.ToString & " >='" & QueryItem.QueryData(0).ToString.Replace("'", "''")
-                    QueryCommand &= "' and Field" & QueryItem.FieldID.ToString & "<='" & QueryItem.QueryData(1).ToString.Replace("'", "''")
+                    QueryCommand &= "(" & Column & " >='" & QueryItem.QueryData(0).ToString.Replace("'", "''")
+                    QueryCommand &= "' and " & Column & "<='" & QueryItem.QueryData(1).ToString.Replace("'", "''")
                     QueryCommand &= "') "
                 Case QueryType.IsExactly
                     If QueryItem.QueryData(0).ToString.Contains("*") Then
-                        QueryCommand &= "(Field" & QueryItem.FieldID.ToString & " like '"
+                        QueryCommand &= "(" & Column & " like '"
                         ' A "*" in the value becomes "%", the wildcard ADO uses with Jet. Example:
-                        ' "AB*" on field 2 gives (Field2 like 'AB%').
+                        ' "AB*" on field 2 gives (Field3 like 'AB%').
                         QueryCommand &= QueryItem.QueryData(0).ToString.Replace("'", "''").Replace("*", "%") & "') "
 
                     Else
-                        QueryCommand &= "(Field" & QueryItem.FieldID.ToString & " ='" & QueryItem.QueryData(0).ToString.Replace("'", "''") & "') "
+                        QueryCommand &= "(" & Column & " ='" & QueryItem.QueryData(0).ToString.Replace("'", "''") & "') "
                     End If
                 Case QueryType.IsGreaterThan
-                    QueryCommand &= "(Field" & QueryItem.FieldID.ToString & " >'" & QueryItem.QueryData(0).ToString.Replace("'", "''") & "') "
+                    QueryCommand &= "(" & Column & " >'" & QueryItem.QueryData(0).ToString.Replace("'", "''") & "') "
 
                 Case QueryType.IsLessThan
-                    QueryCommand &= "(Field" & QueryItem.FieldID.ToString & " <'" & QueryItem.QueryData(0).ToString.Replace("'", "''") & "') "
+                    QueryCommand &= "(" & Column & " <'" & QueryItem.QueryData(0).ToString.Replace("'", "''") & "') "
                 Case QueryType.IsOneOf
-                    QueryCommand &= "(Field" & QueryItem.FieldID.ToString & " in("
+                    QueryCommand &= "(" & Column & " in("
                     For Each FieldID As String In QueryItem.QueryData
                         If Not FieldID Is Nothing AndAlso FieldID.Trim.Length > 0 Then
                             QueryCommand &= "'" & FieldID.ToString.Replace("'", "''").Replace("*", "%").Trim & "',"
                         End If
                     Next
-                    ' Removes the comma after the last value.
-                    QueryCommand = QueryCommand.TrimEnd(",") & ") "
+                    ' Removes the comma after the last value, and closes the list and the condition.
+                    QueryCommand = QueryCommand.TrimEnd(",") & ")) "
             End Select
 
             QueryCommand &= "and "
@@ -755,7 +758,7 @@ Public Class ScanFileSource
     End Function
 
     ''' <summary>
-    ''' Overwrites the file with the header, Path and Folder lines. LoadSettings reads these back,
+    ''' Overwrites the file with the header, Path, Always and Folder lines. LoadSettings reads these back,
     ''' matching keys without regard to case. Returns False when no folder is selected.
     ''' </summary>
     Public Function SaveSettings(ByVal SettingsName As String) As Boolean Implements SourceModel.SaveSettings
@@ -764,6 +767,8 @@ Public Class ScanFileSource
             FileOpen(FileID, SettingsName, OpenMode.Output, OpenAccess.Write)
             Print(FileID, FileHeader & vbNewLine)
             Print(FileID, "Path:" & frmSettings.RootPath & vbNewLine)
+            ' LoadSettings reads Always as whether to prompt for the folder.
+            Print(FileID, "Always:" & (Not frmSettings.optAlwaysUseThisFolder.Checked).ToString & vbNewLine)
             Print(FileID, "Folder:" & frmSettings.lstFolders.SelectedItems(0).SubItems(2).Text & vbNewLine)
             FileClose(FileID)
             Return True
