@@ -3,6 +3,9 @@ Imports System.Reflection
 Imports MigrationMaster
 Imports Xunit
 
+' Mono's Windows Forms is not thread-safe: tests that build forms run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Each export plug-in is loaded from plugins\ by its interface, as the host finds it, and driven
 ''' through the calls of an export run. The host object is passed as Nothing: these plug-ins only
