@@ -274,9 +274,9 @@ Public Class Pdf2Image_Converter
                         Case "PACKBITS"
                             Compression = AP_TIFF_COMPRESSION_PACKBITS
                         Case "G3"
-                            Compression = 4
+                            Compression = AP_TIFF_COMPRESSION_CCITTG3
                         Case "G4"
-                            Compression = 5
+                            Compression = AP_TIFF_COMPRESSION_CCITTG4
                         Case "RLE"
                             Compression = AP_TIFF_COMPRESSION_RLE
                     End Select
