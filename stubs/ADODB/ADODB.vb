@@ -12,6 +12,7 @@ End Enum
 
 Public Class Connection
     Private _Db As SqliteConnection
+    Private _File As String
     Public Property ConnectionString As String = ""
     Public Property CommandTimeout As Integer = 30
 
@@ -30,6 +31,7 @@ Public Class Connection
         Dim db As New SqliteConnection("Data Source=" & file)
         db.Open()
         _Db = db
+        _File = file
     End Sub
 
     Public Sub Close()
@@ -64,12 +66,27 @@ Public Class Connection
 
     Private Function Run(ByVal Sql As String) As Recordset
         If _Db Is Nothing Then Throw New InvalidOperationException("Operation is not allowed when the object is closed.")
-        Using cmd As New SqliteCommand(Sql, _Db)
-            If CommandTimeout > 0 Then cmd.CommandTimeout = CommandTimeout
-            Using reader As SqliteDataReader = cmd.ExecuteReader()
-                Return New Recordset(reader)
+        Try
+            Using cmd As New SqliteCommand(Sql, _Db)
+                If CommandTimeout > 0 Then cmd.CommandTimeout = CommandTimeout
+                Using reader As SqliteDataReader = cmd.ExecuteReader()
+                    Return New Recordset(reader)
+                End Using
             End Using
-        End Using
+        Catch ex As SqliteException When Regex.IsMatch(ex.Message, "no such table: \w+\.")
+            ' A SQL Server owner such as "dbo." in front of a table names the same database: it is
+            ' attached under that name once, and the statement runs again.
+            Dim owner As String = Regex.Match(ex.Message, "no such table: (\w+)\.").Groups(1).Value
+            Try
+                Using cmd As New SqliteCommand("ATTACH DATABASE @file AS [" & owner & "]", _Db)
+                    cmd.Parameters.AddWithValue("@file", _File)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Catch
+                Throw ex
+            End Try
+            Return Run(Sql)
+        End Try
     End Function
 
     Private Function Setting(ByVal Key As String) As String
