@@ -3,7 +3,9 @@ Option Explicit On
 
 Imports Microsoft.VisualBasic
 
-Module modEncryption
+' BelmeTec.Common: compiled into BelmeTec.dll, the one copy that 015's LicenseGenerator and 018 call.
+Namespace Common
+Public Module modEncryption
     Private Const RSP_SIMPLE_SERVICE As Short = 1
     Private Const RSP_UNREGISTER_SERVICE As Short = 0
     Private Declare Function GetCurrentProcessId Lib "kernel32" () As Integer
@@ -315,3 +317,4 @@ Module modEncryption
     End Function
 
 End Module
+End Namespace

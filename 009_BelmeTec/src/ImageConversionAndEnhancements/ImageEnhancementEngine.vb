@@ -1029,9 +1029,9 @@ L2:
                             Case RuleFocus.ImageFormat, RuleFocus.Format
                                 ActualValue = (bmp.StorageInformation.FileType).ToString.ToUpper
                             Case RuleFocus.Compression
-                                ActualValue = (bmp.StorageInformation.OriginalCompressionSettings.Compression).ToString 'compression
+                                ActualValue = (bmp.StorageInformation.OriginalCompressionSettings.Compression).ToString.ToUpper 'compression
                             Case RuleFocus.ColorFormat
-                                ActualValue = (bmp.ColorFormat.ToString)
+                                ActualValue = (bmp.ColorFormat.ToString.ToUpper)
                         End Select
 
                         ' now for the condition
@@ -1073,7 +1073,9 @@ L2:
                             Exit For
                         End If
 
-                        ' then get the type to check
+                        ' then get the type to check. Value starts again at 0, so a text measure is
+                        ' compared as text and not against the first condition's number.
+                        Value = 0
                         Select Case .Focus2
                             Case RuleFocus.FileSize
                                 Value = FileLen(strFilename) / 1024
@@ -1114,9 +1116,9 @@ L2:
                             Case RuleFocus.ImageFormat, RuleFocus.Format
                                 ActualValue = (bmp.StorageInformation.FileType).ToString.ToUpper
                             Case RuleFocus.Compression
-                                ActualValue = (bmp.StorageInformation.OriginalCompressionSettings.Compression).ToString ' compression
+                                ActualValue = (bmp.StorageInformation.OriginalCompressionSettings.Compression).ToString.ToUpper ' compression
                             Case RuleFocus.ColorFormat
-                                ActualValue = (bmp.ColorFormat.ToString)
+                                ActualValue = (bmp.ColorFormat.ToString.ToUpper)
 
                         End Select
 
@@ -1243,8 +1245,10 @@ L2:
                     Dim strProcess As String
                     Dim oShell As Object
                     Dim ID As Integer
-                    strProcess = Trim(RuleToUse.FileName)
-                    strProcess = """" & strProcess & """ """ & OutFileName & """"
+                    ' FileName holds the program and its arguments joined by a tab (SaveRuleData).
+                    strPath = Trim(RuleToUse.FileName.Split(vbTab)(0))
+                    strFile = Trim(Mid(RuleToUse.FileName, InStr(RuleToUse.FileName & vbTab, vbTab) + 1))
+                    strProcess = """" & strPath & """ " & strFile & " """ & OutFileName & """"
                     strMsg = "Running External App: " & strProcess & " (id: " & CStr(ID) & ")"
                     oShell = CreateObject("WScript.Shell")
                     ' Window style 3 opens the program maximised, and True makes Run block until
