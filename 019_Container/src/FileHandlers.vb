@@ -39,7 +39,7 @@ On Error GoTo OnError
 
 
 OnError:
-        Debug.WriteLine(TabLayout(Err.Number, Err.Description))
+        Debug.WriteLine(Err.Number & vbTab & Err.Description)
         Exit Function
         Resume
     End Function
@@ -127,12 +127,12 @@ On Error GoTo OnError
         Else
             ReDim Preserve OutString(0)
         End If
-        ParseDelimitedString = CopyArray(OutString)
+        ParseDelimitedString = OutString.Clone()
 
         ReDim OutString(0)
         Exit Function
 OnError:
-        Debug.WriteLine(TabLayout(Err.Number, Err.Description))
+        Debug.WriteLine(Err.Number & vbTab & Err.Description)
         Exit Function
         Resume
     End Function
@@ -194,7 +194,7 @@ On Error GoTo OnError
         CheckIfCanOpen = q
 
 OnError:
-        Debug.WriteLine(TabLayout(Err.Number, Err.Description))
+        Debug.WriteLine(Err.Number & vbTab & Err.Description)
         Exit Function
         Resume
     End Function
@@ -228,7 +228,7 @@ On Error GoTo OnError
 
 
 OnError:
-        Debug.WriteLine(TabLayout(Err.Number, Err.Description))
+        Debug.WriteLine(Err.Number & vbTab & Err.Description)
         Exit Sub
         Resume
     End Sub
@@ -244,7 +244,7 @@ On Error GoTo OnError
         Exit Sub
 
 OnError:
-        Debug.WriteLine(TabLayout(Err.Number, Err.Description))
+        Debug.WriteLine(Err.Number & vbTab & Err.Description)
         Exit Sub
         Resume
     End Sub

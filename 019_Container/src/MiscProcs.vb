@@ -27,7 +27,7 @@ On Error GoTo OnError
         Exit Function
 
 OnError:
-        Debug.WriteLine(TabLayout(Err.Number, Err.Description))
+        Debug.WriteLine(Err.Number & vbTab & Err.Description)
         Exit Function
         Resume
     End Function
@@ -62,7 +62,7 @@ On Error GoTo OnError
         Exit Function
 
 OnError:
-        Debug.WriteLine(TabLayout(Err.Number, Err.Description))
+        Debug.WriteLine(Err.Number & vbTab & Err.Description)
         Exit Function
         Resume
     End Function

@@ -11,6 +11,7 @@ Public Class clsStartup
     Friend Shared _LogFilePath As String
     Private Shared _LogHandle As Integer
     Friend Shared MasterForm As frmWizard
+    Friend Shared _LicenseControl As BelmeTecLicensing.LicensingClient
     ''' <summary>
     ''' Holds lines that could not be written, oldest first, until the next successful write.
     ''' </summary>

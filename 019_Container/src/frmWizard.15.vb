@@ -165,8 +165,6 @@ Partial Public Class frmWizard
         Public ThreadCompleted As Boolean
     End Structure
 
-    Private Delegate Sub EnableGuiWhenDone()
-
     Private Structure FieldLink
         Public SourceFieldName As String
         Public SourceFieldID As Integer

@@ -1,0 +1,120 @@
+Imports System.Runtime.InteropServices
+
+''' <summary>
+''' The Windows print-spooler calls that NonImagePrinting uses to read a printer's queue.
+''' </summary>
+Public Class WINAPI
+    <DllImport("winspool.drv", CharSet:=CharSet.Auto, SetLastError:=True)>
+    Public Shared Function OpenPrinter(ByVal pPrinterName As String, ByRef phPrinter As IntPtr, ByRef pDefault As PRINTER_DEFAULTS) As Integer
+    End Function
+
+    <DllImport("winspool.drv", CharSet:=CharSet.Auto, SetLastError:=True)>
+    Public Shared Function GetPrinter(ByVal hPrinter As IntPtr, ByVal Level As Integer, ByRef pPrinter As Byte, ByVal cbBuf As Integer, ByRef pcbNeeded As Integer) As Integer
+    End Function
+
+    <DllImport("winspool.drv", CharSet:=CharSet.Auto, SetLastError:=True)>
+    Public Shared Function EnumJobs(ByVal hPrinter As IntPtr, ByVal FirstJob As Integer, ByVal NoJobs As Integer, ByVal Level As Integer, ByVal pJob() As Byte, ByVal cbBuf As Integer, ByRef pcbNeeded As Integer, ByRef pcReturned As Integer) As Integer
+    End Function
+
+    <DllImport("winspool.drv", SetLastError:=True)>
+    Public Shared Function ClosePrinter(ByVal hPrinter As IntPtr) As Integer
+    End Function
+End Class
+
+<StructLayout(LayoutKind.Sequential)>
+Public Structure PRINTER_DEFAULTS
+    Public pDatatype As IntPtr
+    Public pDevMode As IntPtr
+    Public DesiredAccess As Integer
+End Structure
+
+<StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)>
+Public Structure PRINTER_INFO_2
+    Public pServerName As String
+    Public pPrinterName As String
+    Public pShareName As String
+    Public pPortName As String
+    Public pDriverName As String
+    Public pComment As String
+    Public pLocation As String
+    Public pDevMode As IntPtr
+    Public pSepFile As String
+    Public pPrintProcessor As String
+    Public pDatatype As String
+    Public pParameters As String
+    Public pSecurityDescriptor As IntPtr
+    Public Attributes As Integer
+    Public Priority As Integer
+    Public DefaultPriority As Integer
+    Public StartTime As Integer
+    Public UntilTime As Integer
+    Public Status As Integer
+    Public cJobs As Integer
+    Public AveragePPM As Integer
+End Structure
+
+Module PrinterApi
+
+    ''' <summary>
+    ''' Reads the Index-th (from 1) structure of StructType out of the bytes a spooler call filled.
+    ''' </summary>
+    Public Function DatatoDeserial(ByVal RawData() As Byte, ByVal StructType As Type, ByVal Index As Integer) As Object
+        Dim Handle As GCHandle = GCHandle.Alloc(RawData, GCHandleType.Pinned)
+        Try
+            Return Marshal.PtrToStructure(Handle.AddrOfPinnedObject + (Index - 1) * Marshal.SizeOf(StructType), StructType)
+        Finally
+            Handle.Free()
+        End Try
+    End Function
+
+    Private ReadOnly StatusNames As New SortedList(Of Integer, String) From {
+        {&H1, "Paused"}, {&H2, "Error"}, {&H4, "Pending Deletion"}, {&H8, "Paper Jam"}, {&H10, "Paper Out"},
+        {&H20, "Manual Feed"}, {&H40, "Paper Problem"}, {&H80, "Offline"}, {&H100, "IO Active"}, {&H200, "Busy"},
+        {&H400, "Printing"}, {&H800, "Output Bin Full"}, {&H1000, "Not Available"}, {&H2000, "Waiting"},
+        {&H4000, "Processing"}, {&H8000, "Initializing"}, {&H10000, "Warming Up"}, {&H20000, "Toner Low"},
+        {&H40000, "No Toner"}, {&H80000, "Page Punt"}, {&H100000, "User Intervention"}, {&H200000, "Out Of Memory"},
+        {&H400000, "Door Open"}, {&H800000, "Server Unknown"}, {&H1000000, "Power Save"}}
+
+    ''' <summary>
+    ''' The printer status flags as text, e.g. "Paused, Paper Out"; "Ready" when none is set.
+    ''' </summary>
+    Public Function CheckPrinterStatus(ByVal Status As Integer) As String
+        Dim Names As New List(Of String)
+        For Each Flag As KeyValuePair(Of Integer, String) In StatusNames
+            If (Status And Flag.Key) <> 0 Then Names.Add(Flag.Value)
+        Next
+        If Names.Count = 0 Then Return "Ready"
+        Return String.Join(", ", Names)
+    End Function
+
+End Module
+
+''' <summary>
+''' A rich text box that prints its contents to the default printer.
+''' </summary>
+Public Class RichTextBoxEx
+    Inherits RichTextBox
+
+    Private _PrintFrom As Integer
+
+    Public Sub PrintRTF()
+        _PrintFrom = 0
+        Using Document As New Printing.PrintDocument
+            AddHandler Document.PrintPage, AddressOf PrintPage
+            Document.Print()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Prints as many lines as fit the page and leaves the rest for the next one.
+    ''' </summary>
+    Private Sub PrintPage(ByVal sender As Object, ByVal e As Printing.PrintPageEventArgs)
+        Dim Remaining As String = Me.Text.Substring(_PrintFrom)
+        Dim Chars, Lines As Integer
+        e.Graphics.MeasureString(Remaining, Me.Font, e.MarginBounds.Size, StringFormat.GenericTypographic, Chars, Lines)
+        e.Graphics.DrawString(Remaining.Substring(0, Chars), Me.Font, Brushes.Black, e.MarginBounds, StringFormat.GenericTypographic)
+        _PrintFrom += Chars
+        e.HasMorePages = _PrintFrom < Me.Text.Length
+    End Sub
+
+End Class
