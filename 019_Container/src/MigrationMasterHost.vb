@@ -108,10 +108,10 @@ Public Class MigrationMasterHost
             Case HostInterface.FileFormat.Jpg
                 PixTools.PixImaging.PixImageStorage.Save(Image, PixTools.PixFileType.PIXTYPE_JPG, Filename, PixTools.PixImaging.PixCompressionSettings.Jpeg)
             Case HostInterface.FileFormat.Bmp
-                PixTools.PixImaging.PixImageStorage.Save(Image, PixTools.PixFileType.PIXTYPE_BMP, Filename, PixTools.PixImaging.PixCompressionSettings.None)
+                PixTools.PixImaging.PixImageStorage.Save(Image, PixTools.PixFileType.PIXTYPE_BMP, Filename, Image.StorageInformation.OriginalCompressionSettings)
             Case Else
-                Dim Compression As PixTools.PixImaging.PixCompressionSettings = PixTools.PixImaging.PixCompressionSettings.None
-                If FileFormat = HostInterface.FileFormat.TiffCompressed Then Compression = Image.StorageInformation.OriginalCompressionSettings
+                Dim Compression As PixTools.PixImaging.PixCompressionSettings = Image.StorageInformation.OriginalCompressionSettings
+                If FileFormat = HostInterface.FileFormat.TiffUncompressed Then Compression = New PixTools.PixImaging.PixCompressionSettings(Compression.ColorFormat, PixTools.PixCompression.None)
                 PixTools.PixImaging.PixImageStorage.Save(Image, PixTools.PixFileType.PIXTYPE_TIF, Filename, Compression, If(Append, PixTools.OpenFileMode.Append, PixTools.OpenFileMode.Write))
         End Select
     End Sub
