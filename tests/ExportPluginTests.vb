@@ -13,7 +13,7 @@ Imports Xunit
 ''' </summary>
 Public Class ExportPluginTests
 
-    Private Shared Function LoadPlugin(ByVal Dll As String, ByVal Folder As String) As ExportModel
+    Private Shared Function LoadPlugin(ByVal Dll As String) As ExportModel
         Dim Asm = Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "plugins", Dll))
         Dim Plugin = CType(Activator.CreateInstance(Asm.GetTypes.First(Function(T) GetType(ExportModel).IsAssignableFrom(T))), ExportModel)
         Plugin.ShowInterface(New Panel)
@@ -46,7 +46,7 @@ Public Class ExportPluginTests
         Dim Settings = Path.Combine(Root, "settings.txt"), OutFile = Root & "\index.txt"
         Dim Lines = {"::BelmeTec::BasicIndexExport", "1.1.0", "", "0", "1", "1", "0", "(Caret)", OutFile, "True"}
         File.WriteAllLines(Settings, Lines)
-        Dim Export = LoadPlugin("BasicIndexExport.dll", Root)
+        Dim Export = LoadPlugin("BasicIndexExport.dll")
         Assert.True(Export.LoadSettings(Settings))
         Assert.True(Export.SaveSettings(Settings & "2"))
         Assert.Equal(Lines, File.ReadAllLines(Settings & "2"))
@@ -72,7 +72,7 @@ Public Class ExportPluginTests
         Dim Root = NewFolder()
         Dim Settings = Path.Combine(Root, "settings.txt"), OutFile = Root & "\fixed.txt"
         File.WriteAllLines(Settings, {"::BelmeTec::BasicIndexExport", "1.1.0", "", "1", "0", "0", "1", "(COMMA)", OutFile, "False"})
-        Dim Export = LoadPlugin("BasicIndexExport.dll", Root)
+        Dim Export = LoadPlugin("BasicIndexExport.dll")
         Assert.True(Export.LoadSettings(Settings))
         Assert.True(Export.ExportDocument(Fields("AB", "CDE"), Pages("a.tif", "b.tif")))
         Assert.False(Export.ExportDocument(Fields("TOOLONG1"), Pages("a.tif")))
@@ -93,7 +93,7 @@ Public Class ExportPluginTests
         Next
         Dim Lines = {"::BelmeTec::IndexImageImport-Export", "1.0.0", "0", "1", "(Caret)", OutFile}
         File.WriteAllLines(Settings, Lines)
-        Dim Export = LoadPlugin("IndexImageImport.dll", Root)
+        Dim Export = LoadPlugin("IndexImageImport.dll")
         Assert.True(Export.LoadSettings(Settings))
         Assert.True(Export.SaveSettings(Settings & "2"))
         Assert.Equal(Lines, File.ReadAllLines(Settings & "2"))
@@ -155,7 +155,7 @@ Public Class ExportPluginTests
     Public Sub KodakArchiveWriterWritesListAndIndexAndStopsAtRollEnd()
         Dim Root = NewFolder()
         Dim Settings = KodakSettings(Root, True)
-        Dim Export = LoadPlugin("KodakArchiveWriterExport.dll", Root)
+        Dim Export = LoadPlugin("KodakArchiveWriterExport.dll")
         Dim Cancelled As String = Nothing
         AddHandler Export.CancelExport, Sub(Reason) Cancelled = Reason
         Answer(DialogResult.OK)
@@ -183,7 +183,7 @@ Public Class ExportPluginTests
     <Fact>
     Public Sub KodakArchiveWriterMeasuresDuplexPairsAndRefusesNonImages()
         Dim Root = NewFolder()
-        Dim Export = LoadPlugin("KodakArchiveWriterExport.dll", Root)
+        Dim Export = LoadPlugin("KodakArchiveWriterExport.dll")
         Answer(DialogResult.OK)
         Assert.True(Export.LoadSettings(KodakSettings(Root, False)))
         Assert.True(Export.Connect())
