@@ -392,7 +392,7 @@ Public Class ApplicationXtender_DbaseDirect
 
             CurrentIndex(FieldCount - 2) = dtTable.Fields("numobjects").Value.ToString
             CurrentIndex(FieldCount - 1) = dtTable.Fields("iscom").Value.ToString
-            Return True
+            Return LoadPages()
         Catch ex As Exception
             CurrentResult.DocId = -1
             CurrentResult.NumPages = 0
@@ -563,9 +563,9 @@ Public Class ApplicationXtender_DbaseDirect
             Dim Third As Long
 
             If ObjectId > 2147483647 Then
-                'get the second string by grabbing the last 4 digits of the first 8 digits
-                'ie 1048576 digits in the first directory.  131072 digits in the second directory
-                Second = Fix(CInt(ObjectId) Mod 1048576) / 1024
+                'ids past the Integer range are split the same way, in Long arithmetic
+                Second = ObjectId \ 1048576
+                Third = (ObjectId Mod 1048576) \ 1024
             Else
                 ' The object id is split into two folder levels of 1048576 and 1024. For example,
                 ' ObjectId 2100000 gives Second = 2 (2 * 1048576 = 2097152), a remainder of 2848,
@@ -713,10 +713,11 @@ Public Class ApplicationXtender_DbaseDirect
                         frmSettings.txtDBase.Text = ParseString(1)
                     Case "USE DIRECT PATH"
                         frmSettings.optUseDirectPath.Checked = CType(ParseString(1), Boolean)
+                    Case "TYPED DIRECT PATH"
+                        frmSettings.txtDirectPath.Text = ParseString(1)
                     Case "DIRECT PATH"
                         If ParseString(1).Length > 0 Then
-                            ' Every "Direct Path" line, including the one SaveSettings writes from
-                            ' txtDirectPath, is appended to lstRootPaths.
+                            ' Every "Direct Path" line is appended to lstRootPaths.
                             frmSettings.lstRootPaths.Add(ParseString(1))
                         End If
                     Case "APPLICATION"
@@ -788,7 +789,11 @@ Public Class ApplicationXtender_DbaseDirect
             _LastError = ex.Message
             Return False
         End Try
+        Return LoadPages()
+    End Function
 
+    ''' <summary>Reads the page rows of the current document, for OpenResult and ConnectToDocument.</summary>
+    Private Function LoadPages() As Boolean
         Try
             ' There is one slot per page, indexed by pagenum - 1.
             ReDim PageFilenames(CurrentResult.NumPages - 1)
@@ -1086,7 +1091,7 @@ Public Class ApplicationXtender_DbaseDirect
             Print(OutFileNum, "Use Direct Path:" & frmSettings.optUseDirectPath.Checked.ToString & vbCrLf)
 
             If (frmSettings.txtDirectPath.Text IsNot Nothing) AndAlso (frmSettings.txtDirectPath.Text.Length > 0) Then
-                Print(OutFileNum, "Direct Path:" & frmSettings.txtDirectPath.Text & vbCrLf)
+                Print(OutFileNum, "Typed Direct Path:" & frmSettings.txtDirectPath.Text & vbCrLf)
             End If
 
             'If we have root Paths, write them out here.

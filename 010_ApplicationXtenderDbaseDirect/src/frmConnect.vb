@@ -151,6 +151,12 @@ ErrorHandler:
         End Select
     End Sub
 
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        ' The Access driver takes the database file in the server box.
+        OpenFileDialog1.FileName = txtServer.Text
+        If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then txtServer.Text = OpenFileDialog1.FileName
+    End Sub
+
     Private Sub cmdBrowse_DirectPath_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBrowse_DirectPath.Click
         Using fbd As New FolderBrowserDialog
             fbd.Description = "Select Root Images Folder."

@@ -62,9 +62,14 @@ Public Class Connection
         Return New Recordset(New String() {"CATALOG_NAME", "DESCRIPTION"}, rows)
     End Function
 
-    Private Function Run(ByVal Sql As String) As Recordset
+    Friend Function Run(ByVal Sql As String, Optional ByVal Values() As Object = Nothing) As Recordset
         If _Db Is Nothing Then Throw New InvalidOperationException("Operation is not allowed when the object is closed.")
         Using cmd As New SqliteCommand(Sql, _Db)
+            If Values IsNot Nothing Then
+                For Each value As Object In Values
+                    cmd.Parameters.Add(New SqliteParameter With {.Value = value})
+                Next
+            End If
             If CommandTimeout > 0 Then cmd.CommandTimeout = CommandTimeout
             Using reader As SqliteDataReader = cmd.ExecuteReader()
                 Return New Recordset(reader)
@@ -112,6 +117,16 @@ Public Class Connection
             pieces(i) = s
         Next
         Return String.Concat(pieces)
+    End Function
+End Class
+
+''' <summary>Runs CommandText with its "?" markers bound, in order, to the values Execute is handed.</summary>
+Public Class Command
+    Public Property ActiveConnection As Connection
+    Public Property CommandText As String = ""
+
+    Public Function Execute(Optional ByRef RecordsAffected As Object = Nothing, Optional ByVal Parameters As Object = Nothing, Optional ByVal Options As Integer = -1) As Recordset
+        Return ActiveConnection.Run(Connection.ProviderSql(CommandText), CType(Parameters, Object()))
     End Function
 End Class
 
