@@ -3,6 +3,9 @@ Imports System.Reflection
 Imports MigrationMaster
 Imports Xunit
 
+' Mono's Windows Forms is not thread-safe, and the plug-ins' panels are made in the tests: test classes run one after another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The ApplicationXtender source plug-ins, loaded from plugins\ by their interface as the host finds
 ''' them, read an ApplicationXtender database made by the AxDatabase stand-in. The host object is
