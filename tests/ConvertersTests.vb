@@ -84,4 +84,45 @@ Public Class ConvertersTests
         Assert.Equal("Source pdf file does not exist.", Converter.LastError)
     End Sub
 
+
+    <Fact>
+    Public Sub TextToImageDrawsEachPage()
+        Dim Txt = NewFile(".txt"), Tif = NewFile(".tif"), Png = NewFile(".png")
+        File.WriteAllText(Txt, "PAGE ONE" & vbCrLf & "line" & vbCrLf & Chr(12) & "PAGE TWO" & vbCrLf & Chr(12) & "PAGE THREE" & vbCrLf & Chr(12))
+        Dim Converter = LoadConverter("TexttoImageConverter")
+
+        ' Pages split on form feeds, the closing one leaving no blank page; G4 is written in black and white.
+        Converter.SetSettings("PageWidth=8.5|PageHeight=11|DPI=100|Compression=CCITT Group 4|")
+        Assert.True(Converter.ConvertFile(Txt, 0, Tif, "TIF"), Converter.LastError)
+        Assert.Equal("3 850 1 4 0", Describe(Tif))
+        Converter.SetSettings("PageWidth=8.5|PageHeight=11|DPI=100|Compression=LZW|")
+        Assert.True(Converter.ConvertFile(Txt, 3, Tif, "TIF"), Converter.LastError)
+        Assert.Equal("1 850 8 5 2", Describe(Tif))
+
+        ' Every three lines gives two pages; the second alone, black text on the background colour.
+        Converter.SetSettings("PageSeparation=LINES|NumLines=3|PageWidth=4|PageHeight=2|DPI=50|Font=DejaVu Sans Mono, 20pt|BackColor=" & Color.Yellow.ToArgb & "|")
+        Assert.False(Converter.ConvertFile(Txt, 3, Png, "PNG"))
+        Assert.True(Converter.ConvertFile(Txt, 2, Png, "PNG"), Converter.LastError)
+        Using Page As New Bitmap(Png)
+            Assert.Equal(New Size(200, 100), Page.Size)
+            Assert.Equal(Color.Yellow.ToArgb, Page.GetPixel(199, 99).ToArgb)
+            Dim Dark = Enumerable.Range(0, 100 * 40).Count(Function(I) Page.GetPixel(I Mod 100, I \ 100).GetBrightness < 0.3)
+            Assert.InRange(Dark, 20, 2000)
+        End Using
+    End Sub
+
+    ''' <summary>The wizard's Properties button: old settings go into the panel, and Apply hands them back.</summary>
+    <Theory>
+    <InlineData("PdfToTifConverter", "PDF", "TIF", "DPI_X=150|DPI_Y=300|Color=GRAYSCALE|Compression=LZW|")>
+    <InlineData("TexttoImageConverter", "TXT", "TIF", "PageSeparation=AFTER|NumLines=80|SeparationString=END|PageWidth=8.5|PageHeight=11|DPI=300|LineSpacing=2|Font=DejaVu Sans Mono, 12pt|BackColor=-256|Compression=LZW|FormOverlay=/forms/a.png|TopOffset=5|LeftOffset=7|")>
+    Public Sub OptionsPanelKeepsOldSettings(AssemblyName As String, InFormat As String, OutFormat As String, OldSettings As String)
+        Dim Converter = LoadConverter(AssemblyName)
+        Dim Saved As String = Nothing
+        AddHandler Converter.SaveSettingsChange, Sub(InF, OutF, Settings) Saved = InF & ">" & OutF & ">" & Settings
+        Dim Container As New Panel
+        Converter.ShowOptions(Container, InFormat, OutFormat, OldSettings)
+        CType(Container.Controls(0).Controls.Find("cmdSave", True)(0), Button).PerformClick()
+        Assert.Equal(InFormat & ">" & OutFormat & ">" & OldSettings, Saved)
+    End Sub
+
 End Class
