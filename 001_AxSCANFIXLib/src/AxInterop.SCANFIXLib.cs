@@ -48,6 +48,8 @@ namespace AxSCANFIXLib {
                 base("7cd29667-1aab-11d3-915d-006008130b2c") {
             // Lets the host's About command reach the component's own about box through AboutBox.
             SetAboutBoxDelegate(new AboutBoxDelegate(AboutBox));
+            // Mono's AxHost never creates the control's handle, so nothing else calls this.
+            this.AttachInterfaces();
         }
         
         /// <summary>
@@ -3247,12 +3249,14 @@ namespace AxSCANFIXLib {
         }
         
         /// <summary>
-        /// This is where ocx gets its value. If the cast or GetOcx fails, the error is swallowed
-        /// and ocx stays null, so later calls throw InvalidActiveXStateException.
+        /// This is where ocx gets its value. Without COM GetOcx has no control, and the class
+        /// registered under the ProgId "SCANFIXLib.ScanFix" serves instead (CreateObject finds it
+        /// among the program's assemblies). If the cast or both fail, the error is swallowed and
+        /// ocx stays null, so later calls throw InvalidActiveXStateException.
         /// </summary>
         protected override void AttachInterfaces() {
             try {
-                this.ocx = ((SCANFIXLib._DScanFix)(this.GetOcx()));
+                this.ocx = ((SCANFIXLib._DScanFix)(this.GetOcx() ?? Microsoft.VisualBasic.Interaction.CreateObject("SCANFIXLib.ScanFix")));
             }
             catch (System.Exception ) {
             }

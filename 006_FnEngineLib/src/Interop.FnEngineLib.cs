@@ -56,15 +56,16 @@ public interface Blocks : IFnBlocks
 }
 
 /// <summary>
-/// Coclass wrapper: creating it activates the COM object registered under this Guid, and
+/// Coclass wrapper: creating it activates the engine registered under the ProgId
+/// "FnEngineLib.FnEngine" (there is no COM here, see EngineServerAttribute), and
 /// ComSourceInterfaces lets ReportPercentage handlers be attached as .NET events.
 /// </summary>
-[ComImport]
+[EngineServer("FnEngineLib.FnEngine")]
 [ClassInterface(ClassInterfaceType.None)]
 [ComSourceInterfaces(typeof(FnEngineLib.FnEngineEvents))]
 [Guid("DDA993F2-7BA9-11D2-B44B-008048AE8D99")]
 [TypeLibType(34)]
-public class FnEngineClass : IFnEngine, FnEngine, FnEngineEvents_Event
+public class FnEngineClass : ContextBoundObject, IFnEngine, FnEngine, FnEngineEvents_Event
 {
     public virtual extern event FnEngineEvents_ReportPercentageEventHandler ReportPercentage;
 
@@ -222,6 +223,59 @@ public class FnEngineClass : IFnEngine, FnEngine, FnEngineEvents_Event
     [DispId(62)]
     [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
     public virtual extern void SavePreprocessedImage([In, MarshalAs(UnmanagedType.BStr)] string fileName, [In] FnEngineLib.IMAGE_FILE_FORMAT format);
+}
+
+//=========================================================================
+
+/// <summary>
+/// Activates a coclass without COM: "new" on the class gives a proxy that hands each call, by
+/// member name and signature, to the engine class whose ProgId (or full name) is progId, which
+/// CreateObject finds among the program's assemblies.
+/// </summary>
+[AttributeUsage(AttributeTargets.Class)]
+internal sealed class EngineServerAttribute : System.Runtime.Remoting.Proxies.ProxyAttribute
+{
+    private readonly string progId;
+
+    public EngineServerAttribute(string progId)
+    {
+        this.progId = progId;
+    }
+
+    public override MarshalByRefObject CreateInstance(Type serverType)
+    {
+        object server = Microsoft.VisualBasic.Interaction.CreateObject(this.progId);
+        return (MarshalByRefObject)new EngineServerProxy(serverType, server).GetTransparentProxy();
+    }
+}
+
+internal sealed class EngineServerProxy : System.Runtime.Remoting.Proxies.RealProxy
+{
+    private readonly object server;
+
+    public EngineServerProxy(Type serverType, object server) : base(serverType)
+    {
+        this.server = server;
+    }
+
+    public override System.Runtime.Remoting.Messaging.IMessage Invoke(System.Runtime.Remoting.Messaging.IMessage msg)
+    {
+        System.Runtime.Remoting.Activation.IConstructionCallMessage construction = msg as System.Runtime.Remoting.Activation.IConstructionCallMessage;
+        if (construction != null)
+            return System.Runtime.Remoting.Services.EnterpriseServicesHelper.CreateConstructionReturnMessage(construction, (MarshalByRefObject)this.GetTransparentProxy());
+        System.Runtime.Remoting.Messaging.IMethodCallMessage call = (System.Runtime.Remoting.Messaging.IMethodCallMessage)msg;
+        object[] args = call.Args;
+        System.Reflection.MethodInfo method = this.server.GetType().GetMethod(call.MethodName, (Type[])call.MethodSignature);
+        if (method == null)
+            return new System.Runtime.Remoting.Messaging.ReturnMessage(new NotSupportedException(this.server.GetType().FullName + " has no " + call.MethodName + "."), call);
+        try {
+            object result = method.Invoke(this.server, args);
+            return new System.Runtime.Remoting.Messaging.ReturnMessage(result, args, args.Length, call.LogicalCallContext, call);
+        }
+        catch (System.Reflection.TargetInvocationException ex) {
+            return new System.Runtime.Remoting.Messaging.ReturnMessage(ex.InnerException, call);
+        }
+    }
 }
 
 //=========================================================================
