@@ -59,13 +59,18 @@ Public Class ConvertersTests
         End Using
     End Function
 
-    <Fact>
-    Public Sub PdfToTifConvertsAllPagesOrOne()
-        ' A two-page letter-size PDF, made by Ghostscript from PostScript.
-        Dim Ps = NewFile(".ps"), Pdf = NewFile(".pdf"), Tif = NewFile(".tif")
+    ''' <summary>A two-page letter-size file (a black square, then a blue one) that Ghostscript makes in the device's format.</summary>
+    Private Shared Function MakeTwoPages(Device As String, Extension As String, Dpi As Integer) As String
+        Dim Ps = NewFile(".ps"), Made = NewFile(Extension)
         File.WriteAllText(Ps, "%!PS" & vbLf & "<< /PageSize [612 792] >> setpagedevice" & vbLf &
                           "72 72 200 200 rectfill showpage 0 0 1 setrgbcolor 72 72 200 200 rectfill showpage" & vbLf)
-        Process.Start(New ProcessStartInfo("gs", "-q -dNOPAUSE -dBATCH -sDEVICE=pdfwrite -sOutputFile=" & Pdf & " " & Ps) With {.UseShellExecute = False}).WaitForExit()
+        Process.Start(New ProcessStartInfo("gs", "-q -dNOPAUSE -dBATCH -r" & Dpi & " -sDEVICE=" & Device & " -sOutputFile=" & Made & " " & Ps) With {.UseShellExecute = False}).WaitForExit()
+        Return Made
+    End Function
+
+    <Fact>
+    Public Sub PdfToTifConvertsAllPagesOrOne()
+        Dim Pdf = MakeTwoPages("pdfwrite", ".pdf", 72), Tif = NewFile(".tif")
         Dim Converter = LoadConverter("PdfToTifConverter")
 
         Converter.SetSettings("DPI_X=100|DPI_Y=100|Color=BW|Compression=G3|")
@@ -111,10 +116,38 @@ Public Class ConvertersTests
         End Using
     End Sub
 
+
+    <Fact>
+    Public Sub StandardImageConversionsReducesColourAndCompresses()
+        Dim Source = MakeTwoPages("tiff24nc", ".tif", 50), Tif = NewFile(".tif"), Jpg = NewFile(".jpg")
+        Dim Converter = LoadConverter("StandardImageConversions")
+
+        Converter.SetSettings("Color=BW|Compression=4|DontConvert=False|")
+        Assert.True(Converter.ConvertFile(Source, 0, Tif, "TIF"), Converter.LastError)
+        Assert.Equal("2 425 1 4 0", Describe(Tif))
+        Converter.SetSettings("Color=GRAY8|Compression=5|DontConvert=False|")
+        Assert.True(Converter.ConvertFile(Source, 2, Tif, "TIF"), Converter.LastError)
+        Assert.Equal("1 425 8 5 1", Describe(Tif))
+        ' Colour and compression kept as read; a page past the end is refused.
+        Converter.SetSettings("Color=BW|Compression=4|DontConvert=True|")
+        Assert.True(Converter.ConvertFile(Source, 0, Tif, "TIF"), Converter.LastError)
+        Assert.Equal("2 425 8 1 2", Describe(Tif))
+        Assert.False(Converter.ConvertFile(Source, 3, Tif, "TIF"))
+
+        ' A one-page type takes the first page.
+        Converter.SetSettings("Color=TRUECOLOR|Compression=6|")
+        Assert.True(Converter.ConvertFile(Source, 0, Jpg, "JPG"), Converter.LastError)
+        Using Page = Image.FromFile(Jpg)
+            Assert.Equal(ImageFormat.Jpeg, Page.RawFormat)
+            Assert.Equal(New Size(425, 550), Page.Size)
+        End Using
+    End Sub
+
     ''' <summary>The wizard's Properties button: old settings go into the panel, and Apply hands them back.</summary>
     <Theory>
     <InlineData("PdfToTifConverter", "PDF", "TIF", "DPI_X=150|DPI_Y=300|Color=GRAYSCALE|Compression=LZW|")>
     <InlineData("TexttoImageConverter", "TXT", "TIF", "PageSeparation=AFTER|NumLines=80|SeparationString=END|PageWidth=8.5|PageHeight=11|DPI=300|LineSpacing=2|Font=DejaVu Sans Mono, 12pt|BackColor=-256|Compression=LZW|FormOverlay=/forms/a.png|TopOffset=5|LeftOffset=7|")>
+    <InlineData("StandardImageConversions", "TIF", "TIF", "Color=GRAY4|Compression=32773|DontConvert=True|")>
     Public Sub OptionsPanelKeepsOldSettings(AssemblyName As String, InFormat As String, OutFormat As String, OldSettings As String)
         Dim Converter = LoadConverter(AssemblyName)
         Dim Saved As String = Nothing
