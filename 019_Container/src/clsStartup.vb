@@ -696,7 +696,7 @@ Public Class clsStartup
                                     End If
                                     Dim strPath As String
                                     strPath = bstrArg.Substring(3)
-                                    strPath = strPath.Trim("""")
+                                    strPath = MatchPathCase(strPath.Trim(""""))
                                     LogEvent(vbTab & "->  Loading search criteria from: " & strPath, LogLevel.Standard)
 
                                     Dim intFrameNum As Integer
@@ -769,9 +769,9 @@ Public Class clsStartup
                                 ElseIf bstrArg.StartsWith("/l:") = True Then
                                     Dim strLogFile As String
                                     strLogFile = bstrArg.Substring(3)
-                                    ' Used as given, in lower case. It applies to all later
+                                    ' Its folders are found whatever their case. It applies to all later
                                     ' writes, including the cached backlog.
-                                    _LogFilePath = strLogFile
+                                    _LogFilePath = MatchPathCase(strLogFile)
                                     _LogToFile = True
 
                                 ElseIf bstrArg.StartsWith("/c:") = True Then
@@ -805,10 +805,10 @@ Public Class clsStartup
                                 End If
                             Next
 
-                            ' This blocks even on an unattended run. The path is still Nothing
-                            ' here unless /l: was given, because the default is assigned
-                            ' afterward.
-                            MsgBox("Log file is set to '" & _LogFilePath & "'")
+                            ' Shown unless an unattended export follows. The path is still
+                            ' Nothing here unless /l: was given, because the default is
+                            ' assigned afterward.
+                            If bolArgsChecked(0) = False Then MsgBox("Log file is set to '" & _LogFilePath & "'")
 
                             'Set main form export to start running.
                             If bolArgsChecked(0) = True Then
@@ -900,6 +900,27 @@ Public Class clsStartup
             Application.Exit()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The path as the file system spells it. Main lower-cases its arguments, so on a
+    ''' case-sensitive file system each part of a path that isn't found as given is looked up in
+    ''' its folder without regard to case; parts not found stay as given.
+    ''' </summary>
+    Friend Shared Function MatchPathCase(ByVal FilePath As String) As String
+        If IO.File.Exists(FilePath) OrElse IO.Directory.Exists(FilePath) OrElse IO.Path.DirectorySeparatorChar = "\"c Then Return FilePath
+        Dim Parts() As String = IO.Path.GetFullPath(FilePath.Replace("\"c, "/"c)).Split("/"c)
+        Dim Result As String = ""
+        For Each Part As String In Parts.Skip(1)
+            Dim Folder As String = Result & "/"
+            If IO.Directory.Exists(Folder) AndAlso Not IO.File.Exists(Folder & Part) AndAlso Not IO.Directory.Exists(Folder & Part) Then
+                For Each Entry As String In IO.Directory.GetFileSystemEntries(Folder)
+                    If IO.Path.GetFileName(Entry).ToLower = Part.ToLower Then Part = IO.Path.GetFileName(Entry) : Exit For
+                Next
+            End If
+            Result = Folder & Part
+        Next
+        Return Result
+    End Function
 
     Private Shared Sub UnloadSplash()
         'Unloads splash screen.

@@ -42,7 +42,8 @@ Partial Public Class frmWizard
                 sbpStatus.Text = "Process Complete"
 
                 ' ShouldExit tells a finished run from a canceled one.
-                If ShouldExit = False Then
+                If RanFromCommandLine Then
+                ElseIf ShouldExit = False Then
                     MsgBox("Export has finished.")
                 Else
                     MsgBox("Export has been canceled.")
@@ -296,6 +297,7 @@ Check4History:
                 If optStoreHistory.Checked Then
                     ' store history
                     Dim History() As clsHistory.HistoryDetails = DocHistory.GetHistoryItems()
+                    _GotHistory = False
 
 
                     For Each hist As clsHistory.HistoryDetails In History
@@ -306,7 +308,8 @@ Check4History:
                         ' overwrites with a new history.
                         If hist.Name.ToUpper = txtHistoryName.Text.ToUpper Then
                             'ok, ask user what they want to do...
-                            If MsgBox("The history name you entered already exists. Do you wish to append to the existing history?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                            ' An unattended run has nobody to ask and appends.
+                            If RanFromCommandLine OrElse MsgBox("The history name you entered already exists. Do you wish to append to the existing history?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                                 'user wants to append
                                 ' Determine if the history object exists
                                 If DocHistory.AppendToHistory(txtHistoryName.Text) = False Then

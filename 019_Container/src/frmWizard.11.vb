@@ -38,6 +38,9 @@ Partial Public Class frmWizard
             Else
                 strResult = BaseFolder.TrimEnd("\"c)
             End If
+            ' The path is built with backslashes; a root given with this system's own separator
+            ' ("/") would otherwise lose it to FixBadPath below.
+            strResult = strResult.Replace(IO.Path.DirectorySeparatorChar, "\"c)
             LogEvent("Generate Folder using base path: " & strResult, LogLevel.Debugging)
             ' Paths of three characters or fewer, such as a bare drive "C:", are not created here.
             ' The full path is created after all parts are joined.
@@ -62,6 +65,12 @@ Partial Public Class frmWizard
                             strOutput = SmartFormatter(CurrentPage.ToString(), FolderNames(i).FormatString)
                         Else
                             strOutput = CurrentPage.ToString()
+                        End If
+                    Case 2 ' Number of Pages...
+                        If FolderNames(i).FormatString.Length > 0 Then
+                            strOutput = SmartFormatter(DocPages, FolderNames(i).FormatString)
+                        Else
+                            strOutput = DocPages.ToString
                         End If
                     Case 3 ' Field mapping: the value of the named source or export field.
                         strSrchTerm = FolderNames(i).strField
@@ -110,11 +119,11 @@ Partial Public Class frmWizard
                         strOutput = FolderNames(i).strValue
                     Case 5 'File Extension
                         strOutput = FileExtension
-                    Case 6 ' Number of Pages...
+                    Case 6 ' Record number: the result being exported.
                         If FolderNames(i).FormatString.Length > 0 Then
-                            strOutput = SmartFormatter(DocPages, FolderNames(i).FormatString)
+                            strOutput = SmartFormatter(intResultCount, FolderNames(i).FormatString)
                         Else
-                            strOutput = DocPages.ToString
+                            strOutput = intResultCount.ToString
                         End If
                 End Select
 
@@ -188,9 +197,9 @@ Partial Public Class frmWizard
                     Case 1 ' This renders the current page number.
                         LogEvent(vbTab & "Using Page Number for part: " & i.ToString, LogLevel.Debugging)
                         If FileNames(i).intFormat <> 0 Then
-                            strOutput = CurrentPage.ToString()
-                        Else
                             strOutput = CurrentPage.ToString(FileNames(i).FormatString)
+                        Else
+                            strOutput = CurrentPage.ToString()
                         End If
                     Case 2 ' This renders the total number of pages for this index.
                         LogEvent(vbTab & "Using Number Of Pages for part: " & i.ToString, LogLevel.Debugging)
@@ -238,9 +247,9 @@ Partial Public Class frmWizard
                                 field = ExportControl.FieldInfo(j)
                                 If field.Name = strSrchTerm Then
                                     If FileNames(i).intFormat <> 0 Then
-                                        strOutput = CType(ExportControl.FieldValue(j).ToString.Chars(FileNames(i).FormatString), String)
+                                        strOutput = SmartFormatter("" & ExportControl.FieldValue(j), FileNames(i).FormatString)
                                     Else
-                                        strOutput = ExportControl.FieldValue(j).ToString
+                                        strOutput = "" & ExportControl.FieldValue(j)
                                     End If
                                     ' A numeric value with a numeric padding character is
                                     ' formatted with a mask of that character repeated, so 7 with

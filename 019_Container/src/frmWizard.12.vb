@@ -32,6 +32,9 @@ Partial Public Class frmWizard
 
         'Confirm if the selected definition exists.
         definition &= "\" & DefName
+        ' A name given in another case, as the command line passes it, finds the saved files.
+        definition = clsStartup.MatchPathCase(definition & ".main")
+        definition = definition.Substring(0, definition.Length - 5)
         ' All three files must exist before anything is cleared, so a missing file leaves the
         ' current wizard settings untouched.
         If My.Computer.FileSystem.FileExists(definition & ".main") = False Then
@@ -116,6 +119,9 @@ Partial Public Class frmWizard
                         ' so the source can be corrected.
                         Case "SOURCEMODEL" 'SOURCEMODEL
                             lstSourceSystem.Text = arTemp(1)
+                            ' The plug-in's panel is hidden on this frame, and under Mono a list
+                            ' keeps the selection its settings make only once it has a handle.
+                            CreateHandles(frmSystemConnection)
                             Try
                                 If ImportControl.LoadSettings(definition & ".source") = False Then
                                     MsgBox("Source model failed to load saved settings.")
@@ -616,5 +622,12 @@ start:
         Me.Cursor = Cursors.Default
         Return True
     End Function
+
+    Private Sub CreateHandles(ByVal Parent As Control)
+        For Each Child As Control In Parent.Controls
+            Dim Handle As IntPtr = Child.Handle
+            CreateHandles(Child)
+        Next
+    End Sub
 
 End Class

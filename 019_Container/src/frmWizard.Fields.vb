@@ -30,9 +30,9 @@ Partial Public Class frmWizard
     End Sub
 
     ''' <summary>
-    ''' Reads the connected export's fields (numbered from 1) into DestFields, lists them as export
-    ''' fields, keeping the ticks and the ticked static values already listed, and adds them as
-    ''' "Dest: " naming parts.
+    ''' Lists the source's fields as the fields to export, keeping the ticks and the ticked static
+    ''' values already listed; reads the connected export's fields (numbered from 1) into
+    ''' DestFields for the field links and adds them as "Dest: " naming parts.
     ''' </summary>
     Private Sub LoadDestinationFields()
         Dim Checked As New List(Of String)
@@ -42,10 +42,12 @@ Partial Public Class frmWizard
 
         ReDim DestFields(ExportControl.FieldCount - 1)
         lstExportFields.Items.Clear()
+        For Each Field As FieldFormat In SourceFields
+            lstExportFields.Items.Add(Field.Name, Checked.Contains(Field.Name))
+        Next
         For intIndex As Integer = 1 To ExportControl.FieldCount
             DestFields(intIndex - 1) = ExportControl.FieldInfo(intIndex)
             Dim Name As String = DestFields(intIndex - 1).Name
-            lstExportFields.Items.Add(Name, Checked.Contains(Name))
             lstImageNamePart_Field.Items.Remove("Dest: " & Name)
             lstImageNamePart_Field.Items.Add("Dest: " & Name)
             lstFolderNaming_Field.Items.Remove("Dest: " & Name)
@@ -92,16 +94,6 @@ Partial Public Class frmWizard
         FolderNames_Count = 0
         intCurrentFolderPart = -1
         lstFolderNamingParts.Items.Clear()
-    End Sub
-
-    ''' <summary>
-    ''' The export run. It is not written yet: a run started from Finish is logged and ended as
-    ''' canceled, and nothing is exported.
-    ''' </summary>
-    Private Sub ProcessConversion()
-        LogEvent("ERROR: The export run (ProcessConversion) is not written yet. Nothing was exported.", LogLevel.ErrorOnly)
-        ShouldExit = True
-        ConversionThreadDone()
     End Sub
 
 End Class

@@ -129,6 +129,8 @@ Public Class ScanFileSource
                                 i = Mid(Temp, 11, InStr(11, Temp, "=") - 11)
                                 FieldProperties(i).FieldID = i
                                 FieldProperties(i).Name = FieldValue
+                                ' Query searches the ini fields' columns, so the host offers them.
+                                FieldProperties(i).Searchable = True
                                 ' Search table columns are numbered one higher than the ini
                                 ' fields, so field 3 reads column Field4. LoadDoc matches columns
                                 ' to fields through this name, ignoring case.

@@ -528,9 +528,11 @@ namespace PixTools.PixImaging
                     Jpeg2000.Encode(image, settings.ColorFormat, fileName);
                     break;
                 default:
+                    // Written through a managed stream, so a path MONO_IOMAP maps (backslashes) is found too.
                     using (Bitmap b = Pixels.ToFormat(image.Bitmap, settings.ColorFormat))
+                    using (FileStream f = File.Create(fileName))
                     {
-                        b.Save(fileName, fileType == PixFileType.PIXTYPE_JPG ? ImageFormat.Jpeg : fileType == PixFileType.PIXTYPE_BMP ? ImageFormat.Bmp : ImageFormat.Png);
+                        b.Save(f, fileType == PixFileType.PIXTYPE_JPG ? ImageFormat.Jpeg : fileType == PixFileType.PIXTYPE_BMP ? ImageFormat.Bmp : ImageFormat.Png);
                     }
                     if (image.XResolution.Numerator > 0 && image.YResolution.Numerator > 0) Density.Write(fileName, fileType, image.XResolution, image.YResolution);
                     break;
