@@ -313,7 +313,7 @@ Public Class clsStartup
             ' ProcessID is one plus the number of other running processes with the same name, so
             ' two copies already open gives 3. A number is reused once a copy exits, and it
             ' chooses the ThisRun/LastRun file pair and the window title.
-            For Each p As Process In Process.GetProcesses
+            For Each p As Process In Process.GetProcessesByName(CurrentProc.ProcessName)
                 If p.ProcessName = CurrentProc.ProcessName And p.Id <> CurrentProc.Id Then
                     ProcessID += 1
                 End If
