@@ -49,7 +49,7 @@ End Class
 Public Class ScanFileSourceTests
 
     ''' <summary>An archive root with one ScanFile folder: ini, database (Jet SQL through ADO) and page TIFFs.</summary>
-    Private Shared Function MakeArchive() As String
+    Friend Shared Function MakeArchive() As String
         Dim Root = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "scf" & Guid.NewGuid.ToString("N"))).FullName
         Dim Scf = Directory.CreateDirectory(Path.Combine(Root, "Accounts.scf")).FullName
         IO.File.WriteAllLines(Path.Combine(Scf, "scfdata.ini"), {"[General]", "Longname=Accounts", "Used Size=4096",

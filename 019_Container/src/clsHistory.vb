@@ -343,7 +343,8 @@ Public Class clsHistory
             End If
             SQL &= ",'" & SourceModel.Replace("'", "''") & "','"
             SQL &= ExportModel.Replace("'", "''")
-            SQL &= "',0)"
+            ' Completed stays NULL until CompleteHistory sets it.
+            SQL &= "',Null)"
             _Con.Execute(SQL)
             SQL = "select * from mm_history where whenran="
             If IsAccess = True Then
@@ -374,8 +375,9 @@ Public Class clsHistory
             ' The stored text is the earlier stats loaded by AppendToHistory, then a line break,
             ' then the stats passed in. After StartNewHistory the earlier part is empty.
             SQL &= "Completed=1, SourceStats='" & _SourceStats.Replace("'", "''") & vbCrLf & SourceStats.Replace("'", "''") & "', DestStats='" & _DestStats.Replace("'", "''") & vbCrLf & DestStats.Replace("'", "''") & "',"
-            SQL &= "TotalDocs=TotalDocs+" & _TotalDocs.ToString
-            SQL &= ",TotalPages=TotalPages+" & _TotalPages.ToString
+            ' The totals in memory already hold the earlier ones AppendToHistory loaded.
+            SQL &= "TotalDocs=" & _TotalDocs.ToString
+            SQL &= ",TotalPages=" & _TotalPages.ToString
             SQL &= " where ExportId=" & _HistoryId.ToString
             _Con.Execute(SQL)
         Catch ex As Exception
@@ -608,7 +610,7 @@ Public Class clsHistory
                 GC.WaitForPendingFinalizers()
                 GC.Collect()
             End If
-            ' Totals stay in memory until CompleteHistory adds them to the history row.
+            ' Totals stay in memory until CompleteHistory writes them to the history row.
             _TotalDocs += 1
             _TotalPages += ItemData.NumPages
         Catch ex As Exception

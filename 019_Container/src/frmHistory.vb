@@ -6,6 +6,7 @@ Public Class frmHistory
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents lstHistory As New ListView
+    Friend WithEvents txtStats As New TextBox
     Friend WithEvents optUndoIndexChanges As New CheckBox
     Friend WithEvents cmdDelete As New Button
     Friend WithEvents cmdClose As New Button
@@ -17,7 +18,12 @@ Public Class frmHistory
     Public Sub New()
         Me.Text = "Manage History"
         Me.ClientSize = New Size(640, 330)
-        lstHistory.SetBounds(10, 10, 620, 270)
+        lstHistory.SetBounds(10, 10, 620, 190)
+        lstHistory.HideSelection = False
+        txtStats.SetBounds(10, 206, 620, 78)
+        txtStats.Multiline = True
+        txtStats.ReadOnly = True
+        txtStats.ScrollBars = ScrollBars.Vertical
         lstHistory.View = View.Details
         lstHistory.FullRowSelect = True
         lstHistory.MultiSelect = False
@@ -31,7 +37,7 @@ Public Class frmHistory
         cmdClose.Text = "Close"
         cmdClose.DialogResult = DialogResult.Cancel
         cmdClose.SetBounds(555, 292, 75, 25)
-        Me.Controls.AddRange(New Control() {lstHistory, optUndoIndexChanges, cmdDelete, cmdClose})
+        Me.Controls.AddRange(New Control() {lstHistory, txtStats, optUndoIndexChanges, cmdDelete, cmdClose})
         Me.CancelButton = cmdClose
     End Sub
 
@@ -43,12 +49,21 @@ Public Class frmHistory
         _History = History
         optUndoIndexChanges.Enabled = SourceName.Length > 0
         lstHistory.Items.Clear()
+        txtStats.Clear()
         For Each Item As clsHistory.HistoryDetails In History.GetHistoryItems()
+            ' The list ends in an empty entry, which is no history.
+            If Item.Name Is Nothing Then Continue For
             Dim Row As New ListViewItem(Item.Name)
             Row.SubItems.AddRange(New String() {Item.WhenRan.ToString, Item.SourceModel, Item.ExportModel, Item.totalDocs.ToString, Item.TotalPages.ToString, Item.Completed.ToString})
             Row.Tag = Item
             lstHistory.Items.Add(Row)
         Next
+    End Sub
+
+    Private Sub lstHistory_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lstHistory.SelectedIndexChanged
+        If lstHistory.SelectedItems.Count <> 1 Then Exit Sub
+        Dim Item As clsHistory.HistoryDetails = CType(lstHistory.SelectedItems(0).Tag, clsHistory.HistoryDetails)
+        txtStats.Text = "Source:" & vbCrLf & Item.SourceStats.Trim & vbCrLf & "Export:" & vbCrLf & Item.DestStats.Trim
     End Sub
 
     Private Sub cmdDelete_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdDelete.Click

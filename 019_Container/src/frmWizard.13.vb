@@ -55,6 +55,16 @@ Partial Public Class frmWizard
                 End If
             End If
         End Try
+        ' The history options follow the new connection, as at start-up.
+        optStoreHistory.Enabled = DocHistory IsNot Nothing
+        If DocHistory Is Nothing Then
+            optStoreHistory.Checked = False
+            Exit Sub
+        End If
+        txtHistoryName.Items.Clear()
+        For Each h As clsHistory.HistoryDetails In DocHistory.GetHistoryItems()
+            If h.Name IsNot Nothing Then txtHistoryName.Items.Add(h.Name.Trim)
+        Next
     End Sub
 
     Private Sub optStoreHistory_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optStoreHistory.CheckedChanged

@@ -127,7 +127,7 @@ Partial Public Class frmWizard
          If pg IsNot Nothing Then
             ' If the History Database value is missing, ToString throws, and the outer handler
             ' turns history off.
-            Dim HistoryDBPath As String = appKey.GetValue("History Database").ToString()
+            Dim HistoryDBPath As String = pg.GetValue("History Database").ToString()
             Try
                DocHistory = New clsHistory(HistoryDBPath)
                clsStartup.LogEvent("History DB loaded.", clsStartup.LogLevel.Standard)
