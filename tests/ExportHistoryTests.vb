@@ -133,4 +133,37 @@ Public Class ExportHistoryTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AppendedHistoryKeepsItsTotalsAndUndoCanBeCancelled()
+        Dim Db = Path.Combine(Path.GetTempPath(), "history" & Guid.NewGuid.ToString("N") & ".mdb")
+        Dim History As clsHistory = Nothing
+        Answering(Sub(Dialog) Dialog.DialogResult = DialogResult.Yes, Sub() History = New clsHistory("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Db & ";"))
+        History.StartNewHistory("Nightly", "Source", "Export")
+        History.StoreIndexChange("App:1", New FieldFormat With {.FieldID = 1, .Name = "Customer", .Value = "Smith"})
+        History.SaveItem(New clsHistory.ItemDetails With {.Id = "App:1", .NumPages = 3})
+        Assert.False(History.GetHistoryItems()(0).Completed)
+        History.CompleteHistory("first source", "first export")
+        Assert.True(History.AppendToHistory("Nightly"))
+        History.SaveItem(New clsHistory.ItemDetails With {.Id = "App:2", .NumPages = 4})
+        History.CompleteHistory("second source", "second export")
+        Dim Item = History.GetHistoryItems()(0)
+        Assert.Equal({2L, 7L}, {Item.totalDocs, Item.TotalPages})
+        Assert.True(Item.Completed)
+        Assert.Matches("first source(.|\s)*second source", Item.SourceStats)
+
+        ' A handler that cancels the undo keeps the history and its changes.
+        Dim Undone As New List(Of String)
+        AddHandler History.UndoIndexChange, Sub(DocId As String, FieldId As Integer, Name As String, Value As String, ByRef Cancel As Boolean)
+                                                Undone.Add(DocId & " " & FieldId & " " & Name & "=" & Value)
+                                                Cancel = True
+                                            End Sub
+        History.DeleteHistory(Item.ID, True)
+        Assert.Equal({"App:1 1 Customer=Smith"}, Undone)
+        Assert.Equal(3, History.LookupItem("app:1").NumPages)
+        History.DeleteHistory(Item.ID, False)
+        Assert.Null(History.LookupItem("App:1").Id)
+        Assert.Null(History.GetHistoryItems()(0).Name)
+        History.Dispose()
+    End Sub
+
 End Class
