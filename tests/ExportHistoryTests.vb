@@ -139,12 +139,12 @@ Public Class ExportHistoryTests
         Dim History As clsHistory = Nothing
         Answering(Sub(Dialog) Dialog.DialogResult = DialogResult.Yes, Sub() History = New clsHistory("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Db & ";"))
         History.StartNewHistory("Nightly", "Source", "Export")
-        History.StoreIndexChange("App:1", New FieldFormat With {.FieldID = 1, .Name = "Customer", .Value = "Smith"})
-        History.SaveItem(New clsHistory.ItemDetails With {.Id = "App:1", .NumPages = 3})
+        History.StoreIndexChange("APP:1", New FieldFormat With {.FieldID = 1, .Name = "Customer", .Value = "Smith"})
+        History.SaveItem(New clsHistory.ItemDetails With {.Id = "APP:1", .NumPages = 3})
         Assert.False(History.GetHistoryItems()(0).Completed)
         History.CompleteHistory("first source", "first export")
         Assert.True(History.AppendToHistory("Nightly"))
-        History.SaveItem(New clsHistory.ItemDetails With {.Id = "App:2", .NumPages = 4})
+        History.SaveItem(New clsHistory.ItemDetails With {.Id = "APP:2", .NumPages = 4})
         History.CompleteHistory("second source", "second export")
         Dim Item = History.GetHistoryItems()(0)
         Assert.Equal({2L, 7L}, {Item.totalDocs, Item.TotalPages})
@@ -158,10 +158,10 @@ Public Class ExportHistoryTests
                                                 Cancel = True
                                             End Sub
         History.DeleteHistory(Item.ID, True)
-        Assert.Equal({"App:1 1 Customer=Smith"}, Undone)
-        Assert.Equal(3, History.LookupItem("app:1").NumPages)
+        Assert.Equal({"APP:1 1 Customer=Smith"}, Undone)
+        Assert.Equal({3, Item.ID}, {History.LookupItem("APP:1").NumPages, History.LookupItem("APP:1").HistoryID})
         History.DeleteHistory(Item.ID, False)
-        Assert.Null(History.LookupItem("App:1").Id)
+        Assert.Null(History.LookupItem("APP:1").Id)
         Assert.Null(History.GetHistoryItems()(0).Name)
         History.Dispose()
     End Sub

@@ -576,6 +576,8 @@ Public Class clsHistory
             ' Ids are upper-cased so they match the upper-cased keys used by LookupItem and
             ' LoadHistory.
             ItemData.Id = ItemData.Id.ToUpper
+            ' The cached item belongs to the history in progress, so DeleteHistory can drop it.
+            ItemData.HistoryID = _HistoryId
             ' The date is stored in the current culture's format, and the same string becomes the
             ' SQL date literal.
             ItemData.LastExported = CStr(Now)
