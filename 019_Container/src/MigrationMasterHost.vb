@@ -7,7 +7,10 @@ Imports MigrationMaster
 Public Class MigrationMasterHost
     Implements MigrationMaster.HostInterface, IDisposable
 
-    Private ReadOnly _TempFolder As String = My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\temp\"
+    ''' <summary>
+    ''' Built with the system's separator: plug-ins hand these paths to native libraries too.
+    ''' </summary>
+    Private ReadOnly _TempFolder As String = IO.Path.Combine(My.Application.Info.DirectoryPath, "temp") & IO.Path.DirectorySeparatorChar
 
     Public ReadOnly Property TempFolder() As String Implements HostInterface.TempFolder
         Get

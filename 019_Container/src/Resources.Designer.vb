@@ -1,7 +1,7 @@
 Namespace My.Resources
 
     ''' <summary>
-    ''' The pictures of My Project\Resources.resx (the sort buttons of the search step).
+    ''' The pictures of Resources.resx (the sort buttons of the search step).
     ''' </summary>
     Friend Module Resources
 
