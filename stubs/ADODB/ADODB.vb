@@ -12,6 +12,7 @@ End Enum
 
 Public Class Connection
     Private _Db As SqliteConnection
+    Private _File As String
     Public Property ConnectionString As String = ""
     Public Property CommandTimeout As Integer = 30
 
@@ -30,6 +31,7 @@ Public Class Connection
         Dim db As New SqliteConnection("Data Source=" & file)
         db.Open()
         _Db = db
+        _File = file
     End Sub
 
     Public Sub Close()
@@ -62,14 +64,34 @@ Public Class Connection
         Return New Recordset(New String() {"CATALOG_NAME", "DESCRIPTION"}, rows)
     End Function
 
-    Private Function Run(ByVal Sql As String) As Recordset
+    Friend Function Run(ByVal Sql As String, Optional ByVal Values() As Object = Nothing) As Recordset
         If _Db Is Nothing Then Throw New InvalidOperationException("Operation is not allowed when the object is closed.")
-        Using cmd As New SqliteCommand(Sql, _Db)
-            If CommandTimeout > 0 Then cmd.CommandTimeout = CommandTimeout
-            Using reader As SqliteDataReader = cmd.ExecuteReader()
-                Return New Recordset(reader)
+        Try
+            Using cmd As New SqliteCommand(Sql, _Db)
+                If Values IsNot Nothing Then
+                    For Each value As Object In Values
+                        cmd.Parameters.Add(New SqliteParameter With {.Value = value})
+                    Next
+                End If
+                If CommandTimeout > 0 Then cmd.CommandTimeout = CommandTimeout
+                Using reader As SqliteDataReader = cmd.ExecuteReader()
+                    Return New Recordset(reader)
+                End Using
             End Using
-        End Using
+        Catch ex As SqliteException When Regex.IsMatch(ex.Message, "no such table: \w+\.")
+            ' A SQL Server owner such as "dbo." in front of a table names the same database: it is
+            ' attached under that name once, and the statement runs again.
+            Dim owner As String = Regex.Match(ex.Message, "no such table: (\w+)\.").Groups(1).Value
+            Try
+                Using cmd As New SqliteCommand("ATTACH DATABASE @file AS [" & owner & "]", _Db)
+                    cmd.Parameters.AddWithValue("@file", _File)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Catch
+                Throw ex
+            End Try
+            Return Run(Sql, Values)
+        End Try
     End Function
 
     Private Function Setting(ByVal Key As String) As String
@@ -112,6 +134,16 @@ Public Class Connection
             pieces(i) = s
         Next
         Return String.Concat(pieces)
+    End Function
+End Class
+
+''' <summary>Runs CommandText with its "?" markers bound, in order, to the values Execute is handed.</summary>
+Public Class Command
+    Public Property ActiveConnection As Connection
+    Public Property CommandText As String = ""
+
+    Public Function Execute(Optional ByRef RecordsAffected As Object = Nothing, Optional ByVal Parameters As Object = Nothing, Optional ByVal Options As Integer = -1) As Recordset
+        Return ActiveConnection.Run(Connection.ProviderSql(CommandText), CType(Parameters, Object()))
     End Function
 End Class
 
