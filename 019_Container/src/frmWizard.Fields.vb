@@ -30,9 +30,9 @@ Partial Public Class frmWizard
     End Sub
 
     ''' <summary>
-    ''' Reads the connected export's fields (numbered from 1) into DestFields, lists them as export
-    ''' fields, keeping the ticks and the ticked static values already listed, and adds them as
-    ''' "Dest: " naming parts.
+    ''' Reads the connected export's own fields (numbered from 1) into DestFields and adds them as
+    ''' "Dest: " naming parts. Lists the source's index fields as the fields the export may write,
+    ''' keeping the ticks and the ticked static values already listed.
     ''' </summary>
     Private Sub LoadDestinationFields()
         Dim Checked As New List(Of String)
@@ -40,12 +40,15 @@ Partial Public Class frmWizard
             Checked.Add(Item.ToString)
         Next
 
-        ReDim DestFields(ExportControl.FieldCount - 1)
         lstExportFields.Items.Clear()
+        For Each Field As FieldFormat In SourceFields
+            lstExportFields.Items.Add(Field.Name, Checked.Contains(Field.Name))
+        Next
+
+        ReDim DestFields(ExportControl.FieldCount - 1)
         For intIndex As Integer = 1 To ExportControl.FieldCount
             DestFields(intIndex - 1) = ExportControl.FieldInfo(intIndex)
             Dim Name As String = DestFields(intIndex - 1).Name
-            lstExportFields.Items.Add(Name, Checked.Contains(Name))
             lstImageNamePart_Field.Items.Remove("Dest: " & Name)
             lstImageNamePart_Field.Items.Add("Dest: " & Name)
             lstFolderNaming_Field.Items.Remove("Dest: " & Name)
