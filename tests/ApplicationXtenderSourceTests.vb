@@ -47,13 +47,13 @@ Public Class ApplicationXtenderSourceTests
         Return New Objects.QueryData With {.FieldName = Field, .FieldID = Id, .Type = Type, .QueryData = Values}
     End Function
 
-    ''' <summary>Queries and returns the docids of the results, opening each as the wizard's preview does.</summary>
+    ''' <summary>Queries and returns the docids of the results (index value 2 in both plug-ins), opening each as the wizard's preview does.</summary>
     Private Shared Function Found(ByVal Source As SourceModel, ByVal ParamArray Criteria() As Objects.QueryData) As String
         Assert.True(Source.Query(Criteria), Source.LastError)
         Dim Ids As New List(Of String)
         For i = 1 To CInt(Source.GetResultCount)
             Assert.True(Source.OpenResult(i))
-            Ids.Add(Source.GetIndexValues(1)(Source.GetFieldCount - 3))
+            Ids.Add(Source.GetIndexValues(1)(2))
         Next
         Return String.Join(",", Ids)
     End Function
@@ -168,6 +168,104 @@ Public Class ApplicationXtenderSourceTests
         Assert.Equal(Moved, Ctl(Panel, "txtDirectPath").Text)
         Assert.Equal(2, CType(Ctl(Panel, "lstRootPaths"), SmartListbox).Count)
         Assert.Equal("secret", Ctl(Panel, "txtPassword").Text)
+        Assert.True(Source.Connect(), Source.LastError)
+        Source.Disconnet()
+    End Sub
+
+    ''' <summary>The bridge logs in through the AEXDBLib stand-in: the data source and the
+    ''' ApplicationXtender folder (aexdb.dll, beside the program) are in the registry, as a user's
+    ''' answers leave them; then the user name and password, Login and the application.</summary>
+    Private Shared Function ConnectBridge(ByVal Db As String, ByRef Panel As Panel) As SourceModel
+        Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BelmeTec", "AxPath", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "aexdb.dll"))
+        Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\SOFTWARE\XTenderSolutions\ApplicationXtender\Database", "DataSource", Db)
+        Dim Source = LoadSource("LegatoBridge.dll", Panel)
+        Ctl(Panel, "txtUserName").Text = "admin"
+        Ctl(Panel, "txtPassword").Text = "secret"
+        Ctl(Panel, "cmdLogin").PerformClick()
+        Ctl(Panel, "lstApplication").Text = "APP1"
+        Assert.True(Source.Connect(), Source.LastError)
+        Return Source
+    End Function
+
+    <Fact>
+    Public Sub BridgeReadsDocumentsPagesAndValues()
+        Dim ObjDir As String = Nothing, Panel As Panel = Nothing
+        Dim Source = ConnectBridge(MakeDatabase(ObjDir), Panel)
+        Assert.Equal({"Name", "Number", "DocID", "Page Count"}, Enumerable.Range(0, 4).Select(Function(i) Source.GetFieldProperties(CShort(i)).Name).ToArray)
+
+        Assert.True(Source.Query({Criterion("Name", 0, Objects.QueryType.ExactMatch, "Bolt")}))
+        Assert.Equal(1L, Source.GetResultCount)
+        Assert.Equal(2L, Source.GetRecordID(1))
+        Assert.True(Source.OpenResult(1))
+        Assert.Equal({"Bolt", "1002", "2", "2"}, Source.GetIndexValues(1))
+        Assert.Equal(1L, Source.GetVersionCount)
+        Assert.Equal(2L, Source.GetSourceSubpageNumber(2))
+        ' A page of a multi-page object is cut out of it.
+        Dim Out = Path.Combine(ObjDir, "..", "b2.tif")
+        Assert.True(Source.CopyResultImage(2, Out, Objects.FileType.Image), Source.LastError)
+        Assert.Equal(1, PixTools.PixImaging.PixImageStorage.Open(Out).Images.Count)
+
+        Assert.True(Source.SetFieldValue("number", "2222"), Source.LastError)
+        Assert.True(Source.ConnectToDocument(Source.GetDocUniqueID))
+        Assert.Equal("2222", Source.GetIndexValues(1)(1))
+        Assert.True(Source.Disconnet)
+    End Sub
+
+    <Fact>
+    Public Sub BridgeQueryKindsAndSort()
+        Dim ObjDir As String = Nothing, Panel As Panel = Nothing
+        Dim Source = ConnectBridge(MakeDatabase(ObjDir), Panel)
+        Dim Ids = Function(Criteria() As Objects.QueryData) Found(Source, Criteria)
+        Assert.Equal("2", Ids({Criterion("Name", 0, Objects.QueryType.ExactMatch, "B*")}))
+        Assert.Equal("1,3", Ids({Criterion("Name", 0, Objects.QueryType.List, "ACME", "Cog")}))
+        Assert.Equal("3", Ids({Criterion("Number", 1, Objects.QueryType.ExpressionGreaterThan, "1002")}))
+        Assert.Equal("1", Ids({Criterion("Number", 1, Objects.QueryType.ExpressionLessThan, "1002")}))
+        Assert.Equal("1,2", Ids({Criterion("Number", 1, Objects.QueryType.ExpressionBetween, "1001", "1002"), Criterion("Name", 0, Objects.QueryType.ExactMatch, "*")}))
+        Assert.True(Source.Sort({New Objects.FieldSort With {.FieldName = "Number", .Direction = Objects.SortDirection.Descending}}))
+        Assert.Equal("3,2,1", Ids({}))
+        Source.Disconnet()
+    End Sub
+
+    ''' <summary>Each route a page takes: the file the API names (copied, or cut from a multi-page
+    ''' object), the viewer (forced, or for a file that is no image), and the direct path's roots.</summary>
+    <Fact>
+    Public Sub BridgeCopiesPagesByEachRoute()
+        Dim ObjDir As String = Nothing, Panel As Panel = Nothing
+        Dim Db = MakeDatabase(ObjDir)
+        Dim Text = Path.Combine(ObjDir, "..", "cold.txt")
+        File.WriteAllText(Text, "LINE ONE" & vbCrLf & "LINE TWO")
+        AxDatabase.AddDocument(Db, ObjDir, "APP1", {"Dump", "4004"}, {Text})
+        Dim Source = ConnectBridge(Db, Panel)
+        Dim Copy = Function(Doc As Integer, Page As Integer, Name As String) As String
+                       Dim Out = Path.Combine(ObjDir, "..", Name)
+                       Assert.True(Source.ConnectToDocument("App:1|Doc:" & Doc))
+                       Assert.True(Source.CopyResultImage(Page, Out, Objects.FileType.Image), Source.LastError)
+                       Return Out
+                   End Function
+        Assert.Equal(File.ReadAllBytes(Path.Combine(ObjDir, "APP1", "0", "0", "1.bin")), File.ReadAllBytes(Copy(1, 1, "a.tif")))
+        Assert.Equal("LINE ONE" & vbCrLf & "LINE TWO", File.ReadAllText(Copy(4, 1, "cold.out")))
+        Ctl(Panel, "optColdAsImage").Checked = True
+        Assert.Equal(1, PixTools.PixImaging.PixImageStorage.Open(Copy(4, 1, "cold.tif")).Images.Count)
+        Ctl(Panel, "optForceUsingViewer").Checked = True
+        Ctl(Panel, "optJpg").Checked = True
+        Assert.Equal(PixTools.PixFileType.PIXTYPE_JPG, PixTools.PixImaging.PixImageStorage.Open(Copy(2, 2, "b2.jpg")).FileType)
+
+        Ctl(Panel, "optTif").Checked = True
+        Ctl(Panel, "optUseDirectPath").Checked = True
+        Dim Moved = ObjDir & "2"
+        Directory.Move(ObjDir, Moved)
+        CType(Ctl(Panel, "lstRootPaths"), ListBox).Items.Add(Path.GetTempPath)
+        CType(Ctl(Panel, "lstRootPaths"), ListBox).Items.Add(Moved)
+        Assert.Equal(File.ReadAllBytes(Path.Combine(Moved, "APP1", "0", "0", "1.bin")), File.ReadAllBytes(Copy(1, 1, "d.tif")))
+        Assert.Equal(1, PixTools.PixImaging.PixImageStorage.Open(Copy(2, 1, "d2.tif")).Images.Count)
+
+        Dim Settings = Path.Combine(Moved, "def.source")
+        Assert.True(Source.SaveSettings(Settings))
+        Assert.DoesNotContain("secret", File.ReadAllText(Settings))
+        Source = LoadSource("LegatoBridge.dll", Panel)
+        Assert.True(Source.LoadSettings(Settings))
+        Assert.Equal("secret", Ctl(Panel, "txtPassword").Text)
+        Assert.True(Ctl(Panel, "optUseDirectPath").Checked)
         Assert.True(Source.Connect(), Source.LastError)
         Source.Disconnet()
     End Sub

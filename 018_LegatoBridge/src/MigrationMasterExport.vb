@@ -2,6 +2,7 @@ Imports AEXDBLib
 Imports System.IO
 Imports MigrationMaster
 Imports MigrationMaster.Objects
+Imports PAGEVERSION = AEXDBLib.PAGEVERSION
 
 ''' <summary>
 ''' Source plug-in for ApplicationXtender. It holds at most one open document (_Doc) at a time, plus
@@ -836,12 +837,12 @@ Public Class MigrationMasterExport
                 ' Direct-path mode reads archive files from the configured roots instead of the
                 ' path AX reports.
                 Dim myRelPath As String = MyVersion.ObjectFile.ToString
-                ' The relative path is whatever follows the last occurrence of the application
-                ' name, matched without case. With ObjectFile "D:\AX\INVOICES\00\01\5.bin" and
-                ' application "Invoices", it becomes "00\01\5.bin" once the leading backslash is
-                ' dropped.
+                ' The relative path starts at the last occurrence of the application folder,
+                ' matched without case: the roots are its parent folders, as Browse gives them. With
+                ' ObjectFile "D:\AX\INVOICES\00\01\5.bin" and application "Invoices", it becomes
+                ' "INVOICES\00\01\5.bin".
                 Dim myIdx As Integer = myRelPath.ToUpper.LastIndexOf(frmSettings.lstApplication.Text.ToUpper)
-                myRelPath = myRelPath.Substring(myIdx + frmSettings.lstApplication.Text.Length)
+                myRelPath = myRelPath.Substring(myIdx)
                 If myRelPath.StartsWith("\") Then myRelPath = myRelPath.Substring(1)
                 Dim myTi As String = myRelPath
                 ' The typed direct path is tried first, then each saved root in list order,
@@ -2031,7 +2032,7 @@ checkloop:  If EOF(FileId) = False Then GoTo mainloop
     ''' <summary>
     ''' Single-field form that also replaces any earlier sort order.
     ''' </summary>
-    Public Function Sort(ByRef FieldName As String, ByVal Direction As SortDirection) As Boolean
+    Public Function Sort(ByRef FieldName As String, ByVal Direction As SortDirection) As Boolean Implements SourceModel.Sort
 
         Try
 

@@ -72,7 +72,7 @@ Friend Module modLegatoHelpers
 
                         key = Registry.CurrentUser.OpenSubKey("Software", True)
                         subKey = key.CreateSubKey("BelmeTec")
-                        subKey.SetValue("AxPath", .SelectedPath)
+                        subKey.SetValue("AxPath", path)
                         subKey.Close()
                         key.Close()
 

@@ -53,7 +53,8 @@ Public Class AxAEXView
     ''' <summary>A path, with ";n" for page n of a multi-page file.</summary>
     Public Sub DisplayImageFile(ByVal FileSpec As String)
         Dim Parts() As String = FileSpec.Split(";"c)
-        _File = Parts(0)
+        ' System.Drawing opens files natively, so Windows separators become this system's.
+        _File = Parts(0).Replace("\"c, IO.Path.DirectorySeparatorChar)
         _Page = If(Parts.Length > 1, CInt(Parts(1)), 1)
         Try
             Using Storage = PixImageStorage.Open(_File)
