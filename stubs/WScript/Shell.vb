@@ -12,6 +12,8 @@ Public Class Shell
     Public Function Run(ByVal Command As String, Optional ByVal WindowStyle As Integer = 1, Optional ByVal WaitOnReturn As Boolean = False) As Integer
         Dim Program As String, Arguments As String
         Command = Command.Trim
+        ' The program's own paths pass through MONO_IOMAP; the started program gets this system's.
+        If IO.Path.DirectorySeparatorChar = "/"c Then Command = Command.Replace("\"c, "/"c)
         If Command.StartsWith("""") Then
             Dim Closing As Integer = Command.IndexOf(""""c, 1)
             If Closing < 0 Then Closing = Command.Length
