@@ -11,7 +11,7 @@ Imports LibTiff = BitMiracle.LibTiff.Classic
 ''' </summary>
 Public Class ImageEnhancementTests
     Private ReadOnly Root As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "ie" & Guid.NewGuid.ToString("N"))).FullName
-    Private ReadOnly ProgramFolder As String = Path.GetDirectoryName(GetType(ImageEnhancementEngine).Assembly.Location)
+    Private ReadOnly ProgramFolder As String = AppDomain.CurrentDomain.BaseDirectory
     Private ReadOnly Engine As ImageEnhancementEngine
 
     Public Sub New()
@@ -54,6 +54,11 @@ Public Class ImageEnhancementTests
         Engine.SaveRules(RulesFile)
         Engine.RemoveRule(0)
         Assert.Equal(0, Engine.RuleCount)
+        ' A tag rule is described with the tag's name and value label from tags.dat beside the program.
+        Dim TagRule = Rule(RuleFocus.Tag, CheckReason.Equals, 4)
+        TagRule.TagId1 = 259
+        Engine.AddRule(TagRule)
+        Assert.Equal("Tag Compression= CCITT Group 4 then enhance with {No File Selected!}", Engine.CreateDescription(0))
         Dim Reloaded As New ImageEnhancementEngine(RulesFile)
         Assert.Equal(1, Reloaded.RuleCount)
         Assert.Equal(Converting, Reloaded.CreateDescription(0))
