@@ -4,9 +4,9 @@
 ' writes to the temp folder); the printer renders it into the TIFF the script names, at its
 ' resolution, colour, compression and page size, handing on to LibreOffice (Office, RTF and HTML
 ' documents, to PDF) and Ghostscript (PDF to TIFF). Each job is rendered by a process of its own, as
-' a driver does after the spooler took the job. The printer is set up to keep printed documents (a
-' Windows printer setting): a printed job stays in the queue, less its copy of the document, so the
-' queue's job count tells that a job came in, however fast it was printed.
+' a driver does after the spooler took the job; the job leaves the queue, and then its TIFF appears,
+' a second after it came in at the soonest, so that the queue's job count shows every job however
+' fast it was rendered, as a printer's would.
 ' winspool.c answers the spooler calls (OpenPrinter, GetPrinter, EnumJobs, ...) from the same queue.
 ' "TiffImagePrinter.exe /install" is the printer's setup: it registers the printer for the user.
 ' "TiffImagePrinter.exe /print <printer> <document>" spools a document (the spooler's EndDocPrinter).
@@ -82,7 +82,7 @@ Public Module Printer
         Return If(Newest Is Nothing, "", File.ReadAllText(Newest))
     End Function
 
-    ''' <summary>Renders one job into its TIFF.</summary>
+    ''' <summary>Renders one job into its TIFF and takes it off the queue.</summary>
     Private Sub Render(ByVal Job As String)
         Dim Settings As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
         For Each Line As String In File.ReadAllLines(Job)
@@ -90,9 +90,12 @@ Public Module Printer
             If At > 0 AndAlso Not Line.StartsWith(";") Then Settings(Line.Substring(0, At).Trim) = Line.Substring(At + 1).Trim
         Next
         Dim Document As String = Settings("Document")
+        Dim Due As Date = File.GetLastWriteTimeUtc(Job).AddSeconds(1)
+        Dim Folder As String = Setting(Settings, "Output directory", Path.GetDirectoryName(Document)).Replace("\", "/")
+        Dim Target As String = Path.Combine(Folder, Setting(Settings, "Output filename", Path.GetFileNameWithoutExtension(Document)) & ".tif")
+        ' Written beside the target and renamed into place, so the TIFF appears whole.
+        Dim Part As String = Path.Combine(Folder, "~" & Path.GetFileName(Job) & ".tif")
         Try
-            Dim Folder As String = Setting(Settings, "Output directory", Path.GetDirectoryName(Document)).Replace("\", "/")
-            Dim Target As String = Path.Combine(Folder, Setting(Settings, "Output filename", Path.GetFileNameWithoutExtension(Document)) & ".tif")
             Dim Pdf As String = Document
             If Not Path.GetExtension(Document).Equals(".pdf", StringComparison.OrdinalIgnoreCase) Then
                 ' A web page is laid out as a printed one (Writer's), not as Writer/Web's screen page.
@@ -116,15 +119,15 @@ Public Module Printer
             If Setting(Settings, "Custom Paper Enable", "0") = "1" Then
                 Page = " -dDEVICEWIDTHPOINTS=" & Points(Settings("Custom Paper Width")) & " -dDEVICEHEIGHTPOINTS=" & Points(Settings("Custom Paper Height")) & " -dFIXEDMEDIA -dPDFFitPage"
             End If
-            ' Written beside the target and renamed into place, so the TIFF appears whole.
-            Dim Part As String = Path.Combine(Folder, "~" & Path.GetFileName(Job) & ".tif")
             Run("gs", "-q -dNOPAUSE -dBATCH -dSAFER -sDEVICE=" & Device & " -dAdjustWidth=0 -r" & Setting(Settings, "Resolution", "300") & Page & " -sOutputFile=""" & Part & """ """ & Pdf & """")
-            If File.Exists(Target) Then File.Delete(Target)
-            File.Move(Part, Target)
             If Pdf <> Document Then File.Delete(Pdf)
+            If Due > Date.UtcNow Then Threading.Thread.Sleep(Due - Date.UtcNow)
         Finally
             File.Delete(Document)
+            File.Delete(Job)
         End Try
+        If File.Exists(Target) Then File.Delete(Target)
+        File.Move(Part, Target)
     End Sub
 
     Private Function Setting(ByVal Settings As Dictionary(Of String, String), ByVal Name As String, ByVal Fallback As String) As String

@@ -1,6 +1,6 @@
 /* Stand-in for winspool.drv, the Windows print spooler's API, which can't be had here: the calls the
    program makes, answered from the queue of the TIFF Image Printer stand-in (TiffImagePrinter.vb),
-   a folder in the temp folder with one .job file for each job (printed ones are kept). Built into the
+   a folder in the temp folder with one .job file for each job not yet printed. Built into the
    program folder as libwinspool.drv.so, where Mono finds it for DllImport("winspool.drv"). */
 #define _GNU_SOURCE
 #include <dirent.h>
