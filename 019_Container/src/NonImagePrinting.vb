@@ -98,7 +98,7 @@ Module NonImagePrinting
 
         Try
             objExcel = CreateObject("Excel.Application")
-            objWorkbook = objExcel.Documents.Open(strFilePath, , 1)
+            objWorkbook = objExcel.Workbooks.Open(strFilePath, , 1)
 
             If Not objWorkbook Is Nothing Then
                 objWorkbook.ActivePrinter = PrinterName
@@ -216,7 +216,7 @@ Module NonImagePrinting
     ''' for the file.
     ''' </summary>
     Public Function PrintHTML(ByVal strFilePath As String, ByVal OutFilename As String, ByVal PrinterName As String, Optional ByVal bFitToPage As Boolean = True, Optional ByVal PageWidth As Single = 8.5, Optional ByVal PageHeight As Single = 11, Optional AllowColor As Boolean = True) As Boolean
-        Dim wbHTML As System.Windows.Forms.WebBrowser
+        Dim wbHTML As WebBrowserEx
         Dim dtTimeOut As Date = Now.AddSeconds(60)
 
         SetPrinter(PrinterName)
@@ -227,7 +227,7 @@ Module NonImagePrinting
         End If
 
         Try
-            wbHTML = New System.Windows.Forms.WebBrowser
+            wbHTML = New WebBrowserEx
             With wbHTML
                 .Navigate(strFilePath)
                 .Print()

@@ -16,6 +16,18 @@ Public Class WINAPI
     Public Shared Function EnumJobs(ByVal hPrinter As IntPtr, ByVal FirstJob As Integer, ByVal NoJobs As Integer, ByVal Level As Integer, ByVal pJob() As Byte, ByVal cbBuf As Integer, ByRef pcbNeeded As Integer, ByRef pcReturned As Integer) As Integer
     End Function
 
+    <DllImport("winspool.drv", CharSet:=CharSet.Auto, SetLastError:=True)>
+    Public Shared Function StartDocPrinter(ByVal hPrinter As IntPtr, ByVal Level As Integer, ByRef pDocInfo As DOC_INFO_1) As Integer
+    End Function
+
+    <DllImport("winspool.drv", SetLastError:=True)>
+    Public Shared Function WritePrinter(ByVal hPrinter As IntPtr, ByVal pBuf() As Byte, ByVal cbBuf As Integer, ByRef pcWritten As Integer) As Integer
+    End Function
+
+    <DllImport("winspool.drv", SetLastError:=True)>
+    Public Shared Function EndDocPrinter(ByVal hPrinter As IntPtr) As Integer
+    End Function
+
     <DllImport("winspool.drv", SetLastError:=True)>
     Public Shared Function ClosePrinter(ByVal hPrinter As IntPtr) As Integer
     End Function
@@ -26,6 +38,13 @@ Public Structure PRINTER_DEFAULTS
     Public pDatatype As IntPtr
     Public pDevMode As IntPtr
     Public DesiredAccess As Integer
+End Structure
+
+<StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)>
+Public Structure DOC_INFO_1
+    Public pDocName As String
+    Public pOutputFile As String
+    Public pDatatype As String
 End Structure
 
 <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)>
@@ -67,6 +86,24 @@ Module PrinterApi
         End Try
     End Function
 
+    ''' <summary>
+    ''' Sends a document as it is (RAW) to the user's default printer, the one the "Device" value
+    ''' under HKCU\Software\Microsoft\Windows NT\CurrentVersion\Windows names (see SetPrinter).
+    ''' </summary>
+    Public Sub PrintToDefaultPrinter(ByVal DocName As String, ByVal Data() As Byte)
+        Dim Device As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows NT\CurrentVersion\Windows", "Device", ""))
+        Dim hPrinter As IntPtr, Defaults As PRINTER_DEFAULTS, Written As Integer
+        Dim Info As New DOC_INFO_1 With {.pDocName = DocName, .pDatatype = "RAW"}
+        If WINAPI.OpenPrinter(Device.Split(","c)(0), hPrinter, Defaults) = 0 Then Throw New ComponentModel.Win32Exception
+        Try
+            If WINAPI.StartDocPrinter(hPrinter, 1, Info) = 0 Then Throw New ComponentModel.Win32Exception
+            WINAPI.WritePrinter(hPrinter, Data, Data.Length, Written)
+            If WINAPI.EndDocPrinter(hPrinter) = 0 Then Throw New ComponentModel.Win32Exception
+        Finally
+            WINAPI.ClosePrinter(hPrinter)
+        End Try
+    End Sub
+
     Private ReadOnly StatusNames As New SortedList(Of Integer, String) From {
         {&H1, "Paused"}, {&H2, "Error"}, {&H4, "Pending Deletion"}, {&H8, "Paper Jam"}, {&H10, "Paper Out"},
         {&H20, "Manual Feed"}, {&H40, "Paper Problem"}, {&H80, "Offline"}, {&H100, "IO Active"}, {&H200, "Busy"},
@@ -90,31 +127,34 @@ Module PrinterApi
 End Module
 
 ''' <summary>
-''' A rich text box that prints its contents to the default printer.
+''' A rich text box that prints its contents to the default printer. The spooler gets the document
+''' as RTF, which the printer lays out: Mono's PrintDocument reaches only CUPS printers.
 ''' </summary>
 Public Class RichTextBoxEx
     Inherits RichTextBox
 
-    Private _PrintFrom As Integer
-
     Public Sub PrintRTF()
-        _PrintFrom = 0
-        Using Document As New Printing.PrintDocument
-            AddHandler Document.PrintPage, AddressOf PrintPage
-            Document.Print()
-        End Using
+        PrintToDefaultPrinter("document.rtf", System.Text.Encoding.Default.GetBytes(Me.Rtf))
     End Sub
 
-    ''' <summary>
-    ''' Prints as many lines as fit the page and leaves the rest for the next one.
-    ''' </summary>
-    Private Sub PrintPage(ByVal sender As Object, ByVal e As Printing.PrintPageEventArgs)
-        Dim Remaining As String = Me.Text.Substring(_PrintFrom)
-        Dim Chars, Lines As Integer
-        e.Graphics.MeasureString(Remaining, Me.Font, e.MarginBounds.Size, StringFormat.GenericTypographic, Chars, Lines)
-        e.Graphics.DrawString(Remaining.Substring(0, Chars), Me.Font, Brushes.Black, e.MarginBounds, StringFormat.GenericTypographic)
-        _PrintFrom += Chars
-        e.HasMorePages = _PrintFrom < Me.Text.Length
+End Class
+
+''' <summary>
+''' A web browser that prints the page it was sent to, as it is, to the default printer: Mono's
+''' WebBrowser has no engine to print with.
+''' </summary>
+Public Class WebBrowserEx
+    Inherits WebBrowser
+
+    Private _Page As String
+
+    Public Shadows Sub Navigate(ByVal urlString As String)
+        _Page = urlString
+        MyBase.Navigate(urlString)
+    End Sub
+
+    Public Shadows Sub Print()
+        PrintToDefaultPrinter(IO.Path.GetFileName(_Page.Replace("\", "/")), IO.File.ReadAllBytes(_Page))
     End Sub
 
 End Class
