@@ -14,7 +14,7 @@ Imports Xunit
 Public Class ExportHistoryTests
 
     ''' <summary>The wizard as clsStartup.Main makes it, with the plug-ins found beside the program.</summary>
-    Private Shared Function NewWizard() As frmWizard
+    Friend Shared Function NewWizard() As frmWizard
         Dim Dir = AppDomain.CurrentDomain.BaseDirectory
         Dim Find = Function(Folder As String, Name As String) PluginServices.FindPlugins(Path.Combine(Dir, Folder), Name, False)
         Dim Splash = Activator.CreateInstance(GetType(frmWizard).Assembly.GetType("Container.frmSplash"), True)
@@ -23,7 +23,7 @@ Public Class ExportHistoryTests
     End Function
 
     ''' <summary>The wizard's own controls and fields (Friend or Private).</summary>
-    Private Shared Function Part(Owner As Object, Name As String) As Object
+    Friend Shared Function Part(Owner As Object, Name As String) As Object
         Return Owner.GetType.GetProperty(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Owner, Nothing)
     End Function
 

@@ -48,6 +48,18 @@ Public Class NonImagePrintingTests
         Return Run("tiffinfo", """" & Path.Combine(Folder, "page.tif") & """")
     End Function
 
+    ''' <summary>Frame 7 offers the printers installed, the TIFF Image Printer its setup registered among them, and picks that one.</summary>
+    <Fact>
+    Public Sub WizardPicksTheInstalledTiffPrinter()
+        Dim Wizard = ExportHistoryTests.NewWizard()
+        Try
+            Wizard.Show()
+            Assert.Equal("TIFF Image Printer", CType(ExportHistoryTests.Part(Wizard, "txtTiffPrinter"), ComboBox).Text)
+        Finally
+            Wizard.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub WordDocumentBecomesBlackAndWhiteTiff()
         Dim Page = Source("letter.txt", "MIGRATION LETTER", "docx")

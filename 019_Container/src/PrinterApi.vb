@@ -104,6 +104,19 @@ Module PrinterApi
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The printers installed for the user: the printing system's (under Mono, CUPS's) and those Windows
+    ''' lists under HKCU\Software\Microsoft\Windows NT\CurrentVersion\Devices, where a printer's setup
+    ''' registers it.
+    ''' </summary>
+    Public Function InstalledPrinters() As List(Of String)
+        Dim Printers As New List(Of String)(Printing.PrinterSettings.InstalledPrinters.Cast(Of String))
+        Using Devices As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows NT\CurrentVersion\Devices")
+            If Devices IsNot Nothing Then Printers.AddRange(Devices.GetValueNames.Except(Printers))
+        End Using
+        Return Printers
+    End Function
+
     Private ReadOnly StatusNames As New SortedList(Of Integer, String) From {
         {&H1, "Paused"}, {&H2, "Error"}, {&H4, "Pending Deletion"}, {&H8, "Paper Jam"}, {&H10, "Paper Out"},
         {&H20, "Manual Feed"}, {&H40, "Paper Problem"}, {&H80, "Offline"}, {&H100, "IO Active"}, {&H200, "Busy"},

@@ -406,7 +406,7 @@ Partial Public Class frmWizard
 
         LoadEnhancementRules()
 
-        For Each strPrinter As String In System.Drawing.Printing.PrinterSettings.InstalledPrinters
+        For Each strPrinter As String In InstalledPrinters()
             txtTiffPrinter.Items.Add(strPrinter)
             ' The match ignores case, and the last matching printer wins.
             If strPrinter.ToUpper.StartsWith("TIFF IMAGE PRINTER") Then
