@@ -38,17 +38,24 @@ Public Module Printer
 
     ''' <summary>
     ''' The printer's setup: registers it for the current user as Windows keeps printers
-    ''' (Devices, PrinterPorts) and makes it the default printer ("Device" under the Windows key).
+    ''' (Devices, PrinterPorts), makes it the default printer ("Device" under the Windows key) and
+    ''' starts it with an empty queue.
     ''' </summary>
     Public Sub Install()
-        Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows NT\CurrentVersion\Devices")
-            Key.SetValue(PrinterName, "winspool,FILE:")
-        End Using
-        Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows NT\CurrentVersion\PrinterPorts")
-            Key.SetValue(PrinterName, "winspool,FILE:,15,45")
-        End Using
-        Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows NT\CurrentVersion\Windows")
-            Key.SetValue("Device", PrinterName & ",winspool,FILE:")
+        If Directory.Exists(QueueFolder) Then
+            For Each Job As String In Directory.GetFiles(QueueFolder, "*.job")
+                File.Delete(Job)
+            Next
+        End If
+        Register("Devices", PrinterName, "winspool,FILE:")
+        Register("PrinterPorts", PrinterName, "winspool,FILE:,15,45")
+        Register("Windows", "Device", PrinterName & ",winspool,FILE:")
+    End Sub
+
+    ''' <summary>Sets a value under HKCU\Software\Microsoft\Windows NT\CurrentVersion, unless it is set so already.</summary>
+    Private Sub Register(ByVal KeyName As String, ByVal Name As String, ByVal Value As String)
+        Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows NT\CurrentVersion\" & KeyName)
+            If Not Value.Equals(Key.GetValue(Name)) Then Key.SetValue(Name, Value)
         End Using
     End Sub
 
