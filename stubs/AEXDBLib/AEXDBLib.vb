@@ -429,6 +429,7 @@ Public Class Pages
             Paths(CInt(Rs.Fields(0).Value)) = DBConnection.Text(Rs.Fields(1).Value).TrimEnd("\"c)
             Rs.MoveNext()
         End While
+        Dim PageType As Integer = If(Doc.IsCom <> 0, 0, 1)
         Rs = App.Connection.Run("select pagenum, pagever, subpagenum, objectid, pathid, (select count(*) from " & App.PageTable & " o where o.objectid = p.objectid) from " & App.PageTable & " p where docid = ? order by pagenum, pagever", Doc.Id)
         While Not Rs.EOF
             Dim Number As Integer = CInt(Rs.Fields("pagenum").Value)
@@ -438,7 +439,7 @@ Public Class Pages
             ' Where ApplicationXtender keeps an object: two folder levels of 1048576 and 1024 ids.
             Dim File As String = Paths(CInt(Rs.Fields("pathid").Value)) & "\" & App.Name & "\" & (ObjectId \ 1048576) & "\" & ((ObjectId Mod 1048576) \ 1024) & "\" & ObjectId & ".bin"
             Page.Versions.Add(New PAGEVERSION With {.PAGE = Page, .Number = CInt(Rs.Fields("pagever").Value), .SubPageNum = CInt(Rs.Fields("subpagenum").Value),
-                .ObjectId = ObjectId, .ObjectFile = File, .HasSharedObjectFile = CInt(Rs.Fields(5).Value) > 1, .PageType = If(Doc.IsCom <> 0, 0, 1)})
+                .ObjectId = ObjectId, .ObjectFile = File, .HasSharedObjectFile = CInt(Rs.Fields(5).Value) > 1, .PageType = PageType})
             Rs.MoveNext()
         End While
     End Sub
