@@ -1,10 +1,13 @@
 Imports System.IO
+Imports BelmeTec.ImageConversionAndEnhancements
+Imports Container
+Imports Microsoft.Win32
 Imports Xunit
 
 ''' <summary>
 ''' The export run as the program does it: Container.exe loads a saved definition through the
-''' wizard, Finish starts ProcessConversion, and the pages of a ScanFile archive land named and
-''' foldered in the output folder with their index file.
+''' wizard, Finish starts ProcessConversion, and the pages of a ScanFile archive land converted,
+''' enhanced, named and foldered in the output folder with their index file and history.
 ''' </summary>
 Public Class ExportRunTests
 
@@ -14,28 +17,68 @@ Public Class ExportRunTests
 
     ''' <summary>
     ''' Writes a definition: the ScanFile source on the archive, the text export into IndexFile,
-    ''' files named Invoice_page, folders Customer_pages_record, and TIF pages converted to PNG.
+    ''' files named Invoice_page, folders Customer_pages_record, TIF pages converted to PNG, the
+    ''' enhancement rule, and history that re-exports nothing.
     ''' </summary>
-    Private Shared Sub SaveDefinition(ByVal Name As String, ByVal Archive As String, ByVal Output As String, ByVal IndexFile As String)
+    Private Shared Sub SaveDefinition(ByVal Name As String, ByVal Archive As String, ByVal Output As String, ByVal IndexFile As String, ByVal Rule As String)
         Dim Definition = Path.Combine(Folder, "definitions", Name)
         Directory.CreateDirectory(Path.GetDirectoryName(Definition))
         File.WriteAllLines(Definition & ".source", {"::BelmeTec::ScanFile2000\2003::v1.0", "Path:" & Archive, "Always:False", "Folder:" & Directory.GetDirectories(Archive)(0)})
         File.WriteAllLines(Definition & ".dest", {"::BelmeTec::BasicIndexExport", "1.1.0", "", "0", "0", "1", "1", "(PIPE)", IndexFile, "False"})
-        Dim Main As New List(Of String) From {"Migration Master Premium Settings File. Version 1.0",
+        File.WriteAllLines(Definition & ".main", {"Migration Master Premium Settings File. Version 1.0",
             "SourceModel:BelmeTec - ScanFile 2000\2003 Interface.", "ExportModel:BelmeTec - Text File Export",
             "CreateMediaFolders:False", "ContinueOnErrors: False", "OutputFolder:" & Output,
-            "NamingPartCount:3", "NamingPart:0|Type|3", "NamingPart:0|FieldID|Source: Invoice",
-            "NamingPart:1|Type|4", "NamingPart:1|Value|_",
+            "NamingPartCount:3", "NamingPart:0|Type|3", "NamingPart:0|FieldID|Source: Invoice", "NamingPart:0|FormatString|",
+            "NamingPart:1|Type|4", "NamingPart:1|Value|_", "NamingPart:1|FormatString|",
             "NamingPart:2|Type|1", "NamingPart:2|Format|1", "NamingPart:2|FormatString|000",
-            "NamingPart:0|FormatString|", "NamingPart:1|FormatString|",
-            "FolderPartCount:3", "FolderPart:0|Type|3", "FolderPart:0|FieldID|Source: Customer",
-            "FolderPart:1|Type|2", "FolderPart:1|Prefix|_", "FolderPart:2|Type|6", "FolderPart:2|Prefix|_",
-            "FolderPart:0|FormatString|", "FolderPart:1|FormatString|", "FolderPart:2|FormatString|",
+            "FolderPartCount:3", "FolderPart:0|Type|3", "FolderPart:0|FieldID|Source: Customer", "FolderPart:0|FormatString|",
+            "FolderPart:1|Type|2", "FolderPart:1|Prefix|_", "FolderPart:1|FormatString|",
+            "FolderPart:2|Type|6", "FolderPart:2|Prefix|_", "FolderPart:2|FormatString|",
+            "EnhancementRules:1", "EnhancementRule:0:" & Rule,
             "ConverterOption:BELMETEC - STANDARD IMAGE CONVERSIONS:TIF:PNG:DontConvert=True",
             "ExportField:Invoice", "ExportField:Customer", "ExportField:" & Chr(250) & "StaticValue:5:{%FILENAME%}",
             "ExportFieldFormat:Customer|Trimming|1", "ExportFieldFormat:Customer|TrimLength|3",
-            "StoreHistory:False"}
-        File.WriteAllLines(Definition & ".main", Main)
+            "StoreHistory:True", "History_Reexport:None"})
+    End Sub
+
+    ''' <summary>
+    ''' The rule file beside the program, made through the rule dialog: pages wider than 150
+    ''' pixels are turned by 90 degrees. Returns the rule's description.
+    ''' </summary>
+    Private Shared Function SaveRule() As String
+        modImageConversionAndEnhancements.TotalRules = 0
+        Dim Engine As New ImageEnhancementEngine("")
+        Engine.LoadDataFiles(Folder)
+        Answer(Sub(Dialog)
+                   Dim Box = Function(Name As String) Dialog.Controls.Find(Name, True)(0)
+                   CType(Box("optItem1"), ComboBox).SelectedItem = "Image Width"
+                   CType(Box("lstCheckType1"), ComboBox).SelectedItem = "More Than"
+                   Box("txtMinValue1").Text = "150"
+                   CType(Box("optRotate"), RadioButton).Checked = True
+                   CType(Box("optRotate90"), RadioButton).Checked = True
+                   CType(Box("cmdOK"), Button).PerformClick()
+               End Sub, AddressOf Engine.CreateNewRule)
+        Engine.SaveRules(Path.Combine(Folder, "enhancements.data"))
+        Return Engine.CreateDescription(0)
+    End Function
+
+    ''' <summary>
+    ''' Runs the job while answering the first dialog it opens.
+    ''' </summary>
+    Private Shared Sub Answer(ByVal Reply As Action(Of Form), ByVal Job As Action)
+        Dim Clock As New Timer With {.Interval = 50}
+        AddHandler Clock.Tick, Sub()
+                                   Dim Dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.Visible AndAlso F.Modal)
+                                   If Dialog Is Nothing Then Return
+                                   Clock.Stop()
+                                   Reply(Dialog)
+                               End Sub
+        Clock.Start()
+        Try
+            Job()
+        Finally
+            Clock.Stop()
+        End Try
     End Sub
 
     ''' <summary>
@@ -78,29 +121,57 @@ Public Class ExportRunTests
         Dim IndexFile = Path.Combine(Archive, "index.txt")
         Dim Name = "RunTest" & Guid.NewGuid.ToString("N").Substring(0, 8)
         Dim LogFolder = Directory.CreateDirectory(Path.Combine(Archive, "RunLog")).FullName
-        SaveDefinition(Name, Archive, Output, IndexFile)
+        Dim RulesFile = Path.Combine(Folder, "enhancements.data")
+        Dim SavedRules = If(File.Exists(RulesFile), File.ReadAllBytes(RulesFile), Nothing)
+        Dim Key = Registry.LocalMachine.OpenSubKey("Software", True).CreateSubKey("BelmeTec\\Migration Master Premium")
+        Dim HistoryBefore = Key.GetValue("History Database")
+        Dim HistoryDb = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Archive, "history.mdb") & ";"
+        Dim Log1 As String, Log2 As String
         Try
+            ' The history database, its tables made on request, is the one the program connects to.
+            Answer(Sub(Dialog) Dialog.DialogResult = DialogResult.Yes, Sub() Call New clsHistory(HistoryDb).Dispose())
+            Key.SetValue("History Database", HistoryDb)
+            Key.Flush()
+            SaveDefinition(Name, Archive, Output, IndexFile, SaveRule())
+
             ' Main lower-cases the arguments: the definition and the log folder are still found.
-            Assert.True(RunHost("/d:" & Name & " /f:customer=smith* /l:" & Path.Combine(LogFolder, "Run.log")), "The unattended run did not end.")
+            Assert.True(RunHost("/d:" & Name & " /f:customer=smith* /h:Accounts /l:" & Path.Combine(LogFolder, "Run.log")), "The unattended run did not end.")
+            Log1 = File.ReadAllText(Path.Combine(LogFolder, "run.log"))
+            ' Run again into a new index file: the history lets no document go twice.
+            File.WriteAllLines(Path.Combine(Folder, "definitions", Name & ".dest"), {"::BelmeTec::BasicIndexExport", "1.1.0", "", "0", "0", "1", "1", "(PIPE)", IndexFile & "2", "False"})
+            Assert.True(RunHost("/d:" & Name & " /f:customer=smith* /h:Accounts /l:" & Path.Combine(LogFolder, "Again.log")), "The second run did not end.")
+            Log2 = File.ReadAllText(Path.Combine(LogFolder, "again.log"))
         Finally
             For Each Saved In Directory.GetFiles(Path.Combine(Folder, "definitions"), Name & ".*")
                 File.Delete(Saved)
             Next
+            If SavedRules Is Nothing Then File.Delete(RulesFile) Else File.WriteAllBytes(RulesFile, SavedRules)
+            If HistoryBefore Is Nothing Then Key.DeleteValue("History Database", False) Else Key.SetValue("History Database", HistoryBefore)
+            Key.Flush()
         End Try
 
-        Dim Log = File.ReadAllText(Path.Combine(LogFolder, "run.log"))
-        Assert.Contains("Export ended. Documents: 2, pages: 3, errors: 0", Log)
+        Assert.Contains("Export ended. Documents: 2, pages: 3, errors: 0, skipped via history: 0.", Log1)
         ' Smith (result 1) has two pages, Smithers (result 2) one; Miller is not matched.
         Dim Files = Directory.GetFiles(Output, "*", SearchOption.AllDirectories).Select(Function(F) F.Substring(Output.Length + 1)).OrderBy(Function(F) F).ToArray
         Assert.Equal({"Smith_2_1/1001_001.png", "Smith_2_1/1001_002.png", "Smithers_1_2/1003_001.png"}, Files)
-        Using Page = Image.FromFile(Path.Combine(Output, "Smith_2_1", "1001_002.png"))
-            Assert.Equal(200, Page.Width)
-        End Using
+        ' The rule turned the pages wider than 150 pixels (200 x 50, 300 x 50) only.
+        Dim Widths = Files.Select(Function(F)
+                                      Using Page = Image.FromFile(Path.Combine(Output, F))
+                                          Return Page.Width
+                                      End Using
+                                  End Function)
+        Assert.Equal({100, 50, 50}, Widths)
         Dim Lines = File.ReadAllLines(IndexFile)
         Assert.Equal(2, Lines.Length)
         Assert.Equal({"1001", "Smi"}, Lines(0).Split("|"c).Take(2).ToArray)
         Assert.Equal("1001_001.png", Path.GetFileName(Lines(0).Split("|"c)(2).Replace("\", "/")))
         Assert.StartsWith("1003|Smi|", Lines(1))
+
+        Assert.Contains("Export ended. Documents: 0, pages: 0, errors: 0, skipped via history: 2.", Log2)
+        Dim History As New clsHistory(HistoryDb)
+        Dim Recorded = History.GetHistoryItems().Single(Function(H) H.Name IsNot Nothing)
+        History.Dispose()
+        Assert.Equal({"accounts", "2", "3", "True"}, {Recorded.Name.Trim, Recorded.totalDocs.ToString, Recorded.TotalPages.ToString, Recorded.Completed.ToString})
     End Sub
 
 End Class
