@@ -19,6 +19,13 @@ Partial Public Class frmWizard
 
     Private WithEvents ExportControl As ExportModel
 
+    ''' <summary>
+    ''' The export plug-in's log lines go into this program's log.
+    ''' </summary>
+    Private Sub ExportControl_LogEvent(ByVal Message As String) Handles ExportControl.LogEvent
+        LogEvent(Message)
+    End Sub
+
 #Region "File/Folder information/generation"
 
     ''' <summary>
@@ -389,7 +396,8 @@ Partial Public Class frmWizard
     ''' </summary>
     Private Sub cmdAddFieldLink_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddFieldLink.Click
 
-        Me.txtFieldFormatString.Text = ""
+        Me.lstFieldLinks.SelectedItems.Clear()
+        Me.txtFieldLinks_FormatString.Text = ""
         Me.lstFieldLinks_DestinationFields.SelectedIndex = -1
         Me.lstFieldLinks_SourceFields.SelectedIndex = -1
         Me.pnlFieldLinkProps.Visible = True
@@ -407,11 +415,15 @@ Partial Public Class frmWizard
 
         If FieldLinks Is Nothing Then Exit Sub
         Dim li As ListViewItem
+        Dim intLink As Integer = -1
         ' Entries whose SourceFieldName is Nothing are not listed. This covers spare slots left by
-        ' the growth in steps of 10 and links cleared by cmdRemoveFieldLink_Click.
+        ' the growth in steps of 10 and links cleared by cmdRemoveFieldLink_Click. Each row's Tag
+        ' holds its index into FieldLinks.
         For Each fl As FieldLink In FieldLinks
+            intLink += 1
             If Not fl.SourceFieldName Is Nothing Then
                 li = New ListViewItem()
+                li.Tag = intLink
                 li.Text = fl.SourceFieldName
                 li.SubItems.Add(fl.DestFieldName)
                 li.SubItems.Add(fl.FormatMask)
@@ -451,9 +463,7 @@ Partial Public Class frmWizard
                 End With
                 FieldLinkCount = FieldLinkCount + 1
             Else
-                ' The position of the selected ListView row is used directly as the index into
-                ' FieldLinks.
-                With FieldLinks(lstFieldLinks.SelectedIndices(0))
+                With FieldLinks(CInt(lstFieldLinks.SelectedItems(0).Tag))
                     .DestFieldName = lstFieldLinks_DestinationFields.Text
                     .DestFieldID = lstFieldLinks_DestinationFields.SelectedIndex + 1
                     .SourceFieldName = lstFieldLinks_SourceFields.Text
@@ -514,7 +524,7 @@ Partial Public Class frmWizard
 
             ' Only the array slot is cleared and FieldLinkCount is not reduced, so adding a new
             ' link never reuses this slot.
-            FieldLinks(lstFieldLinks.SelectedIndices(0)) = Nothing
+            FieldLinks(CInt(lstFieldLinks.SelectedItems(0).Tag)) = Nothing
 
             lstFieldLinks.Items.Remove(lstFieldLinks.SelectedItems(0))
         End If

@@ -201,7 +201,8 @@ Partial Public Class frmWizard
                         Case "CREATEOCR"
                             optCreateOCR.Checked = CBool(arTemp(1).Trim)
                         Case "OCR-KEEPIMAGES"
-                            optOcr_DontKeepImages.Checked = CBool(arTemp(1).Trim)
+                            optOcr_KeepImages.Checked = CBool(arTemp(1).Trim)
+                            optOcr_DontKeepImages.Checked = Not optOcr_KeepImages.Checked
                         Case "OCRLANGUAGE"
                             txtOcr_Language.Text = arTemp(1)
                         Case "OCRSOURCEFORMAT"
@@ -393,8 +394,7 @@ cn_exportfield:
                                 ' 2.36 Changes - No longer valid in file save. Support removed.
                             End If
                         Case "FOLDERPART"
-                            ' Same "index|property|value" layout as naming parts. There is no
-                            ' PADLENGTH key for folder parts.
+                            ' Same "index|property|value" layout as naming parts.
                             If arTemp(1).IndexOf("|") > 0 Then
                                 Dim arTempS() As String = arTemp(1).Split(CChar("|"))
                                 index = CInt(Val(arTempS(0)))
@@ -409,6 +409,8 @@ cn_exportfield:
                                         FolderNames(index).intFormat = CShort(Val(arTempS(2)))
                                     Case "LEFTTRIM"
                                         FolderNames(index).intLTrim = CShort(Val(arTempS(2)))
+                                    Case "PADLENGTH"
+                                        FolderNames(index).intPaddingLength = CShort(Val(arTempS(2)))
                                     Case "RIGHTTRIM"
                                         FolderNames(index).intRtrim = CShort(Val(arTempS(2)))
                                     Case "TYPE"
@@ -468,7 +470,7 @@ cn_exportfield:
                                     optReexport_None.Checked = True
                             End Select
 
-                        Case "REEXPORT_ON"
+                        Case "REXPORT_ON"
                             ' The value is "PAGES:True" style; any other first part is ignored.
                             Dim reexportData() As String = arTemp(1).Split(CChar(":"))
                             Select Case reexportData(0).ToUpper

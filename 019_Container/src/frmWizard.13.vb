@@ -236,6 +236,25 @@ Partial Public Class frmWizard
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Deletes the selected saved definition's files after asking, and drops it from both lists.
+    ''' The "New Definition" entry starts with a tab and is no saved definition.
+    ''' </summary>
+    Private Sub lnkDeleteExportDefinition_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkDeleteExportDefinition.LinkClicked
+        If lstExportDefinitions.SelectedItem Is Nothing OrElse lstExportDefinitions.SelectedItem.ToString.StartsWith(vbTab) Then
+            MsgBox("You must select a saved export definition to remove.")
+            Exit Sub
+        End If
+        Dim DefName As String = lstExportDefinitions.SelectedItem.ToString
+        If MsgBox("Are you sure you want to remove the export definition [" & DefName & "]?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        Dim DefPath As String = My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\definitions\" & DefName
+        For Each Extension As String In New String() {".main", ".source", ".dest"}
+            If My.Computer.FileSystem.FileExists(DefPath & Extension) Then My.Computer.FileSystem.DeleteFile(DefPath & Extension)
+        Next
+        lstExportDefinitions.Items.Remove(DefName)
+        lstSaveDefinitionName.Items.Remove(DefName)
+    End Sub
+
     Private Sub ToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem2.Click
         'Open LastRun log.
         Try

@@ -244,6 +244,57 @@ Partial Public Class frmWizard
         DataGridView1.CurrentCell.Value = Clipboard.GetText
     End Sub
 
+    ''' <summary>
+    ''' A list of values for the current field, entered separated by commas and written into its
+    ''' criteria cell as "List:" with the values joined by Chr(166).
+    ''' </summary>
+    Private Sub mnuSearch_List_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSearch_List.Click
+        Dim Cell As DataGridViewCell = DataGridView1.Rows(DataGridView1.CurrentCell.RowIndex).Cells(1)
+        Dim Values As String = CStr(Cell.Value)
+        If Values Is Nothing OrElse Not Values.StartsWith("List:") Then Values = "" Else Values = Values.Substring(5).Replace(Chr(166), ",")
+        Values = InputBox("Values to search for in '" & _SearchFieldProps.Name & "', separated by commas:", "List Search", Values)
+        If Values.Trim.Length = 0 Then Exit Sub
+        Cell.Value = "List:" & String.Join(Chr(166), Array.ConvertAll(Values.Split(","c), Function(Value As String) Value.Trim))
+    End Sub
+
+    ''' <summary>
+    ''' A range for the current field from frmRangeSearch, written into its criteria cell as
+    ''' "Range:&gt;x", "Range:&lt;x" or "Range:" min Chr(166) max.
+    ''' </summary>
+    Private Sub mnuSearch_Range_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSearch_Range.Click
+        Dim Cell As DataGridViewCell = DataGridView1.Rows(DataGridView1.CurrentCell.RowIndex).Cells(1)
+        Using RangeForm As New frmRangeSearch
+            RangeForm.Text = "Range Search - " & _SearchFieldProps.Name
+            If RangeForm.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
+            If RangeForm.optGreaterThan.Checked Then
+                Cell.Value = "Range:>" & RangeForm.txtMin.Text
+            ElseIf RangeForm.optLessThan.Checked Then
+                Cell.Value = "Range:<" & RangeForm.txtMin.Text
+            Else
+                Cell.Value = "Range:" & RangeForm.txtMin.Text & Chr(166) & RangeForm.txtMax.Text
+            End If
+        End Using
+    End Sub
+
+    Private Sub mnuSearch_FieldProps_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSearch_FieldProps.Click
+        With _SearchFieldProps
+            MsgBox("Name: " & .Name & vbNewLine & "Type: " & .FieldType.ToString & vbNewLine & "Length: " & .FieldLength.ToString & vbNewLine & _
+                   "Allows Nulls: " & .AllowsNulls.ToString & vbNewLine & "Read Only: " & .IsReadOnly.ToString & vbNewLine & _
+                   "List Search: " & .SupportsListSearch.ToString & vbNewLine & "Range Search: " & .SupportsRangeSearch.ToString, MsgBoxStyle.Information, "Field Properties")
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Offers the search menu for the grid's current field, as a right click on its cell does.
+    ''' </summary>
+    Private Sub lnkRangeList_Search_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkRangeList_Search.LinkClicked
+        If DataGridView1.CurrentCell Is Nothing Then Exit Sub
+        _SearchFieldProps = ImportControl.GetFieldProperties(DataGridView1.CurrentCell.RowIndex)
+        mnuSearch_List.Enabled = _SearchFieldProps.SupportsListSearch
+        mnuSearch_Range.Enabled = _SearchFieldProps.SupportsRangeSearch
+        mnuSearchPopup.Show(lnkRangeList_Search, 0, lnkRangeList_Search.Height)
+    End Sub
+
 #End Region
 
     Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
@@ -469,6 +520,14 @@ Partial Public Class frmWizard
             End If
         End If
 
+    End Sub
+
+    Private Sub cmdMoveSortUp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdMoveSortUp.Click
+        MoveListViewItem(lstSortFields, True)
+    End Sub
+
+    Private Sub cmdMoveSortDown_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdMoveSortDown.Click
+        MoveListViewItem(lstSortFields, False)
     End Sub
 #End Region
 

@@ -337,8 +337,8 @@ Partial Public Class frmWizard
         End If
     End Sub
 
-    Private Sub optFormatField_Number_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optFormatField_Number.CheckedChanged
-        If optFormatField_Number.Checked = True Then
+    Private Sub optFormatField_Number_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optFormatField_Number.CheckedChanged, optFormatField_Date.CheckedChanged, optFormatField_Text.CheckedChanged
+        If eventSender.Checked = True Then
             pnlFieldFormatting.Visible = True
         End If
     End Sub

@@ -61,7 +61,7 @@ Partial Public Class frmWizard
   ''' </summary>
   Private Sub lnkMoveImageNamePartDown_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkMoveImageNamePartDown.LinkClicked
     '*** Check to make sure this is not already the last part
-    If intCurrentFilePart >= modFileFolderField_Formats.FileNames_Count Then Exit Sub
+    If intCurrentFilePart >= modFileFolderField_Formats.FileNames_Count - 1 Then Exit Sub
 
     With modFileFolderField_Formats
       '*** Move the current part down one (before moving list item
@@ -83,6 +83,7 @@ Partial Public Class frmWizard
   ''' example, removing index 1 from A,B,C leaves A,C,C with a count of 2.
   ''' </summary>
   Private Sub lnkRemoveImageNamePart_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkRemoveImageNamePart.LinkClicked
+    If intCurrentFilePart < 0 Then Exit Sub
     With modFileFolderField_Formats
       '*** Move the remaining parts up one
       Dim intCount As Integer
@@ -413,7 +414,7 @@ Partial Public Class frmWizard
     If modFileFolderField_Formats.FolderNames_Count <= 1S Then Exit Sub
 
     '*** Check to make sure this is not already the last part
-    If intCurrentFolderPart >= modFileFolderField_Formats.FolderNames_Count Then Exit Sub
+    If intCurrentFolderPart >= modFileFolderField_Formats.FolderNames_Count - 1 Then Exit Sub
 
     With modFileFolderField_Formats
       '*** Move the current part down one

@@ -270,6 +270,11 @@ Partial Public Class frmWizard
         End If
 
         FileClose(hFile)
+        ' A new name joins frame 0's list, above the "New Definition" entry that stays last.
+        If lstExportDefinitions.FindStringExact(lstSaveDefinitionName.Text) < 0 Then
+            lstExportDefinitions.Items.Insert(lstExportDefinitions.Items.Count - 1, lstSaveDefinitionName.Text)
+            lstSaveDefinitionName.Items.Add(lstSaveDefinitionName.Text)
+        End If
 
         MsgBox("Settings have been saved.")
     End Sub

@@ -133,6 +133,10 @@ Public Class ScanFileSource
                                 ' fields, so field 3 reads column Field4. LoadDoc matches columns
                                 ' to fields through this name, ignoring case.
                                 FieldProperties(i).InternalName = "Field" & (i + 1).ToString
+                                ' Query takes exact values, lists and ranges on these columns.
+                                FieldProperties(i).Searchable = True
+                                FieldProperties(i).SupportsListSearch = True
+                                FieldProperties(i).SupportsRangeSearch = True
                             End If
                         ElseIf Left(Temp, 12) = "Length Field" Then
                             If Not Trim(FieldValue) = "" Then
