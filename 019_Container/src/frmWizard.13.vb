@@ -440,7 +440,7 @@ Partial Public Class frmWizard
             Dim sVal As String, ListOptions As String, sList() As String
             For i As Integer = 0 To DataGridView1.RowCount - 1
                 sVal = CStr(DataGridView1.Rows(i).Cells(1).Value)
-                If Not sVal Is Nothing Then
+                If Not String.IsNullOrEmpty(sVal) Then
                     With ldata(iCount)
                         ' FieldID is the grid row index, not the packed position in ldata.
                         .FieldID = i

@@ -375,7 +375,7 @@ Partial Public Class frmWizard
                 For Each file As String In files1
                     ' The definition name is the file name without its last extension, e.g.
                     ' "a.b.main" gives "a.b".
-                    strFilename = file.Substring(file.LastIndexOf("\") + 1)
+                    strFilename = System.IO.Path.GetFileName(file)
                     strDefinitionName = strFilename.Substring(0, strFilename.LastIndexOf("."))
                     lstExportDefinitions.Items.Add(strDefinitionName)
                     lstSaveDefinitionName.Items.Add(strDefinitionName)

@@ -54,11 +54,11 @@ Partial Public Class frmWizard
 
             intCriteriaCount = 0
             For ctr = 0 To DataGridView1.RowCount - 1
-                ' A cell whose value is Nothing adds no criterion, so Query only holds filled
+                ' A cell whose value is Nothing or empty adds no criterion, so Query only holds filled
                 ' rows.
                 strCriteria = DataGridView1.Rows(ctr).Cells(1).Value
 
-                If Not strCriteria Is Nothing Then
+                If Not String.IsNullOrEmpty(strCriteria) Then
                     With Query(intCriteriaCount)
                         ' FieldID is the grid row index, not the position in Query. Grid rows must
                         ' stay in the source control's field order.
@@ -214,7 +214,7 @@ Partial Public Class frmWizard
                     ' DataTable.Rows.Add throws when given more values than there are columns, so
                     ' any extra values get "Unknown Field n" placeholder columns first.
                     If Values.Length > dt.Columns.Count Then
-                        For ctr2 = dt.Columns.Count To Values.Length
+                        For ctr2 = dt.Columns.Count To Values.Length - 1
                             dt.Columns.Add("Unknown Field " & ctr3.ToString)
 
                             ctr3 = ctr3 + 1

@@ -16,6 +16,9 @@ Public Class frmConnection
 
     Public Sub RefreshScanFileFolders(ByVal _RootPath As String)
         RootPath = _RootPath
+        ' Mono's ListView keeps a selection only once its window exists; a saved definition picks
+        ' the folder before this panel was ever shown.
+        If Not lstFolders.IsHandleCreated Then lstFolders.Handle.ToString()
         lstFolders.Items.Clear()
         Dim _Folders() As String
         Dim isScfFolder As Boolean
