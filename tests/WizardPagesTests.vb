@@ -346,7 +346,9 @@ Public Class WizardPagesTests
         ' Preview lists the matching documents with their values and page counts.
         Click(Wizard, "lnkPreviewSearch")
         Dim Preview = Application.OpenForms.OfType(Of frmSearchResults).Single
-        Assert.Equal({"0|1001|Smith|2"}, Items(Part(Preview, "ListView1")).Select(Function(R) String.Join("|", R.Split("|"c).Take(3)) & "|" & R.Split("|"c).Last))
+        Dim Results = CType(Part(Preview, "ListView1"), ListView)
+        Assert.Equal({"ID", "Invoice", "Customer", "ScanDateTime", "User Name", "Modified Date", "Pages"}, Results.Columns.Cast(Of ColumnHeader).Select(Function(C) C.Text))
+        Assert.Equal({"0|1001|Smith|2"}, Items(Results).Select(Function(R) String.Join("|", R.Split("|"c).Take(3)) & "|" & R.Split("|"c).Last))
         Preview.Close()
 
         ' A mapped list file takes the grid's place until it is unmapped.

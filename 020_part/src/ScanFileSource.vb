@@ -538,13 +538,11 @@ Public Class ScanFileSource
     Public Function GetIndexValues(Optional ByVal VersionID As Long = 1) As String() Implements SourceModel.GetIndexValues
         Dim retVal() As String
         Try
-            ' There is one entry per slot, 65 in all rather than GetFieldCount, in slot order.
+            ' There is one entry per field, in field order, as GetFieldCount counts them.
             ' After an exception the partly filled array, or Nothing, is returned.
-            ReDim retVal(FieldProperties.Length - 1)
-            Dim i As Integer = 0
-            For Each Field As FieldFormat In FieldProperties
-                retVal(i) = Field.Value
-                i += 1
+            ReDim retVal(_FieldCount - 1)
+            For i As Integer = 0 To _FieldCount - 1
+                retVal(i) = FieldProperties(i).Value
             Next
         Catch ex As Exception
         End Try
