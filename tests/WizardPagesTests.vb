@@ -100,11 +100,12 @@ Public Class WizardPagesTests
         Return Wizard
     End Function
 
-    ''' <summary>The connected wizard with a file-naming part added, so that frames past 5 open.</summary>
+    ''' <summary>The connected wizard with a file-naming part added and Invoice ticked for export, so that frames past 5 open.</summary>
     Private Shared Function Named(Root As String, Optional Export As String = "BelmeTec - Text File Export") As frmWizard
         Dim Wizard = Connected(Root, Export)
         GoTo_(Wizard, 4)
         Click(Wizard, "lnkAddImageNamePart")
+        CType(Part(Wizard, "lstExportFields"), CheckedListBox).SetItemChecked(0, True)
         Return Wizard
     End Function
 
@@ -213,18 +214,19 @@ Public Class WizardPagesTests
         Dim Wizard = Named(ScanFileSourceTests.MakeArchive())
         GoTo_(Wizard, 9)
         Dim Fields = CType(Part(Wizard, "lstExportFields"), CheckedListBox)
-        For Each Value In {"X", "Y"}
-            Answering(Sub(Dialog)
-                          Part(Dialog, "TextBox1").Text = Value
-                          Dialog.DialogResult = DialogResult.OK
-                      End Sub, Sub() Click(Wizard, "lnkAddStaticField"))
-        Next
+        Answering(Sub(Dialog)
+                      Part(Dialog, "TextBox1").Text = "X"
+                      Dialog.DialogResult = DialogResult.OK
+                  End Sub, Sub() Click(Wizard, "lnkAddStaticField"))
+        ' The static value moves up with its tick; Invoice moves down with its own.
         Click(Wizard, "lnkMoveExportField_Up")
-        Assert.Equal({Chr(250) & "StaticValue:1:Y", Chr(250) & "StaticValue:0:X"}, Fields.Items.Cast(Of String))
-        Assert.Equal(2, Fields.CheckedItems.Count)
+        Fields.SelectedIndex = 0
+        Click(Wizard, "lnkMoveExportField_Down")
+        Assert.Equal({"Customer", "Invoice", "ScanDateTime", "User Name", Chr(250) & "StaticValue:5:X", "Modified Date"}, Fields.Items.Cast(Of String))
+        Assert.Equal({"Invoice", Chr(250) & "StaticValue:5:X"}, Fields.CheckedItems.Cast(Of String))
 
         ' Each format option but "don't format" shows the format string; Apply keeps it for the field.
-        Fields.SelectedIndex = 1
+        Fields.SelectedIndex = 2
         For Each Choice In {"optFormatField_Number", "optFormatField_Text", "optFormatField_Date"}
             Part(Wizard, "optDontFormatField").Checked = True
             Assert.False(Part(Wizard, "pnlFieldFormatting").Visible)
@@ -233,7 +235,7 @@ Public Class WizardPagesTests
         Next
         Part(Wizard, "txtFieldFormatString").Text = "yyyy"
         Click(Wizard, "lnkSaveFieldFormatting")
-        Dim Saved = CType(Part(Wizard, "colFieldFormatting"), Microsoft.VisualBasic.Collection)(Chr(250) & "StaticValue:0:X")
+        Dim Saved = CType(Part(Wizard, "colFieldFormatting"), Microsoft.VisualBasic.Collection)("ScanDateTime")
         Assert.Equal({"3", "yyyy"}, {CStr(Saved.intFormat), Saved.FormatString})
         Wizard.Close()
     End Sub
@@ -271,7 +273,6 @@ Public Class WizardPagesTests
     <Fact>
     Public Sub SortFieldsAreAddedMovedAndRemoved()
         Dim Wizard = Named(ScanFileSourceTests.MakeArchive())
-        Part(Wizard, "lstExportFields").Items.Add("Invoice", True)
         GoTo_(Wizard, 11)
         ' ScanFile doesn't sort: the panel is shown as for a source with multi-field sorting.
         Part(Wizard, "pnlSorting").Visible = True
@@ -299,7 +300,6 @@ Public Class WizardPagesTests
     Public Sub SearchGridTakesExactListAndRangeCriteria()
         Dim Root = ScanFileSourceTests.MakeArchive()
         Dim Wizard = Named(Root)
-        Part(Wizard, "lstExportFields").Items.Add("Invoice", True)
         GoTo_(Wizard, 11)
         Dim Grid = CType(Part(Wizard, "DataGridView1"), DataGridView)
         Assert.Equal({"Invoice", "Customer"}, Grid.Rows.Cast(Of DataGridViewRow).Select(Function(R) R.Cells(0).Value))
