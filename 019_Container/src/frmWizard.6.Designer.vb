@@ -1144,7 +1144,7 @@ Partial Class frmWizard
         Me.lnkUpdateNamePart.TabIndex = 9
         Me.lnkUpdateNamePart.TabStop = True
         Me.lnkUpdateNamePart.Text = "Update"
-        Me.lnkUpdateNamePart.TextAlign = System.Drawing.ContentAlignment.TopRight
+        Me.lnkUpdateNamePart.TextAlign = System.Drawing.ContentAlignment.TopLeft
         Me.lnkUpdateNamePart.UseCompatibleTextRendering = True
         '
         'boxImageNamePartFormat
@@ -1406,7 +1406,7 @@ Partial Class frmWizard
         Me.lnkAddStaticField.TabIndex = 3
         Me.lnkAddStaticField.TabStop = True
         Me.lnkAddStaticField.Text = "Add Static Value"
-        Me.lnkAddStaticField.TextAlign = System.Drawing.ContentAlignment.TopRight
+        Me.lnkAddStaticField.TextAlign = System.Drawing.ContentAlignment.TopLeft
         '
         'lnkMoveExportField_Down
         '
@@ -1494,7 +1494,7 @@ Partial Class frmWizard
         Me.lnkSaveFieldFormatting.TabIndex = 11
         Me.lnkSaveFieldFormatting.TabStop = True
         Me.lnkSaveFieldFormatting.Text = "Apply"
-        Me.lnkSaveFieldFormatting.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.lnkSaveFieldFormatting.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.lnkSaveFieldFormatting.UseCompatibleTextRendering = True
         '
         'pnlFieldFormatting
