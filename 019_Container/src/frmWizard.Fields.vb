@@ -97,14 +97,4 @@ Partial Public Class frmWizard
         lstFolderNamingParts.Items.Clear()
     End Sub
 
-    ''' <summary>
-    ''' The export run. It is not written yet: a run started from Finish is logged and ended as
-    ''' canceled, and nothing is exported.
-    ''' </summary>
-    Private Sub ProcessConversion()
-        LogEvent("ERROR: The export run (ProcessConversion) is not written yet. Nothing was exported.", LogLevel.ErrorOnly)
-        ShouldExit = True
-        ConversionThreadDone()
-    End Sub
-
 End Class

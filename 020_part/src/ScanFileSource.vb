@@ -129,12 +129,13 @@ Public Class ScanFileSource
                                 i = Mid(Temp, 11, InStr(11, Temp, "=") - 11)
                                 FieldProperties(i).FieldID = i
                                 FieldProperties(i).Name = FieldValue
+                                ' Query searches the ini fields' columns, so the host offers them.
+                                FieldProperties(i).Searchable = True
                                 ' Search table columns are numbered one higher than the ini
                                 ' fields, so field 3 reads column Field4. LoadDoc matches columns
                                 ' to fields through this name, ignoring case.
                                 FieldProperties(i).InternalName = "Field" & (i + 1).ToString
-                                ' Query takes exact values, lists and ranges on these columns.
-                                FieldProperties(i).Searchable = True
+                                ' Its Query also takes lists and ranges on these columns.
                                 FieldProperties(i).SupportsListSearch = True
                                 FieldProperties(i).SupportsRangeSearch = True
                             End If
