@@ -505,11 +505,4 @@ Check4History:
 
     Private WithEvents ImportControl As MigrationMaster.SourceModel
 
-    ''' <summary>
-    ''' The source plug-in's log lines go into this program's log.
-    ''' </summary>
-    Private Sub ImportControl_LogEvent(ByRef Message As String) Handles ImportControl.LogEvent
-        LogEvent(Message)
-    End Sub
-
 End Class

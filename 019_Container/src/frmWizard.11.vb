@@ -19,13 +19,6 @@ Partial Public Class frmWizard
 
     Private WithEvents ExportControl As ExportModel
 
-    ''' <summary>
-    ''' The export plug-in's log lines go into this program's log.
-    ''' </summary>
-    Private Sub ExportControl_LogEvent(ByVal Message As String) Handles ExportControl.LogEvent
-        LogEvent(Message)
-    End Sub
-
 #Region "File/Folder information/generation"
 
     ''' <summary>
