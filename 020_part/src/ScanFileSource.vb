@@ -135,6 +135,9 @@ Public Class ScanFileSource
                                 ' fields, so field 3 reads column Field4. LoadDoc matches columns
                                 ' to fields through this name, ignoring case.
                                 FieldProperties(i).InternalName = "Field" & (i + 1).ToString
+                                ' Its Query also takes lists and ranges on these columns.
+                                FieldProperties(i).SupportsListSearch = True
+                                FieldProperties(i).SupportsRangeSearch = True
                             End If
                         ElseIf Left(Temp, 12) = "Length Field" Then
                             If Not Trim(FieldValue) = "" Then
@@ -536,13 +539,11 @@ Public Class ScanFileSource
     Public Function GetIndexValues(Optional ByVal VersionID As Long = 1) As String() Implements SourceModel.GetIndexValues
         Dim retVal() As String
         Try
-            ' There is one entry per slot, 65 in all rather than GetFieldCount, in slot order.
+            ' There is one entry per field, in field order, as GetFieldCount counts them.
             ' After an exception the partly filled array, or Nothing, is returned.
-            ReDim retVal(FieldProperties.Length - 1)
-            Dim i As Integer = 0
-            For Each Field As FieldFormat In FieldProperties
-                retVal(i) = Field.Value
-                i += 1
+            ReDim retVal(_FieldCount - 1)
+            For i As Integer = 0 To _FieldCount - 1
+                retVal(i) = FieldProperties(i).Value
             Next
         Catch ex As Exception
         End Try
