@@ -104,6 +104,7 @@ Partial Public Class frmWizard
                 RunQuery()
             Loop
 
+            _ExportProgress = ResultCount
             _CurrentStage = "Ending export"
             ExportControl.EndProcessing()
             If optStoreHistory.Checked AndAlso DocHistory IsNot Nothing Then
@@ -116,6 +117,8 @@ Partial Public Class frmWizard
             For Each Converter As Converter_Interface In Converted.Values
                 UnloadObject(Converter)
             Next
+            ' The status shows the run's last counts before it stops updating.
+            Me.Invoke(New EventHandler(AddressOf Timer2_Tick), Me, EventArgs.Empty)
             bIsProcessing = False
             ConversionThreadDone()
             ' An unattended run ends the program once the export is done.
