@@ -18,7 +18,7 @@ Public Class ExportRunTests
     ''' <summary>
     ''' Writes a definition: the ScanFile source on the archive, the text export into IndexFile,
     ''' files named Invoice_page, folders Customer_pages_record, TIF pages converted to PNG, the
-    ''' enhancement rule, and history that re-exports nothing.
+    ''' enhancement rule, OCR text beside the pages, and history that re-exports nothing.
     ''' </summary>
     Private Shared Sub SaveDefinition(ByVal Name As String, ByVal Archive As String, ByVal Output As String, ByVal IndexFile As String, ByVal Rule As String)
         Dim Definition = Path.Combine(Folder, "definitions", Name)
@@ -28,6 +28,7 @@ Public Class ExportRunTests
         File.WriteAllLines(Definition & ".main", {"Migration Master Premium Settings File. Version 1.0",
             "SourceModel:BelmeTec - ScanFile 2000\2003 Interface.", "ExportModel:BelmeTec - Text File Export",
             "CreateMediaFolders:False", "ContinueOnErrors: False", "OutputFolder:" & Output,
+            "CreateOCR:True", "OCRLanguage:14,English", "OCRExportFormat:Text - Windows", "OCRExtension:.txt",
             "NamingPartCount:3", "NamingPart:0|Type|3", "NamingPart:0|FieldID|Source: Invoice", "NamingPart:0|FormatString|",
             "NamingPart:1|Type|4", "NamingPart:1|Value|_", "NamingPart:1|FormatString|",
             "NamingPart:2|Type|1", "NamingPart:2|Format|1", "NamingPart:2|FormatString|000",
@@ -153,9 +154,10 @@ Public Class ExportRunTests
         Assert.Contains("Export ended. Documents: 2, pages: 3, errors: 0, skipped via history: 0.", Log1)
         ' Smith (result 1) has two pages, Smithers (result 2) one; Miller is not matched.
         Dim Files = Directory.GetFiles(Output, "*", SearchOption.AllDirectories).Select(Function(F) F.Substring(Output.Length + 1)).OrderBy(Function(F) F).ToArray
-        Assert.Equal({"Smith_2_1/1001_001.png", "Smith_2_1/1001_002.png", "Smithers_1_2/1003_001.png"}, Files)
+        Assert.Equal({"Smith_2_1/1001_001.png", "Smith_2_1/1001_001.txt", "Smith_2_1/1001_002.png", "Smith_2_1/1001_002.txt",
+                      "Smithers_1_2/1003_001.png", "Smithers_1_2/1003_001.txt"}, Files)
         ' The rule turned the pages wider than 150 pixels (200 x 50, 300 x 50) only.
-        Dim Widths = Files.Select(Function(F)
+        Dim Widths = Files.Where(Function(F) F.EndsWith(".png")).Select(Function(F)
                                       Using Page = Image.FromFile(Path.Combine(Output, F))
                                           Return Page.Width
                                       End Using

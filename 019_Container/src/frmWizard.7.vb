@@ -76,64 +76,11 @@ Partial Public Class frmWizard
                     Case "dot matrix" : .TextType = TEXT_TYPE.TEXT_DOT_MATRIX
                 End Select
 
-                ' The language code is the text before the first comma; for example, "5,Spanish"
-                ' selects "5". Text without a comma makes Substring throw, which ends the whole
-                ' run through the outer Catch. Codes not listed here leave the engine's language
-                ' unchanged.
-                Select Case txtOcr_Language.Text.Substring(0, txtOcr_Language.Text.IndexOf(","))
-                    Case "0" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_ENGLISH
-                    Case "1" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_FRENCH
-                    Case "2" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_GERMAN
-                    Case "3" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_ITALIAN
-                    Case "4" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_PORTUGUESE
-                    Case "5" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_SPANISH
-                    Case "6" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_JAPANESE
-                    Case "7" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_KOREAN
-                    Case "8" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_CHINESE_SIMPLIFIED
-                    Case "9" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_CHINESE_TRADITIONAL
-                    Case "10" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_DANISH
-                    Case "11" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_DUTCH
-                    Case "12" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_NORWEGIAN
-                    Case "13" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_SWEDISH
-                    Case "14" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_FINNISH
-                    Case "15" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_GREEK
-                    Case "16" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_TURKISH
-                    Case "17" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_CROATIAN
-                    Case "18" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_POLISH
-                    Case "19" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_RUSSIAN
-                    Case "20" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_CZECH
-                    Case "21" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_HUNGARIAN
-                    Case "22" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_SLOVAK
-                    Case "23" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_ROMANIAN
-                    Case "24" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_ESTONIAN
-                    Case "25" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_SLOVENIAN
-                    Case "26" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_LATVIAN
-                    Case "27" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_LITHUANIAN
-                    Case "28" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_BULGARIAN
-                    Case "29" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_SERBIAN_CYRILLIC
-                    Case "30" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_SERBIAN_LATIN
-                    Case "31" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_UKRAINIAN
-                    Case "32" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_BELARUSSIAN
-                    Case "33" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_ALBANIAN
-                    Case "34" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_FARSI
-                    Case "38" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_THAI
-                    Case "39" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_BENGALI
-                    Case "40" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_ARMENIAN
-                    Case "43" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_DEVANAGARI
-                    Case "44" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_ESPERANTO
-                    Case "45" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_FAEROESE
-                    Case "46" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_INDONESIAN
-                    Case "48" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_MALAY
-                    Case "49" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_FRISIAN
-                    Case "50" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_BASQUE
-                    Case "52" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_TATAR
-                    Case "53" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_GAELIC
-                    Case "54" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_BRETON
-                    Case "55" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_LUSATIAN
-                    Case "56" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_CATALAN
-                    Case "57" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_GALICIAN
-                    Case "59" : .RecognitionLanguage = RECOGNITION_LANGUAGE.RL_WELSH
-                End Select
+                ' The language code is the text before the first comma, the engine's own number
+                ' for the language named after it; for example, "14,English" selects English. Text
+                ' without a comma makes Substring throw, which ends the whole run through the outer
+                ' Catch.
+                .RecognitionLanguage = CType(CInt(txtOcr_Language.Text.Substring(0, txtOcr_Language.Text.IndexOf(","))), RECOGNITION_LANGUAGE)
                 .LayoutType = PAGE_LAYOUT_TYPE.PLT_COLUMN
                 .TextType = TEXT_TYPE.TEXT_MACHINEPRINTED
                 .EmptyLineBetweenParagraphs = True

@@ -196,7 +196,8 @@ Partial Public Class frmWizard
         Dim DocFiles As New List(Of String)
         For Version As Long = FirstVersion To Versions
             Dim DocFolder As String = Nothing
-            Dim Files() As Objects.File = ExportPages(Version, Converted, ConvertTo, DocFolder, DocFiles)
+            ' An index change alone goes without the pages.
+            Dim Files() As Objects.File = If(Attach = "INDEX", New Objects.File() {}, ExportPages(Version, Converted, ConvertTo, DocFolder, DocFiles))
             If Files Is Nothing Then Exit Sub
             Dim Indexes() As FieldFormat = BuildIndexes(DocID, Values, Files)
             Dim Done As Boolean
@@ -335,18 +336,6 @@ Partial Public Class frmWizard
                 Entry.TextFileName = Native
                 _MediaSize += New IO.FileInfo(Entry.ImageFileName).Length / 1048576.0
 
-                If optCreateOCR.Checked AndAlso IsImage AndAlso Entry.SubPage = 0 Then
-                    _CurrentStage = "OCR of page " & Page.ToString
-                    Dim OcrFile As String = CreateOCR(Entry.ImageFileName)
-                    If OcrFile IsNot Nothing AndAlso optOnlyReleaseOcrVersion.Checked Then
-                        SafeDelete(Entry.ImageFileName)
-                        Entry.ImageFileName = OcrFile
-                        Entry.FileType = If(OcrFile.ToLower.EndsWith(".pdf"), FileType.PDF, FileType.Text)
-                    ElseIf OcrFile IsNot Nothing Then
-                        Entry.TextFileName = OcrFile
-                    End If
-                End If
-
                 If Not ExportControl.SupportFileType(Entry.FileType) Then Throw New Exception("The export takes no " & Entry.FileType.ToString & " files.")
                 Files.Add(Entry)
             Catch ex As Exception
@@ -359,6 +348,27 @@ Partial Public Class frmWizard
                 End If
             End Try
         Next
+
+        ' Each image file once all its pages are in: its OCR text goes beside it, or in its place.
+        If optCreateOCR.Checked Then
+            For Each Image As String In Files.Where(Function(F) F.FileType = FileType.Image).Select(Function(F) F.ImageFileName).Distinct.ToList
+                _CurrentStage = "OCR of " & Image
+                Dim OcrFile As String = CreateOCR(Image)
+                If OcrFile Is Nothing Then Continue For
+                If optOnlyReleaseOcrVersion.Checked Then SafeDelete(Image)
+                For i As Integer = 0 To Files.Count - 1
+                    If Files(i).ImageFileName <> Image Then Continue For
+                    Dim Entry As Objects.File = Files(i)
+                    If optOnlyReleaseOcrVersion.Checked Then
+                        Entry.ImageFileName = OcrFile
+                        Entry.FileType = If(OcrFile.ToLower.EndsWith(".pdf"), FileType.PDF, FileType.Text)
+                    Else
+                        Entry.TextFileName = OcrFile
+                    End If
+                    Files(i) = Entry
+                Next
+            Next
+        End If
         Return Files.ToArray
     End Function
 
@@ -512,10 +522,8 @@ Partial Public Class frmWizard
         Value = Value.Replace("{%COMPUTERNAME%}", Environment.MachineName)
         Value = Value.Replace("{%DOCID%}", DocID)
         Value = Value.Replace("{%RECORDNUMBER%}", intResultCount.ToString)
-        If Files.Length > 0 Then
-            Value = Value.Replace("{%FILENAME%}", Files(0).ImageFileName)
-            Value = Value.Replace("{%OCRFILENAME%}", "" & Files(0).TextFileName)
-        End If
+        Value = Value.Replace("{%FILENAME%}", If(Files.Length > 0, Files(0).ImageFileName, ""))
+        Value = Value.Replace("{%OCRFILENAME%}", If(Files.Length > 0, Files(0).TextFileName, ""))
         Return Value
     End Function
 
