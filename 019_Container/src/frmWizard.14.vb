@@ -545,7 +545,12 @@ Partial Public Class frmWizard
     ''' </summary>
     Private Shared Sub CopySourceFile()
         CurrentPageThreadData.ThreadCompleted = False
-        CurrentPageThreadData.ImportControl.CopyResultImage(CurrentPageThreadData.Page, CurrentPageThreadData.DocFilename, CurrentPageThreadData.FileType, CurrentPageThreadData.Version)
+        ' A copy the source reports as failed writes no file to wait for.
+        If Not CurrentPageThreadData.ImportControl.CopyResultImage(CurrentPageThreadData.Page, CurrentPageThreadData.DocFilename, CurrentPageThreadData.FileType, CurrentPageThreadData.Version) Then
+            CurrentPageThreadData.RetValue = False
+            CurrentPageThreadData.ThreadCompleted = True
+            Exit Sub
+        End If
         ' The loop ends once the file exists or can be opened. RetValue then records whether it
         ' exists.
         Do While My.Computer.FileSystem.FileExists(CurrentPageThreadData.DocFilename) = False AndAlso _
