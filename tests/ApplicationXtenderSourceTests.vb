@@ -12,7 +12,7 @@ Public Class ApplicationXtenderSourceTests
 
     ''' <summary>A database with application APP1 (Name, Number) and three documents:
     ''' 1 ACME (one page), 2 Bolt (a two-page TIFF, one object), 3 Cog (two single-page objects).</summary>
-    Private Shared Function MakeDatabase(ByRef ObjDir As String) As String
+    Friend Shared Function MakeDatabase(ByRef ObjDir As String) As String
         Dim Root = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "ax" & Guid.NewGuid.ToString("N"))).FullName
         Dim Page = Path.Combine(Root, "p.tif"), Two = Path.Combine(Root, "two.tif")
         Using B As New Bitmap(40, 30) : B.Save(Page, Imaging.ImageFormat.Tiff) : End Using
@@ -59,7 +59,7 @@ Public Class ApplicationXtenderSourceTests
     End Function
 
     ''' <summary>The connect panel filled as a user does: Access driver, the file, Get Apps, the application.</summary>
-    Private Shared Function ConnectDirect(ByVal Db As String, ByRef Panel As Panel) As SourceModel
+    Friend Shared Function ConnectDirect(ByVal Db As String, ByRef Panel As Panel) As SourceModel
         Dim Source = LoadSource("ApplicationXtenderDbaseDirect.dll", Panel)
         Ctl(Panel, "lstDriver").Text = "Microsoft Access"
         Ctl(Panel, "txtServer").Text = Db

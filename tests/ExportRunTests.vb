@@ -1,4 +1,6 @@
+Imports System.Drawing.Imaging
 Imports System.IO
+Imports System.Reflection
 Imports BelmeTec.ImageConversionAndEnhancements
 Imports Container
 Imports Microsoft.Win32
@@ -8,7 +10,10 @@ Imports Xunit
 ''' The export run as the program does it: Container.exe loads a saved definition through the
 ''' wizard, Finish starts ProcessConversion, and the pages of a ScanFile archive land converted,
 ''' enhanced, named and foldered in the output folder with their index file and history.
+''' The run's other branches go through the wizard in this process. A run sets the program's
+''' shared ShouldExit, which non-image printing also reads: those tests run apart from these.
 ''' </summary>
+<Collection("Export run")>
 Public Class ExportRunTests
 
     Private Shared ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
@@ -18,14 +23,15 @@ Public Class ExportRunTests
     ''' <summary>
     ''' Writes a definition: the ScanFile source on the archive, the text export into IndexFile,
     ''' files named Invoice_page, folders Customer_pages_record, TIF pages converted to PNG, the
-    ''' enhancement rule, OCR text beside the pages, and history that re-exports nothing.
+    ''' enhancement rule, OCR text beside the pages, and history that re-exports nothing. Each
+    ''' option "Key:value" takes the place of the key's lines; "Key:" alone drops them.
     ''' </summary>
-    Private Shared Sub SaveDefinition(ByVal Name As String, ByVal Archive As String, ByVal Output As String, ByVal IndexFile As String, ByVal Rule As String)
+    Friend Shared Sub SaveDefinition(ByVal Name As String, ByVal Archive As String, ByVal Output As String, ByVal IndexFile As String, ByVal Rule As String, ByVal ParamArray Options() As String)
         Dim Definition = Path.Combine(Folder, "definitions", Name)
         Directory.CreateDirectory(Path.GetDirectoryName(Definition))
         File.WriteAllLines(Definition & ".source", {"::BelmeTec::ScanFile2000\2003::v1.0", "Path:" & Archive, "Always:False", "Folder:" & Directory.GetDirectories(Archive)(0)})
         File.WriteAllLines(Definition & ".dest", {"::BelmeTec::BasicIndexExport", "1.1.0", "", "0", "0", "1", "1", "(PIPE)", IndexFile, "False"})
-        File.WriteAllLines(Definition & ".main", {"Migration Master Premium Settings File. Version 1.0",
+        Dim Main = {"Migration Master Premium Settings File. Version 1.0",
             "SourceModel:BelmeTec - ScanFile 2000\2003 Interface.", "ExportModel:BelmeTec - Text File Export",
             "CreateMediaFolders:False", "ContinueOnErrors: False", "OutputFolder:" & Output,
             "CreateOCR:True", "OCRLanguage:14,English", "OCRExportFormat:Text - Windows", "OCRExtension:.txt",
@@ -39,7 +45,11 @@ Public Class ExportRunTests
             "ConverterOption:BELMETEC - STANDARD IMAGE CONVERSIONS:TIF:PNG:DontConvert=True",
             "ExportField:Invoice", "ExportField:Customer", "ExportField:" & Chr(250) & "StaticValue:5:{%FILENAME%}",
             "ExportFieldFormat:Customer|Trimming|1", "ExportFieldFormat:Customer|TrimLength|3",
-            "StoreHistory:True", "History_Reexport:None"})
+            "StoreHistory:True", "History_Reexport:None"}
+        Dim Key = Function(Line As String) Line.Split(":"c)(0) & ":"
+        Dim Given = Options.ToLookup(Key)
+        Dim Lines = Main.Where(Function(L, I) Not Given.Contains(Key(L)) OrElse Array.FindIndex(Main, Function(M) Key(M) = Key(L)) = I).SelectMany(Function(L) If(Given.Contains(Key(L)), Given(Key(L)), {L}))
+        File.WriteAllLines(Definition & ".main", Lines.Concat(Options.Where(Function(O) Not Main.Any(Function(M) Key(M) = Key(O)))).Where(Function(L) Not L.EndsWith(":")))
     End Sub
 
     ''' <summary>
@@ -174,6 +184,142 @@ Public Class ExportRunTests
         Dim Recorded = History.GetHistoryItems().Single(Function(H) H.Name IsNot Nothing)
         History.Dispose()
         Assert.Equal({"accounts", "2", "3", "True"}, {Recorded.Name.Trim, Recorded.totalDocs.ToString, Recorded.TotalPages.ToString, Recorded.Completed.ToString})
+    End Sub
+
+    ''' <summary>
+    ''' A definition made by SaveDefinition on the archive, output in Archive\Out and the index
+    ''' file Archive\index.txt; no OCR, rule or history unless Options say otherwise.
+    ''' </summary>
+    Private Shared Function Define(ByVal Archive As String, ByVal ParamArray Options() As String) As String
+        Dim Name = "RunTest" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        SaveDefinition(Name, Archive, Path.Combine(Archive, "Out"), Path.Combine(Archive, "index.txt"), Nothing, {"CreateOCR:False", "StoreHistory:False", "EnhancementRules:", "EnhancementRule:"}.Concat(Options).ToArray)
+        Return Name
+    End Function
+
+    ''' <summary>
+    ''' A new wizard, set up as clsStartup.Main sets it, loads the definition (then removed) and
+    ''' shows the search frame; Setup does what the user does there, and Finish runs the export
+    ''' until it ends. Every message shown is answered OK and returned.
+    ''' </summary>
+    Private Shared Function RunWizard(ByVal Name As String, ByVal History As clsHistory, ByVal Setup As Action(Of frmWizard)) As List(Of String)
+        Dim Wizard = ExportHistoryTests.NewWizard(), Messages As New List(Of String)
+        Dim Flags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic
+        GetType(clsStartup).GetField("MasterForm", Flags).SetValue(Nothing, Wizard)
+        If GetType(clsStartup).GetField("myGc", Flags).GetValue(Nothing) Is Nothing Then GetType(clsStartup).GetField("myGc", Flags).SetValue(Nothing, New GarbageCollector.GarbageCollector(Path.Combine(Folder, "temp"), 90))
+        GetType(frmWizard).GetProperty("DocHistory", Flags).SetValue(Wizard, History, Nothing)
+        Wizard.Show()
+        Dim Reply = Sub(Dialog As Form) Dialog.Invoke(Sub() Messages.Add(WizardPagesTests.Answer(Dialog, DialogResult.OK)))
+        Try
+            WizardPagesTests.Answering(Reply, Sub() Assert.True(Wizard.LoadExportDefinition(Name)))
+        Finally
+            For Each Saved In Directory.GetFiles(Path.Combine(Folder, "definitions"), Name & ".*")
+                File.Delete(Saved)
+            Next
+        End Try
+        GetType(frmWizard).GetField("CurrentFrame", Flags).SetValue(Wizard, 11S)
+        GetType(frmWizard).GetMethod("ShowFrame", Flags).Invoke(Wizard, Nothing)
+        Setup(Wizard)
+        WizardPagesTests.Answering(Reply, Sub()
+                                              WizardPagesTests.Click(Wizard, "btnFinish")
+                                              Dim Run = CType(WizardPagesTests.Part(Wizard, "ConversionThread"), Threading.Thread)
+                                              Do While Run.IsAlive
+                                                  Application.DoEvents()
+                                                  Threading.Thread.Sleep(5)
+                                              Loop
+                                          End Sub)
+        Wizard.Close()
+        Return Messages
+    End Function
+
+    ''' <summary>The files under a folder, as relative paths with "/".</summary>
+    Private Shared Function Listed(ByVal Root As String) As String()
+        Return Directory.GetFiles(Root, "*", SearchOption.AllDirectories).Select(Function(F) F.Substring(Root.Length + 1)).OrderBy(Function(F) F).ToArray
+    End Function
+
+    Private Shared Function FirstValues(ByVal IndexFile As String) As String()
+        Return File.ReadAllLines(IndexFile).Where(Function(L) L.Length > 0).Select(Function(L) L.Split("|"c)(0)).ToArray
+    End Function
+
+    ''' <summary>
+    ''' Media folders of the smallest size (10 MB) over a list file mapped to Invoice and queried
+    ''' two items a batch: Smith's 10 MB page fills Disc 001, so the next documents go to Disc 002,
+    ''' and the index file with them, also for Miller, who has no page to make the folder.
+    ''' </summary>
+    <Fact>
+    Public Sub MediaFoldersFillUpWhileAListFileIsQueriedBatchByBatch()
+        Dim Archive = ScanFileSourceTests.MakeArchive()
+        Using Page As New Bitmap(1900, 1900, PixelFormat.Format24bppRgb)
+            Dim Bits = Page.LockBits(New Rectangle(0, 0, 1900, 1900), ImageLockMode.WriteOnly, PixelFormat.Format24bppRgb)
+            Dim Noise(Bits.Stride * 1900 - 1) As Byte
+            Call New Random(1).NextBytes(Noise)
+            Runtime.InteropServices.Marshal.Copy(Noise, 0, Bits.Scan0, Noise.Length)
+            Page.UnlockBits(Bits)
+            Page.Save(Directory.GetFiles(Archive, "00000007.tif", SearchOption.AllDirectories)(0), ImageFormat.Tiff)
+        End Using
+        Dim ListFile = Path.Combine(Archive, "ids.txt")
+        File.WriteAllLines(ListFile, {"1003", "1001", "", "1002"})
+        RunWizard(Define(Archive, "ConverterOption:", "CreateMediaFolders:True", "MediaFolderSize:10"), Nothing,
+                  Sub(Wizard) WizardPagesTests.Answering(Sub(Dialog)
+                                                             WizardPagesTests.Part(Dialog, "txtFilename").Text = ListFile
+                                                             WizardPagesTests.Part(Dialog, "txtFieldName").Text = "Invoice"
+                                                             WizardPagesTests.Part(Dialog, "txtBatchSize").Value = 2D
+                                                             Dialog.DialogResult = DialogResult.OK
+                                                         End Sub, Sub() WizardPagesTests.Click(Wizard, "cmdMapListFile")))
+
+        ' Batch 1 (1003, 1001) finds Smith and Smithers, result 2; batch 2 (1002) Miller.
+        Dim Output = Path.Combine(Archive, "Out")
+        Assert.Equal({"Disc 001/Smith_2_1/1001_001.tif", "Disc 001/Smith_2_1/1001_002.tif", "Disc 002/index.txt", "Disc 002/Smithers_1_2/1003_001.tif"}, Listed(Output))
+        Assert.Equal({"1001"}, FirstValues(Path.Combine(Archive, "index.txt")))
+        Assert.Equal({"1003", "1002"}, FirstValues(Path.Combine(Output, "Disc 002", "index.txt")))
+    End Sub
+
+    ''' <summary>
+    ''' The ApplicationXtender source keeps pages as object files (.bin): exported by a list of
+    ''' unique document IDs, in its order, the TIFF pages are converted to PNG and named as such.
+    ''' </summary>
+    <Fact>
+    Public Sub ObjectFilePagesAreConvertedAndNamedAsImagesInAUniqueIdRun()
+        Dim Objects As String = Nothing, Panel As Panel = Nothing
+        Dim Db = ApplicationXtenderSourceTests.MakeDatabase(Objects)
+        Dim Root = Path.GetDirectoryName(Db)
+        Dim Name = Define(Root, "SourceModel:ApplicationXtender-Database Direct", "ExportField:Name", "ExportField:Number", "ExportFieldFormat:",
+            "NamingPartCount:2", "NamingPart:0|Type|3", "NamingPart:0|FieldID|Source: Number", "NamingPart:0|FormatString|",
+            "NamingPart:1|Type|1", "NamingPart:1|Format|1", "NamingPart:1|FormatString|_0",
+            "FolderPartCount:1", "FolderPart:0|Type|3", "FolderPart:0|FieldID|Source: Name", "FolderPart:0|FormatString|")
+        Dim Source = ApplicationXtenderSourceTests.ConnectDirect(Db, Panel)
+        Assert.True(Source.SaveSettings(Path.Combine(Folder, "definitions", Name & ".source")))
+        Source.Disconnet()
+        RunWizard(Name, Nothing, Sub(Wizard)
+                                     WizardPagesTests.Click(Wizard, "cmdSwitchToUniqueIDSearch")
+                                     Dim Ids = CType(WizardPagesTests.Part(Wizard, "lstUniqueDocIDsToProcess"), MigrationMaster.SmartListbox)
+                                     Ids.Add("APP1:1:3")
+                                     Ids.Add("APP1:1:1")
+                                 End Sub)
+        Assert.Equal({"ACME/1001_1.png", "Cog/2003_1.png", "Cog/2003_2.png"}, Listed(Path.Combine(Root, "Out")))
+        Assert.Equal({"Cog|2003", "ACME|1001"}, File.ReadAllLines(Path.Combine(Root, "index.txt")).Where(Function(L) L.Length > 0))
+    End Sub
+
+    ''' <summary>
+    ''' History re-exports modified documents by their pages: after Smithers gains a page, the
+    ''' second run exports him again and skips the others.
+    ''' </summary>
+    <Fact>
+    Public Sub ModifiedDocumentIsExportedAgainByItsPages()
+        Dim Archive = ScanFileSourceTests.MakeArchive()
+        Dim History As clsHistory = Nothing
+        WizardPagesTests.Answering(Sub(Dialog) Dialog.DialogResult = DialogResult.Yes, Sub() History = New clsHistory("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Archive, "history.mdb") & ";"))
+        Dim Options = {"ConverterOption:", "StoreHistory:True", "History_Reexport:Modified", "Rexport_On:Pages:True"}
+        Dim Named As Action(Of frmWizard) = Sub(Wizard) WizardPagesTests.Part(Wizard, "txtHistoryName").Text = "Accounts"
+        RunWizard(Define(Archive, Options), History, Named)
+        Dim Con As New ADODB.Connection
+        Con.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Archive, "Accounts.scf", "scfdata.mdb"))
+        Con.Execute("insert into Images values (3, 7)")
+        Con.Close()
+        RunWizard(Define(Archive, Options), History, Named)
+        History.Dispose()
+
+        Assert.Equal({"Smith_2_1/1001_001.tif", "Smith_2_1/1001_002.tif", "Smithers_1_3/1003_001.tif", "Smithers_2_3/1003_001.tif", "Smithers_2_3/1003_002.tif"}, Listed(Path.Combine(Archive, "Out")))
+        Assert.Equal({"1001", "1002", "1003", "1003"}, FirstValues(Path.Combine(Archive, "index.txt")))
     End Sub
 
 End Class

@@ -6,6 +6,7 @@ Imports Xunit
 ''' the TIFF Image Printer, and the TIFF it waits for holds the page's text (read back by tesseract).
 ''' The printer, Word, Excel, SumatraPDF and the spooler are the stand-ins in stubs\.
 ''' </summary>
+<Collection("Export run")>
 Public Class NonImagePrintingTests
     Private ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "nip" & Guid.NewGuid.ToString("N"))).FullName
 

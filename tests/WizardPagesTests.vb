@@ -22,7 +22,7 @@ Public Class WizardPagesTests
     End Function
 
     ''' <summary>A control or field of the wizard (or of a form or module), Friend or Private.</summary>
-    Private Shared Function Part(Owner As Object, Name As String) As Object
+    Friend Shared Function Part(Owner As Object, Name As String) As Object
         Dim T = If(TypeOf Owner Is Type, CType(Owner, Type), Owner.GetType)
         Dim Flags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public
         Dim Prop = T.GetProperty(Name, Flags)
@@ -31,7 +31,7 @@ Public Class WizardPagesTests
     End Function
 
     ''' <summary>A click on a link, button or menu item of the wizard, as the user makes it.</summary>
-    Private Shared Sub Click(Owner As Object, Name As String)
+    Friend Shared Sub Click(Owner As Object, Name As String)
         Dim Target = Part(Owner, Name)
         If TypeOf Target Is LinkLabel Then
             GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Target, {New LinkLabelLinkClickedEventArgs(CType(Target, LinkLabel).Links(0))})
@@ -43,7 +43,7 @@ Public Class WizardPagesTests
     End Sub
 
     ''' <summary>While Job runs, each dialog the program opens is handed once to Answer.</summary>
-    Private Shared Sub Answering(Answer As Action(Of Form), Job As Action)
+    Friend Shared Sub Answering(Answer As Action(Of Form), Job As Action)
         Dim Seen As New HashSet(Of Form)
         Dim Clock As New Timer With {.Interval = 200}
         AddHandler Clock.Tick, Sub()
@@ -60,7 +60,7 @@ Public Class WizardPagesTests
     End Sub
 
     ''' <summary>The text of a message box, answered with Result.</summary>
-    Private Shared Function Answer(Dialog As Form, Result As DialogResult) As String
+    Friend Shared Function Answer(Dialog As Form, Result As DialogResult) As String
         Dialog.DialogResult = Result
         Dim Text = Dialog.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
         If Text IsNot Nothing Then Return CStr(Text.GetValue(Dialog))

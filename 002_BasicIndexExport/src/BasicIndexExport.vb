@@ -130,10 +130,10 @@ Public Class BasicIndexExport
             If bFileOpen Then
                 FileClose(intOutHandle)
                 bFileOpen = False
-                ' Keeps only the file-name part of the path, including its leading backslash, and
-                ' places it under FolderPath. A name with no backslash makes LastIndexOf return
-                ' -1, and Substring then throws into the Catch below.
-                strLastFileName = strLastFileName.Substring(strLastFileName.LastIndexOf("\"))
+                ' Keeps only the file-name part of the path, including its leading separator ("\" or
+                ' this system's "/"), and places it under FolderPath. A name with no separator makes
+                ' LastIndexOfAny return -1, and Substring then throws into the Catch below.
+                strLastFileName = strLastFileName.Substring(strLastFileName.LastIndexOfAny("\/".ToCharArray))
                 strLastFileName = FolderPath.TrimEnd("\"c) & "\" & strLastFileName
 
             End If

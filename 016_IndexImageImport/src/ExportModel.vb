@@ -339,10 +339,10 @@ Public Class ExportModel
                                    ByVal MediaID As Integer) As Boolean Implements MigrationMaster.ExportModel.NewMediaFolder
         Try
             ' Only the path used for later appends changes. No file is moved, and lines already
-            ' written stay where they were. The kept name includes its leading backslash. A stored
-            ' path with no backslash, such as the empty one left by Disconnect, makes
-            ' Substring(-1) throw, so this returns False.
-            strLastFileName = strLastFileName.Substring(strLastFileName.LastIndexOf("\"))
+            ' written stay where they were. The kept name includes its leading separator ("\" or
+            ' this system's "/"). A stored path with no separator, such as the empty one left by
+            ' Disconnect, makes Substring(-1) throw, so this returns False.
+            strLastFileName = strLastFileName.Substring(strLastFileName.LastIndexOfAny("\/".ToCharArray))
             strLastFileName = FolderPath.TrimEnd("\") & "\" & strLastFileName
             Return True
         Catch ex As Exception

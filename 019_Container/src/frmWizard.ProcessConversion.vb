@@ -55,7 +55,7 @@ Partial Public Class frmWizard
             UseMediaFolders = optCreateMediaFolders.Checked AndAlso ExportControl.SupportsMediaFolders
             MediaFolderID = 1
             _MediaID = MediaFolderID
-            If UseMediaFolders Then ExportControl.NewMediaFolder(MediaFolder(), MediaFolderID)
+            If UseMediaFolders Then StartMediaFolder()
 
             Do
                 If UsingUniqueIdList Then
@@ -94,7 +94,7 @@ Partial Public Class frmWizard
                     If UseMediaFolders AndAlso _MediaSize >= txtMediaFolderSize.Value Then
                         MediaFolderID += 1
                         _MediaSize = 0
-                        ExportControl.NewMediaFolder(MediaFolder(), MediaFolderID)
+                        StartMediaFolder()
                     End If
                 Next
 
@@ -132,6 +132,15 @@ Partial Public Class frmWizard
     Private Function MediaFolder() As String
         Return txtOutputFolder.Text.TrimEnd("\"c) & "\Disc " & MediaFolderID.ToString("000")
     End Function
+
+    ''' <summary>
+    ''' Makes the media folder now in use and hands it to the export, which may move its own
+    ''' files (an index file) there before any page of it is written.
+    ''' </summary>
+    Private Sub StartMediaFolder()
+        IO.Directory.CreateDirectory(MediaFolder())
+        ExportControl.NewMediaFolder(MediaFolder(), MediaFolderID)
+    End Sub
 
     ''' <summary>
     ''' Opens one result and exports it as the history and skip options allow.
@@ -277,6 +286,8 @@ Partial Public Class frmWizard
                 Dim Native As String = Nothing
                 Dim Kind As FileType = FileType.Image
                 FileExtension = IO.Path.GetExtension(PageFile).TrimStart("."c).ToLower
+                ' An object file (.bin) that holds an image is named and converted as that image.
+                If IsImage AndAlso FileExtension = "bin" Then FileExtension = Inspector.InspectFile(PageFile, False).ImageFormat.ToLower.Replace("tiff", "tif").Replace("jpeg2000", "jp2").Replace("jpeg", "jpg")
 
                 If Not IsImage Then
                     If optConvertNonImageFiles.Checked Then
