@@ -176,4 +176,67 @@ Public Class ExportRunTests
         Assert.Equal({"accounts", "2", "3", "True"}, {Recorded.Name.Trim, Recorded.totalDocs.ToString, Recorded.TotalPages.ToString, Recorded.Completed.ToString})
     End Sub
 
+    ''' <summary>
+    ''' The other flags: /s: fills the search grid's rows from a list file's lines, /c:pages=true
+    ''' re-exports a document whose page count changed since its history, /pid: gives the run its
+    ''' number and with it its ThisRun log, and /? stops at the help before any later argument.
+    ''' </summary>
+    <Fact>
+    Public Sub CommandLineTakesListFileHistoryChecksProcessNumberAndHelp()
+        Dim Archive = ScanFileSourceTests.MakeArchive()
+        Dim Name = "FlagTest" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim ListFile = Path.Combine(Archive, "List.txt")
+        Dim Number = New Random().Next(20000, 30000).ToString
+        Dim ThisRun = Path.Combine(Folder, "ThisRun-" & Number & ".txt")
+        Dim Key = Registry.LocalMachine.OpenSubKey("Software", True).CreateSubKey("BelmeTec\\Migration Master Premium")
+        Dim HistoryBefore = Key.GetValue("History Database")
+        Dim HistoryDb = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Archive, "history.mdb") & ";"
+        Dim Log1 As String, Log2 As String, Log3 As String = ""
+        Try
+            Answer(Sub(Dialog) Dialog.DialogResult = DialogResult.Yes, Sub() Call New clsHistory(HistoryDb).Dispose())
+            Key.SetValue("History Database", HistoryDb)
+            Key.Flush()
+            SaveDefinition(Name, Archive, Path.Combine(Archive, "Out"), Path.Combine(Archive, "index.txt"), "")
+            Dim Main = Path.Combine(Folder, "definitions", Name & ".main")
+            File.WriteAllLines(Main, File.ReadAllLines(Main).Where(Function(L) Not L.StartsWith("EnhancementRule")).Select(Function(L) If(L = "CreateOCR:True", "CreateOCR:False", If(L = "History_Reexport:None", "History_Reexport:Modified", L))))
+            File.WriteAllLines(ListFile, {"1003"})
+
+            Assert.True(RunHost("/d:" & Name & " /s:" & ListFile & " /h:accounts /l:" & Path.Combine(Archive, "1.log")))
+            Log1 = File.ReadAllText(Path.Combine(Archive, "1.log"))
+            ' Smithers gets a second page.
+            Dim Con As New ADODB.Connection
+            Con.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Archive, "Accounts.scf", "scfdata.mdb"))
+            Con.Execute("insert into Images values (3, 9)")
+            Con.Close()
+            File.Copy(Path.Combine(Archive, "Accounts.scf", "00", "00", "00", "00000008.tif"), Path.Combine(Archive, "Accounts.scf", "00", "00", "00", "00000009.tif"))
+            File.WriteAllLines(Path.Combine(Folder, "definitions", Name & ".dest"), {"::BelmeTec::BasicIndexExport", "1.1.0", "", "0", "0", "1", "1", "(PIPE)", Path.Combine(Archive, "index2.txt"), "False"})
+            Assert.True(RunHost("/pid:" & Number & " /d:" & Name & " /s:" & ListFile & " /c:pages=true /h:accounts"))
+            Log2 = File.ReadAllText(ThisRun)
+
+            Using Help = StartHost("/l:" & Path.Combine(Archive, "3.log") & " /? /d:" & Name)
+                Dim Limit = Date.Now.AddSeconds(60)
+                Do Until Log3.Contains("argument passed: /?") OrElse Date.Now > Limit
+                    Threading.Thread.Sleep(250)
+                    If File.Exists(Path.Combine(Archive, "3.log")) Then Log3 = File.ReadAllText(Path.Combine(Archive, "3.log"))
+                Loop
+                Threading.Thread.Sleep(3000)
+                Assert.False(Help.HasExited)
+                Help.Kill()
+            End Using
+            Log3 = File.ReadAllText(Path.Combine(Archive, "3.log"))
+        Finally
+            For Each Saved In Directory.GetFiles(Path.Combine(Folder, "definitions"), Name & ".*").Concat({ThisRun, Path.Combine(Folder, "LastRun-" & Number & ".txt")})
+                File.Delete(Saved)
+            Next
+            If HistoryBefore Is Nothing Then Key.DeleteValue("History Database", False) Else Key.SetValue("History Database", HistoryBefore)
+            Key.Flush()
+        End Try
+
+        Assert.Contains("Export ended. Documents: 1, pages: 1, errors: 0, skipped via history: 0.", Log1)
+        Assert.Contains("Process ID changed via command line argument.", Log2)
+        Assert.Contains("Export ended. Documents: 1, pages: 2, errors: 0, skipped via history: 0.", Log2)
+        Assert.Contains("argument passed: /?", Log3)
+        Assert.DoesNotContain("Loading definition", Log3)
+    End Sub
+
 End Class

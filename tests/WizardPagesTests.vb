@@ -385,4 +385,120 @@ Public Class WizardPagesTests
         Assert.Contains("ERROR: Failed to update field value for field 'Folder'", Log)
     End Sub
 
+    ''' <summary>
+    ''' Options menu on an export run: Debugging logs the run's file moves, Unit Timing logs their
+    ''' timings at the end, the refresh speed sets the status timer, the small status window takes
+    ''' the wizard's place while it runs and Restore brings the wizard back; Log Error Messages
+    ''' turns the exceptions file on and off.
+    ''' </summary>
+    <Fact>
+    Public Sub OptionsMenuSetsTheRunsLoggingTimingAndStatusWindow()
+        Dim Root = ScanFileSourceTests.MakeArchive()
+        Dim LogPath = Path.Combine(Root, "run.txt")
+        Dim Startup = Function(Name As String) GetType(clsStartup).GetField(Name, BindingFlags.Static Or BindingFlags.NonPublic)
+        Dim Before = Startup("_LogFilePath").GetValue(Nothing)
+        Dim Exceptions = Path.Combine(Path.GetDirectoryName(GetType(frmWizard).Assembly.Location), "Exceptions-" & Startup("ProcessID").GetValue(Nothing).ToString & ".txt")
+        Dim Messages As New List(Of String)
+        Dim Wizard = Named(Root)
+        Dim Small As frmSmallStatus = Nothing
+        Try
+            Startup("_LogFilePath").SetValue(Nothing, LogPath)
+            Startup("MasterForm").SetValue(Nothing, Wizard)
+            Click(Wizard, "SlowToolStripMenuItem")
+            Assert.Equal(5000, CType(Part(Wizard, "Timer2"), Timer).Interval)
+            Click(Wizard, "QuickToolStripMenuItem")
+            Assert.Equal(500, CType(Part(Wizard, "Timer2"), Timer).Interval)
+            Click(Wizard, "DebuggingToolStripMenuItem")
+            Click(Wizard, "mnuUnitTiming")
+            Part(Wizard, "txtOutputFolder").Text = Path.Combine(Root, "Out")
+            GoTo_(Wizard, 11)
+            CType(Part(Wizard, "DataGridView1"), DataGridView).Rows(0).Cells(1).Value = "1001"
+            GoTo_(Wizard, 12)
+            Answering(Sub(Dialog) Messages.Add(Answer(Dialog, DialogResult.OK)),
+                      Sub()
+                          Click(Wizard, "btnFinish")
+                          Click(Wizard, "mnuSmallWindow")
+                          Small = CType(Part(Wizard, "frmSmallWindow"), frmSmallStatus)
+                          Assert.True(Small.Visible)
+                          Assert.False(Wizard.Visible)
+                          Dim Limit = Date.Now.AddSeconds(60)
+                          Do Until Part(Wizard, "btnFinish").Text = "Start Export" OrElse Date.Now > Limit
+                              Application.DoEvents()
+                          Loop
+                      End Sub)
+            Assert.Equal({"Export has finished."}, Messages)
+            Assert.NotNull(CType(Part(Small, "PictureBox1"), PictureBox).Image)
+            Click(Small, "Button2")
+            Assert.True(Wizard.Visible)
+            Assert.False(Small.Visible)
+
+            Dim Length = Function() If(File.Exists(Exceptions), New FileInfo(Exceptions).Length, 0L)
+            Dim Start = Length()
+            Dim LogException = GetType(frmWizard).GetMethod("LogException", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Click(Wizard, "LogErrorMessagesToolStripMenuItem")
+            LogException.Invoke(Wizard, {"Test", "not written"})
+            Assert.Equal(Start, Length())
+            Click(Wizard, "LogErrorMessagesToolStripMenuItem")
+            LogException.Invoke(Wizard, {"Test", "written"})
+            Assert.True(Length() > Start)
+        Finally
+            Click(Wizard, "StandardToolStripMenuItem")
+            Startup("_LogFilePath").SetValue(Nothing, Before)
+            Startup("MasterForm").SetValue(Nothing, Nothing)
+            Wizard.Close()
+        End Try
+        Dim Log = File.ReadAllText(LogPath)
+        Assert.Contains("SafeRename called.", Log)
+        Assert.Matches("Unit timing: renamefile x2, min [0-9:.]+, max [0-9:.]+, average [0-9:.]+, total [0-9:.]+", Log)
+    End Sub
+
+    ''' <summary>
+    ''' Help menu: this run's and the last run's logs are found under this process's number, and
+    ''' Licensing, About and Contents open the licence dialog, the splash (closed by a click) and
+    ''' the help file.
+    ''' </summary>
+    <Fact>
+    Public Sub HelpMenuOpensTheLogsLicensingAboutAndHelp()
+        Dim Folder = Path.GetDirectoryName(GetType(frmWizard).Assembly.Location)
+        Dim Number = GetType(clsStartup).GetField("ProcessID", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing).ToString
+        Dim Logs = {"ThisRun-", "LastRun-"}.Select(Function(N) Path.Combine(Folder, N & Number & ".txt")).Where(Function(F) Not File.Exists(F)).ToList
+        Dim Licence = GetType(clsStartup).GetField("_LicenseControl", BindingFlags.Static Or BindingFlags.NonPublic)
+        Dim Product = "TEST_" & Guid.NewGuid.ToString("N")
+        Dim Messages As New List(Of String)
+        Logs.ForEach(Sub(F) File.WriteAllText(F, "log"))
+        Dim Wizard = NewWizard()
+        Try
+            Licence.SetValue(Nothing, New BelmeTecLicensing.LicensingClient(Product, 30, False))
+            Answering(Sub(Dialog)
+                          If Dialog.Name = "frmSplash" Then
+                              Messages.Add("About " & Dialog.FormBorderStyle.ToString)
+                              GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Dialog, {EventArgs.Empty})
+                              If Dialog.Visible Then Messages.Add("not closed by a click") : Dialog.Close()
+                          ElseIf Dialog.Name = "frmLicense" Then
+                              Messages.Add("Licence " & Dialog.Controls("txtMachineID").Text.Length.ToString)
+                              Dialog.Close()
+                          Else
+                              Messages.Add(Answer(Dialog, DialogResult.OK))
+                          End If
+                      End Sub,
+                      Sub()
+                          For Each Item In {"ToolStripMenuItem5", "ToolStripMenuItem2", "ToolStripMenuItem3", "AboutToolStripMenuItem", "ToolStripMenuItem6"}
+                              Click(Wizard, Item)
+                          Next
+                      End Sub)
+        Finally
+            Logs.ForEach(Sub(F) File.Delete(F))
+            CType(Licence.GetValue(Nothing), IDisposable).Dispose()
+            Licence.SetValue(Nothing, Nothing)
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\BelmeTec\Licensing\" & Product, False)
+            Wizard.Close()
+        End Try
+        ' A log found is handed to the program the system gives .txt files (here Mono reports none).
+        Assert.Equal(5, Messages.Count)
+        Assert.All(Messages.Take(2), Sub(M) Assert.DoesNotContain("does not currently exist", M))
+        Assert.Matches("^Licence [1-9]", Messages(2))
+        Assert.Equal("About FixedDialog", Messages(3))
+        Assert.Contains("Migration Master Premium.chm]. Description: File not found.", Messages(4))
+    End Sub
+
 End Class

@@ -29,6 +29,13 @@ Partial Public Class frmWizard
 
             _CurrentStage = "Converesion Complete"
 
+            ' With Unit Timing on, the timings taken so far go into the log.
+            If _UnitTiming Then
+                For Each Unit As Unit_Timing.UnitTiming.UnitInfo In MyTester.GetAllUnitInfo
+                    LogEvent("Unit timing: " & Unit.UnitName & " x" & Unit.NumberOf.ToString & ", min " & Unit.MinTime.ToString & ", max " & Unit.MaxTime.ToString & ", average " & Unit.AverageTime.ToString & ", total " & Unit.TotalTime.ToString, LogLevel.Standard)
+                Next
+            End If
+
             With ExportStatus1
                 .CurrentStage = _CurrentStage
                 .ExportProgress = _ExportProgress

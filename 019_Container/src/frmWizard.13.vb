@@ -268,10 +268,10 @@ Partial Public Class frmWizard
     Private Sub ToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem2.Click
         'Open LastRun log.
         Try
-            ' The log is looked for as LastRun.txt in the application folder. Process.Start hands
-            ' it to the program associated with .txt.
-            If My.Computer.FileSystem.FileExists(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\LastRun.txt") Then
-                System.Diagnostics.Process.Start(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\LastRun.txt") 'Open the file in notepad.
+            ' The log is looked for as LastRun-<ProcessID>.txt in the application folder, the name
+            ' start-up gives it. Process.Start hands it to the program associated with .txt.
+            If My.Computer.FileSystem.FileExists(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\LastRun-" & ProcessID.ToString & ".txt") Then
+                System.Diagnostics.Process.Start(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\LastRun-" & ProcessID.ToString & ".txt") 'Open the file in notepad.
             Else
                 MsgBox("Failed to open log file. The LastRun log does not currently exist.")
             End If

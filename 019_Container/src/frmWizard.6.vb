@@ -524,6 +524,8 @@ Partial Public Class frmWizard
   Private Sub LogException(ByVal Source As String, ByVal Msg As String)
     'make note of the error for log 
     ExceptionCount = ExceptionCount + 1 'lets keep track of the count of issues because changing the log level masks the additional errors that repeat in the log
+    ' Options > Logging Level > Log Error Messages turns the exceptions file on and off.
+    If Not LogErrorMessagesToolStripMenuItem.Checked Then Exit Sub
     ' TrimEnd keeps the separator single. For example, a folder of C:\App\ and process 1234 give
     ' C:\App\Exceptions-1234.txt.
     Dim eventLogFileName As String = My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\Exceptions-" & clsStartup.ProcessID.ToString & ".txt"
