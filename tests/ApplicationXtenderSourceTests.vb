@@ -12,7 +12,7 @@ Public Class ApplicationXtenderSourceTests
 
     ''' <summary>A database with application APP1 (Name, Number) and three documents:
     ''' 1 ACME (one page), 2 Bolt (a two-page TIFF, one object), 3 Cog (two single-page objects).</summary>
-    Private Shared Function MakeDatabase(ByRef ObjDir As String) As String
+    Friend Shared Function MakeDatabase(ByRef ObjDir As String) As String
         Dim Root = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "ax" & Guid.NewGuid.ToString("N"))).FullName
         Dim Page = Path.Combine(Root, "p.tif"), Two = Path.Combine(Root, "two.tif")
         Using B As New Bitmap(40, 30) : B.Save(Page, Imaging.ImageFormat.Tiff) : End Using
@@ -59,7 +59,7 @@ Public Class ApplicationXtenderSourceTests
     End Function
 
     ''' <summary>The connect panel filled as a user does: Access driver, the file, Get Apps, the application.</summary>
-    Private Shared Function ConnectDirect(ByVal Db As String, ByRef Panel As Panel) As SourceModel
+    Friend Shared Function ConnectDirect(ByVal Db As String, ByRef Panel As Panel) As SourceModel
         Dim Source = LoadSource("ApplicationXtenderDbaseDirect.dll", Panel)
         Ctl(Panel, "lstDriver").Text = "Microsoft Access"
         Ctl(Panel, "txtServer").Text = Db
@@ -175,7 +175,7 @@ Public Class ApplicationXtenderSourceTests
     ''' <summary>The bridge logs in through the AEXDBLib stand-in: the data source and the
     ''' ApplicationXtender folder (aexdb.dll, beside the program) are in the registry, as a user's
     ''' answers leave them; then the user name and password, Login and the application.</summary>
-    Private Shared Function ConnectBridge(ByVal Db As String, ByRef Panel As Panel) As SourceModel
+    Friend Shared Function ConnectBridge(ByVal Db As String, ByRef Panel As Panel) As SourceModel
         Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BelmeTec", "AxPath", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "aexdb.dll"))
         Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\SOFTWARE\XTenderSolutions\ApplicationXtender\Database", "DataSource", Db)
         Dim Source = LoadSource("LegatoBridge.dll", Panel)

@@ -90,7 +90,7 @@ Public Class ExportRunTests
         If Not Licensed Then
             Using First = StartHost("")
                 Dim Limit = Date.Now.AddSeconds(90)
-                Do Until Directory.GetFiles(Home, "values.xml", SearchOption.AllDirectories).Length > 0 OrElse Date.Now > Limit
+                Do Until Directory.GetFiles(Home, "values.xml", SearchOption.AllDirectories).Any(Function(F) F.Contains("licensing")) OrElse Date.Now > Limit
                     Threading.Thread.Sleep(250)
                 Loop
                 Threading.Thread.Sleep(1000)
@@ -106,14 +106,70 @@ Public Class ExportRunTests
         End Using
     End Function
 
-    Private Shared Function StartHost(ByVal Arguments As String) As Process
-        Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(Folder, "Container.exe") & """ " & Arguments)
+    Private Shared Function StartHost(ByVal Arguments As String, Optional ByVal Program As String = "Container.exe") As Process
+        Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(Folder, Program) & """ " & Arguments)
         Info.UseShellExecute = False
         Info.WorkingDirectory = Folder
         Info.EnvironmentVariables("HOME") = Home
         Info.EnvironmentVariables("MONO_IOMAP") = "all"
         Return Process.Start(Info)
     End Function
+
+    ''' <summary>
+    ''' Saves the connected ApplicationXtender source's settings and a definition beside them (the
+    ''' text export, pages named Number_page, the file name as the last index value), runs it
+    ''' unattended, and returns the exported files, each checked to hold one page, and the index lines.
+    ''' </summary>
+    Private Shared Function ExportAx(ByVal Source As MigrationMaster.SourceModel, ByVal Db As String) As String()
+        Dim Name = "AxRun" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim Definition = Path.Combine(Folder, "definitions", Name)
+        Dim Output = Path.Combine(Path.GetDirectoryName(Db), "Out"), IndexFile = Path.Combine(Path.GetDirectoryName(Db), "index.txt")
+        Directory.CreateDirectory(Path.GetDirectoryName(Definition))
+        Try
+            Assert.True(Source.SaveSettings(Definition & ".source"))
+            File.WriteAllLines(Definition & ".dest", {"::BelmeTec::BasicIndexExport", "1.1.0", "", "0", "0", "1", "1", "(PIPE)", IndexFile, "False"})
+            File.WriteAllLines(Definition & ".main", {"Migration Master Premium Settings File. Version 1.0", "SourceModel:" & Source.Name,
+                "ExportModel:BelmeTec - Text File Export", "OutputFolder:" & Output, "NamingPartCount:3",
+                "NamingPart:0|Type|3", "NamingPart:0|FieldID|Source: Number", "NamingPart:0|FormatString|", "NamingPart:1|Type|4",
+                "NamingPart:1|Value|_", "NamingPart:1|FormatString|", "NamingPart:2|Type|1", "NamingPart:2|Format|1", "NamingPart:2|FormatString|000",
+                "ExportField:Name", "ExportField:Number", "ExportField:" & Chr(250) & "StaticValue:5:{%FILENAME%}"})
+            Assert.True(RunHost("/d:" & Name), "The unattended run did not end.")
+        Finally
+            For Each Saved In Directory.GetFiles(Path.GetDirectoryName(Definition), Name & ".*")
+                File.Delete(Saved)
+            Next
+        End Try
+        Dim Files = Directory.GetFiles(Output).OrderBy(Function(F) F).ToArray
+        Assert.All(Files, Sub(F) Assert.Equal(1, PixTools.PixImaging.PixImageStorage.Open(F).Images.Count))
+        Return Files.Select(Function(F) Path.GetFileName(F)).Concat(File.ReadAllLines(IndexFile).Select(Function(L) L.Replace("\", "/").Replace(Output & "/", ""))).ToArray
+    End Function
+
+    ''' <summary>What both ApplicationXtender sources export from ApplicationXtenderSourceTests' database:
+    ''' its object files are .bin, and Bolt's two pages share one.</summary>
+    Private Shared ReadOnly AxExported As String() = {"1001_001.tif", "1002_001.tif", "1002_002.tif", "2003_001.tif", "2003_002.tif",
+        "ACME|1001|1001_001.tif", "Bolt|1002|1002_001.tif", "Cog|2003|2003_001.tif"}
+
+    <Fact>
+    Public Sub CommandLineExportsFromApplicationXtenderDatabaseDirect()
+        Dim ObjDir As String = Nothing, Panel As Panel = Nothing
+        Dim Db = ApplicationXtenderSourceTests.MakeDatabase(ObjDir)
+        Assert.Equal(AxExported, ExportAx(ApplicationXtenderSourceTests.ConnectDirect(Db, Panel), Db))
+    End Sub
+
+    <Fact>
+    Public Sub CommandLineExportsFromApplicationXtenderBridge()
+        Dim ObjDir As String = Nothing, Panel As Panel = Nothing
+        Dim Db = ApplicationXtenderSourceTests.MakeDatabase(ObjDir)
+        Dim Source = ApplicationXtenderSourceTests.ConnectBridge(Db, Panel)
+        ' The program's own profile learns ApplicationXtender's folder and database as the README's example does.
+        Dim Script = Path.Combine(ObjDir, "..", "registry.cs")
+        File.WriteAllText(Script, "Microsoft.Win32.Registry.SetValue(@""HKEY_CURRENT_USER\Software\BelmeTec"", ""AxPath"", @""" & Path.Combine(Folder, "aexdb.dll") & """);" &
+            "Microsoft.Win32.Registry.SetValue(@""HKEY_CURRENT_USER\SOFTWARE\XTenderSolutions\ApplicationXtender\Database"", ""DataSource"", @""" & Db & """);")
+        Using Setup = StartHost("""" & Script & """", "/usr/lib/mono/4.5/csharp.exe")
+            Setup.WaitForExit()
+        End Using
+        Assert.Equal(AxExported, ExportAx(Source, Db))
+    End Sub
 
     <Fact>
     Public Sub CommandLineExportsEveryMatchingDocumentNamedAndFoldered()

@@ -253,6 +253,8 @@ Partial Public Class frmWizard
         End If
     End Sub
 
+    Private Shared ReadOnly ImageExtensions As New Dictionary(Of String, String) From {{"tif", "TIFF"}, {"tiff", "TIFF"}, {"jpg", "JPEG"}, {"jpeg", "JPEG"}, {"png", "PNG"}, {"gif", "GIF"}, {"bmp", "BMP"}, {"jp2", "JPEG2000"}}
+
     ''' <summary>
     ''' Copies, prints, converts, enhances, names and OCRs the pages of one version. Returns
     ''' Nothing when a page failed and errors don't let the document go.
@@ -273,10 +275,26 @@ Partial Public Class frmWizard
                 If Extension.Length < 2 Then Extension = ".tif"
                 Dim PageFile As String = _HostInterface.GetTempFile() & Extension.ToLower
                 PageFile = CopyPage(Page, PageFile, Version)
-                Dim IsImage As Boolean = Inspector.InspectFile(PageFile, False).IsImageFile
+                Dim Format As String = Inspector.InspectFile(PageFile, False).ImageFormat
+                Dim IsImage As Boolean = Format.Length > 0
                 Dim Native As String = Nothing
                 Dim Kind As FileType = FileType.Image
+                Dim SubPage As Long = ImportControl.GetSourceSubpageNumber(Page, Version)
+                ' An image page that shares its file with the document's other pages is cut out of it; a
+                ' cut page (here, or by the source) goes to a converter as a file of its own.
+                Dim Parts() As String = Nothing
+                If IsImage AndAlso SubPage > 0 AndAlso _HostInterface.GetImagePageCount(PageFile) > 1 AndAlso _HostInterface.SplitImage(PageFile, Parts, HostInterface.FileFormat.Tiff) Then
+                    SafeDelete(PageFile)
+                    PageFile = Parts(CInt(SubPage) - 1)
+                End If
+                If IsImage Then SubPage = 0
                 FileExtension = IO.Path.GetExtension(PageFile).TrimStart("."c).ToLower
+                ' An image in a file whose name tells no image kind (ApplicationXtender's .bin) is named by its format.
+                If IsImage AndAlso Not ImageExtensions.ContainsKey(FileExtension) Then
+                    FileExtension = ImageExtensions.First(Function(E) E.Value = Format).Key
+                    SafeRename(PageFile, IO.Path.ChangeExtension(PageFile, FileExtension))
+                    PageFile = IO.Path.ChangeExtension(PageFile, FileExtension)
+                End If
 
                 If Not IsImage Then
                     If optConvertNonImageFiles.Checked Then
@@ -297,7 +315,7 @@ Partial Public Class frmWizard
                     _CurrentStage = "Converting page " & Page.ToString
                     Dim OutFormat As String = ConvertTo(FileExtension.ToUpper)
                     Dim OutFile As String = _HostInterface.GetTempFile() & "." & OutFormat.ToLower
-                    If Converted(FileExtension.ToUpper).ConvertFile(PageFile, ImportControl.GetSourceSubpageNumber(Page, Version), OutFile, OutFormat) Then
+                    If Converted(FileExtension.ToUpper).ConvertFile(PageFile, SubPage, OutFile, OutFormat) Then
                         SafeDelete(PageFile)
                         PageFile = OutFile
                         FileExtension = OutFormat.ToLower
