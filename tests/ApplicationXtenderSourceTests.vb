@@ -175,7 +175,7 @@ Public Class ApplicationXtenderSourceTests
     ''' <summary>The bridge logs in through the AEXDBLib stand-in: the data source and the
     ''' ApplicationXtender folder (aexdb.dll, beside the program) are in the registry, as a user's
     ''' answers leave them; then the user name and password, Login and the application.</summary>
-    Private Shared Function ConnectBridge(ByVal Db As String, ByRef Panel As Panel) As SourceModel
+    Friend Shared Function ConnectBridge(ByVal Db As String, ByRef Panel As Panel) As SourceModel
         Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BelmeTec", "AxPath", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "aexdb.dll"))
         Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\SOFTWARE\XTenderSolutions\ApplicationXtender\Database", "DataSource", Db)
         Dim Source = LoadSource("LegatoBridge.dll", Panel)

@@ -100,7 +100,7 @@ Public Class ExportRunTests
         If Not Licensed Then
             Using First = StartHost("")
                 Dim Limit = Date.Now.AddSeconds(90)
-                Do Until Directory.GetFiles(Home, "values.xml", SearchOption.AllDirectories).Length > 0 OrElse Date.Now > Limit
+                Do Until Directory.GetFiles(Home, "values.xml", SearchOption.AllDirectories).Any(Function(F) F.Contains("licensing")) OrElse Date.Now > Limit
                     Threading.Thread.Sleep(250)
                 Loop
                 Threading.Thread.Sleep(1000)
@@ -116,14 +116,70 @@ Public Class ExportRunTests
         End Using
     End Function
 
-    Private Shared Function StartHost(ByVal Arguments As String) As Process
-        Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(Folder, "Container.exe") & """ " & Arguments)
+    Private Shared Function StartHost(ByVal Arguments As String, Optional ByVal Program As String = "Container.exe") As Process
+        Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(Folder, Program) & """ " & Arguments)
         Info.UseShellExecute = False
         Info.WorkingDirectory = Folder
         Info.EnvironmentVariables("HOME") = Home
         Info.EnvironmentVariables("MONO_IOMAP") = "all"
         Return Process.Start(Info)
     End Function
+
+    ''' <summary>
+    ''' Saves the connected ApplicationXtender source's settings and a definition beside them (the
+    ''' text export, pages named Number_page, the file name as the last index value), runs it
+    ''' unattended, and returns the exported files, each checked to hold one page, and the index lines.
+    ''' </summary>
+    Private Shared Function ExportAx(ByVal Source As MigrationMaster.SourceModel, ByVal Db As String) As String()
+        Dim Name = "AxRun" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim Definition = Path.Combine(Folder, "definitions", Name)
+        Dim Output = Path.Combine(Path.GetDirectoryName(Db), "Out"), IndexFile = Path.Combine(Path.GetDirectoryName(Db), "index.txt")
+        Directory.CreateDirectory(Path.GetDirectoryName(Definition))
+        Try
+            Assert.True(Source.SaveSettings(Definition & ".source"))
+            File.WriteAllLines(Definition & ".dest", {"::BelmeTec::BasicIndexExport", "1.1.0", "", "0", "0", "1", "1", "(PIPE)", IndexFile, "False"})
+            File.WriteAllLines(Definition & ".main", {"Migration Master Premium Settings File. Version 1.0", "SourceModel:" & Source.Name,
+                "ExportModel:BelmeTec - Text File Export", "OutputFolder:" & Output, "NamingPartCount:3",
+                "NamingPart:0|Type|3", "NamingPart:0|FieldID|Source: Number", "NamingPart:0|FormatString|", "NamingPart:1|Type|4",
+                "NamingPart:1|Value|_", "NamingPart:1|FormatString|", "NamingPart:2|Type|1", "NamingPart:2|Format|1", "NamingPart:2|FormatString|000",
+                "ExportField:Name", "ExportField:Number", "ExportField:" & Chr(250) & "StaticValue:5:{%FILENAME%}"})
+            Assert.True(RunHost("/d:" & Name), "The unattended run did not end.")
+        Finally
+            For Each Saved In Directory.GetFiles(Path.GetDirectoryName(Definition), Name & ".*")
+                File.Delete(Saved)
+            Next
+        End Try
+        Dim Files = Directory.GetFiles(Output).OrderBy(Function(F) F).ToArray
+        Assert.All(Files, Sub(F) Assert.Equal(1, PixTools.PixImaging.PixImageStorage.Open(F).Images.Count))
+        Return Files.Select(Function(F) Path.GetFileName(F)).Concat(File.ReadAllLines(IndexFile).Select(Function(L) L.Replace("\", "/").Replace(Output & "/", ""))).ToArray
+    End Function
+
+    ''' <summary>What both ApplicationXtender sources export from ApplicationXtenderSourceTests' database:
+    ''' its object files are .bin, and Bolt's two pages share one.</summary>
+    Private Shared ReadOnly AxExported As String() = {"1001_001.tif", "1002_001.tif", "1002_002.tif", "2003_001.tif", "2003_002.tif",
+        "ACME|1001|1001_001.tif", "Bolt|1002|1002_001.tif", "Cog|2003|2003_001.tif"}
+
+    <Fact>
+    Public Sub CommandLineExportsFromApplicationXtenderDatabaseDirect()
+        Dim ObjDir As String = Nothing, Panel As Panel = Nothing
+        Dim Db = ApplicationXtenderSourceTests.MakeDatabase(ObjDir)
+        Assert.Equal(AxExported, ExportAx(ApplicationXtenderSourceTests.ConnectDirect(Db, Panel), Db))
+    End Sub
+
+    <Fact>
+    Public Sub CommandLineExportsFromApplicationXtenderBridge()
+        Dim ObjDir As String = Nothing, Panel As Panel = Nothing
+        Dim Db = ApplicationXtenderSourceTests.MakeDatabase(ObjDir)
+        Dim Source = ApplicationXtenderSourceTests.ConnectBridge(Db, Panel)
+        ' The program's own profile learns ApplicationXtender's folder and database as the README's example does.
+        Dim Script = Path.Combine(ObjDir, "..", "registry.cs")
+        File.WriteAllText(Script, "Microsoft.Win32.Registry.SetValue(@""HKEY_CURRENT_USER\Software\BelmeTec"", ""AxPath"", @""" & Path.Combine(Folder, "aexdb.dll") & """);" &
+            "Microsoft.Win32.Registry.SetValue(@""HKEY_CURRENT_USER\SOFTWARE\XTenderSolutions\ApplicationXtender\Database"", ""DataSource"", @""" & Db & """);")
+        Using Setup = StartHost("""" & Script & """", "/usr/lib/mono/4.5/csharp.exe")
+            Setup.WaitForExit()
+        End Using
+        Assert.Equal(AxExported, ExportAx(Source, Db))
+    End Sub
 
     <Fact>
     Public Sub CommandLineExportsEveryMatchingDocumentNamedAndFoldered()
@@ -300,26 +356,66 @@ Public Class ExportRunTests
     End Sub
 
     ''' <summary>
-    ''' History re-exports modified documents by their pages: after Smithers gains a page, the
-    ''' second run exports him again and skips the others.
+    ''' The other flags: /s: fills the search grid's rows from a list file's lines, /c:pages=true
+    ''' re-exports a document whose page count changed since its history, /pid: gives the run its
+    ''' number and with it its ThisRun log, and /? stops at the help before any later argument.
     ''' </summary>
     <Fact>
-    Public Sub ModifiedDocumentIsExportedAgainByItsPages()
+    Public Sub CommandLineTakesListFileHistoryChecksProcessNumberAndHelp()
         Dim Archive = ScanFileSourceTests.MakeArchive()
-        Dim History As clsHistory = Nothing
-        WizardPagesTests.Answering(Sub(Dialog) Dialog.DialogResult = DialogResult.Yes, Sub() History = New clsHistory("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Archive, "history.mdb") & ";"))
-        Dim Options = {"ConverterOption:", "StoreHistory:True", "History_Reexport:Modified", "Rexport_On:Pages:True"}
-        Dim Named As Action(Of frmWizard) = Sub(Wizard) WizardPagesTests.Part(Wizard, "txtHistoryName").Text = "Accounts"
-        RunWizard(Define(Archive, Options), History, Named)
-        Dim Con As New ADODB.Connection
-        Con.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Archive, "Accounts.scf", "scfdata.mdb"))
-        Con.Execute("insert into Images values (3, 7)")
-        Con.Close()
-        RunWizard(Define(Archive, Options), History, Named)
-        History.Dispose()
+        Dim Name = "FlagTest" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim ListFile = Path.Combine(Archive, "List.txt")
+        Dim Number = New Random().Next(20000, 30000).ToString
+        Dim ThisRun = Path.Combine(Folder, "ThisRun-" & Number & ".txt")
+        Dim Key = Registry.LocalMachine.OpenSubKey("Software", True).CreateSubKey("BelmeTec\\Migration Master Premium")
+        Dim HistoryBefore = Key.GetValue("History Database")
+        Dim HistoryDb = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Archive, "history.mdb") & ";"
+        Dim Log1 As String, Log2 As String, Log3 As String = ""
+        Try
+            Answer(Sub(Dialog) Dialog.DialogResult = DialogResult.Yes, Sub() Call New clsHistory(HistoryDb).Dispose())
+            Key.SetValue("History Database", HistoryDb)
+            Key.Flush()
+            SaveDefinition(Name, Archive, Path.Combine(Archive, "Out"), Path.Combine(Archive, "index.txt"), "")
+            Dim Main = Path.Combine(Folder, "definitions", Name & ".main")
+            File.WriteAllLines(Main, File.ReadAllLines(Main).Where(Function(L) Not L.StartsWith("EnhancementRule")).Select(Function(L) If(L = "CreateOCR:True", "CreateOCR:False", If(L = "History_Reexport:None", "History_Reexport:Modified", L))))
+            File.WriteAllLines(ListFile, {"1003"})
 
-        Assert.Equal({"Smith_2_1/1001_001.tif", "Smith_2_1/1001_002.tif", "Smithers_1_3/1003_001.tif", "Smithers_2_3/1003_001.tif", "Smithers_2_3/1003_002.tif"}, Listed(Path.Combine(Archive, "Out")))
-        Assert.Equal({"1001", "1002", "1003", "1003"}, FirstValues(Path.Combine(Archive, "index.txt")))
+            Assert.True(RunHost("/d:" & Name & " /s:" & ListFile & " /h:accounts /l:" & Path.Combine(Archive, "1.log")))
+            Log1 = File.ReadAllText(Path.Combine(Archive, "1.log"))
+            ' Smithers gets a second page.
+            Dim Con As New ADODB.Connection
+            Con.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Archive, "Accounts.scf", "scfdata.mdb"))
+            Con.Execute("insert into Images values (3, 9)")
+            Con.Close()
+            File.Copy(Path.Combine(Archive, "Accounts.scf", "00", "00", "00", "00000008.tif"), Path.Combine(Archive, "Accounts.scf", "00", "00", "00", "00000009.tif"))
+            File.WriteAllLines(Path.Combine(Folder, "definitions", Name & ".dest"), {"::BelmeTec::BasicIndexExport", "1.1.0", "", "0", "0", "1", "1", "(PIPE)", Path.Combine(Archive, "index2.txt"), "False"})
+            Assert.True(RunHost("/pid:" & Number & " /d:" & Name & " /s:" & ListFile & " /c:pages=true /h:accounts"))
+            Log2 = File.ReadAllText(ThisRun)
+
+            Using Help = StartHost("/l:" & Path.Combine(Archive, "3.log") & " /? /d:" & Name)
+                Dim Limit = Date.Now.AddSeconds(60)
+                Do Until Log3.Contains("argument passed: /?") OrElse Date.Now > Limit
+                    Threading.Thread.Sleep(250)
+                    If File.Exists(Path.Combine(Archive, "3.log")) Then Log3 = File.ReadAllText(Path.Combine(Archive, "3.log"))
+                Loop
+                Threading.Thread.Sleep(3000)
+                Assert.False(Help.HasExited)
+                Help.Kill()
+            End Using
+            Log3 = File.ReadAllText(Path.Combine(Archive, "3.log"))
+        Finally
+            For Each Saved In Directory.GetFiles(Path.Combine(Folder, "definitions"), Name & ".*").Concat({ThisRun, Path.Combine(Folder, "LastRun-" & Number & ".txt")})
+                File.Delete(Saved)
+            Next
+            If HistoryBefore Is Nothing Then Key.DeleteValue("History Database", False) Else Key.SetValue("History Database", HistoryBefore)
+            Key.Flush()
+        End Try
+
+        Assert.Contains("Export ended. Documents: 1, pages: 1, errors: 0, skipped via history: 0.", Log1)
+        Assert.Contains("Process ID changed via command line argument.", Log2)
+        Assert.Contains("Export ended. Documents: 1, pages: 2, errors: 0, skipped via history: 0.", Log2)
+        Assert.Contains("argument passed: /?", Log3)
+        Assert.DoesNotContain("Loading definition", Log3)
     End Sub
 
 End Class
