@@ -11,6 +11,7 @@ Imports Xunit
 ''' recorded as the export run records them, Manage History listing and deleting with undo through
 ''' the source plug-in (020's ScanFile source over a made archive).
 ''' </summary>
+<Collection("Export run")>
 Public Class ExportHistoryTests
 
     ''' <summary>The wizard as clsStartup.Main makes it, with the plug-ins found beside the program.</summary>

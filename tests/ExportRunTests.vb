@@ -11,7 +11,8 @@ Imports Xunit
 ''' wizard, Finish starts ProcessConversion, and the pages of a ScanFile archive land converted,
 ''' enhanced, named and foldered in the output folder with their index file and history.
 ''' The run's other branches go through the wizard in this process. A run sets the program's
-''' shared ShouldExit, which non-image printing also reads: those tests run apart from these.
+''' shared ShouldExit and MasterForm, which non-image printing and the history tests also read:
+''' those tests run apart from these.
 ''' </summary>
 <Collection("Export run")>
 Public Class ExportRunTests
