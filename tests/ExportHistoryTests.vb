@@ -28,23 +28,6 @@ Public Class ExportHistoryTests
         Return Owner.GetType.GetProperty(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Owner, Nothing)
     End Function
 
-    ''' <summary>While Job runs, each dialog the program opens is handed once to Answer.</summary>
-    Private Shared Sub Answering(Answer As Action(Of Form), Job As Action)
-        Dim Seen As New HashSet(Of Form)
-        Dim Clock As New Timer With {.Interval = 300}
-        AddHandler Clock.Tick, Sub()
-                                   For Each Dialog In Application.OpenForms.Cast(Of Form).Where(Function(F) F.Modal AndAlso Seen.Add(F)).ToList
-                                       Answer(Dialog)
-                                   Next
-                               End Sub
-        Clock.Start()
-        Try
-            Job()
-        Finally
-            Clock.Stop()
-        End Try
-    End Sub
-
     <Fact>
     Public Sub HistoryIsSetRecordedListedAndUndone()
         Dim Root = ScanFileSourceTests.MakeArchive()
@@ -61,7 +44,7 @@ Public Class ExportHistoryTests
             Assert.False(Part(Wizard, "optStoreHistory").Enabled)
 
             ' Set Connection String: an Access file; the missing tables are created on request.
-            Answering(Sub(Dialog)
+            WizardPagesTests.Answering(Sub(Dialog)
                           If TypeOf Dialog Is frmConnectionProperties Then
                               Part(Dialog, "lstDriver").Text = "Microsoft Access"
                               Part(Dialog, "txtServer").Text = Db
@@ -108,7 +91,7 @@ Public Class ExportHistoryTests
 
             ' Manage History lists it; deleting it with undo writes the old value back.
             Messages.Clear()
-            Answering(Sub(Dialog)
+            WizardPagesTests.Answering(Sub(Dialog)
                           If TypeOf Dialog Is frmHistory Then
                               Dim Manage = CType(Part(Dialog, "lstHistory"), ListView)
                               Listed = Manage.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(S) S.Text).ToArray
@@ -138,7 +121,7 @@ Public Class ExportHistoryTests
     Public Sub AppendedHistoryKeepsItsTotalsAndUndoCanBeCancelled()
         Dim Db = Path.Combine(Path.GetTempPath(), "history" & Guid.NewGuid.ToString("N") & ".mdb")
         Dim History As clsHistory = Nothing
-        Answering(Sub(Dialog) Dialog.DialogResult = DialogResult.Yes, Sub() History = New clsHistory("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Db & ";"))
+        WizardPagesTests.Answering(Sub(Dialog) Dialog.DialogResult = DialogResult.Yes, Sub() History = New clsHistory("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Db & ";"))
         History.StartNewHistory("Nightly", "Source", "Export")
         History.StoreIndexChange("APP:1", New FieldFormat With {.FieldID = 1, .Name = "Customer", .Value = "Smith"})
         History.SaveItem(New clsHistory.ItemDetails With {.Id = "APP:1", .NumPages = 3})
