@@ -129,9 +129,9 @@ Public Class ExportRunTests
     ''' <summary>
     ''' Saves the connected ApplicationXtender source's settings and a definition beside them (the
     ''' text export, pages named Number_page, the file name as the last index value), runs it
-    ''' unattended, and returns the exported files, each checked to hold one page, and the index lines.
+    ''' unattended with the Search arguments, and returns the exported files, each checked to hold one page, and the index lines.
     ''' </summary>
-    Private Shared Function ExportAx(ByVal Source As MigrationMaster.SourceModel, ByVal Db As String) As String()
+    Private Shared Function ExportAx(ByVal Source As MigrationMaster.SourceModel, ByVal Db As String, Optional ByVal Search As String = "") As String()
         Dim Name = "AxRun" & Guid.NewGuid.ToString("N").Substring(0, 8)
         Dim Definition = Path.Combine(Folder, "definitions", Name)
         Dim Output = Path.Combine(Path.GetDirectoryName(Db), "Out"), IndexFile = Path.Combine(Path.GetDirectoryName(Db), "index.txt")
@@ -144,7 +144,7 @@ Public Class ExportRunTests
                 "NamingPart:0|Type|3", "NamingPart:0|FieldID|Source: Number", "NamingPart:0|FormatString|", "NamingPart:1|Type|4",
                 "NamingPart:1|Value|_", "NamingPart:1|FormatString|", "NamingPart:2|Type|1", "NamingPart:2|Format|1", "NamingPart:2|FormatString|000",
                 "ExportField:Name", "ExportField:Number", "ExportField:" & Chr(250) & "StaticValue:5:{%FILENAME%}"})
-            Assert.True(RunHost("/d:" & Name), "The unattended run did not end.")
+            Assert.True(RunHost("/d:" & Name & Search), "The unattended run did not end.")
         Finally
             For Each Saved In Directory.GetFiles(Path.GetDirectoryName(Definition), Name & ".*")
                 File.Delete(Saved)
@@ -180,6 +180,31 @@ Public Class ExportRunTests
             Setup.WaitForExit()
         End Using
         Assert.Equal(AxExported, ExportAx(Source, Db))
+    End Sub
+
+    ''' <summary>Main lower-cases /f:Name=Bolt: the database compares text without case, as Jet does, and finds Bolt.</summary>
+    <Fact>
+    Public Sub CommandLineSearchValueMatchesWhateverItsCase()
+        Dim ObjDir As String = Nothing, Panel As Panel = Nothing
+        Dim Db = ApplicationXtenderSourceTests.MakeDatabase(ObjDir)
+        Assert.Equal({"1002_001.tif", "1002_002.tif", "Bolt|1002|1002_001.tif"}, ExportAx(ApplicationXtenderSourceTests.ConnectDirect(Db, Panel), Db, " /f:Name=Bolt"))
+    End Sub
+
+    ''' <summary>The index file is written where its path says, capitals kept: Out/Index.txt beside the pages.</summary>
+    <Fact>
+    Public Sub CommandLineWritesTheIndexFileAtItsPathAsTyped()
+        Dim Archive = ScanFileSourceTests.MakeArchive()
+        Dim Output = Path.Combine(Archive, "Out")
+        Dim Name = "RunTest" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        SaveDefinition(Name, Archive, Output, Path.Combine(Output, "Index.txt"), Nothing, "CreateOCR:False", "StoreHistory:False", "EnhancementRules:", "EnhancementRule:")
+        Try
+            Assert.True(RunHost("/d:" & Name), "The unattended run did not end.")
+        Finally
+            For Each Saved In Directory.GetFiles(Path.Combine(Folder, "definitions"), Name & ".*")
+                File.Delete(Saved)
+            Next
+        End Try
+        Assert.Equal({"1001", "1002", "1003"}, FirstValues(Path.Combine(Output, "Index.txt")))
     End Sub
 
     <Fact>

@@ -430,13 +430,11 @@ Public Class BasicIndexExport
 
             If .optSingleIndex_AddQuotes.Checked = False And .optSingleIndex_NoQuotes.Checked = False Then Return False
 
-            If Not strLastFileName = .txtSingleIndex_FileName.Text.ToLower And bFileOpen = True Then
+            If Not strLastFileName = .txtSingleIndex_FileName.Text And bFileOpen = True Then
 
                 bFileOpen = False
             End If
-            ' Stored lowercased, so the comparison on 384 ignores case. The file written is the
-            ' same on Windows.
-            strLastFileName = .txtSingleIndex_FileName.Text.ToLower
+            strLastFileName = .txtSingleIndex_FileName.Text
 
             If bFileOpen = False Then
                 Try

@@ -710,6 +710,7 @@ Public Class ApplicationXtender_DbaseDirect
                     Case "PASSWORD"
                         frmSettings.txtPassword.Text = DecryptString(ParseString(1), "ENCRYPTION_KEY_PLACEHOLDER")
                     Case "DATABASE"
+                        If Not frmSettings.txtDBase.Items.Contains(ParseString(1)) Then frmSettings.txtDBase.Items.Add(ParseString(1))
                         frmSettings.txtDBase.Text = ParseString(1)
                     Case "USE DIRECT PATH"
                         frmSettings.optUseDirectPath.Checked = CType(ParseString(1), Boolean)

@@ -28,7 +28,7 @@ Public Class ExportModel
 
     Private _HostProcess As HostInterface
     ''' <summary>
-    ''' This is Shared, so every instance writes to the same import file. It holds the lowercased
+    ''' This is Shared, so every instance writes to the same import file. It holds the
     ''' path from Connect or the one NewMediaFolder builds, and ExportDocument appends to it.
     ''' </summary>
     Private Shared strLastFileName As String = ""
@@ -152,10 +152,10 @@ Public Class ExportModel
             End If
 
             'If a different file or session is required, close the other one.
-            If strLastFileName <> .txtSingleIndex_FileName.Text.ToLower And bFileOpen Then bFileOpen = False
+            If strLastFileName <> .txtSingleIndex_FileName.Text And bFileOpen Then bFileOpen = False
 
             'This is the filename to open.
-            strLastFileName = .txtSingleIndex_FileName.Text.ToLower
+            strLastFileName = .txtSingleIndex_FileName.Text
 
             'If the file isn't already open, open it.
             If Not (bFileOpen) Then

@@ -676,7 +676,6 @@ Public Class clsStartup
                                     ' later argument is read.
                                     If MasterForm.LoadExportDefinition(strDefinition) = False Then
                                         UnloadObject(MasterForm)
-                                        Application.Exit()
                                         MsgBox("Failed to load settings.")
                                         Application.Exit()
                                         Exit Sub
@@ -849,8 +848,8 @@ Public Class clsStartup
                 Catch ex As Exception
                     LogEvent("Exception occured running command line version. Details = " & ex.Message & vbCrLf & "Stack: " & ex.StackTrace, LogLevel.Standard)
                     UnloadObject(MasterForm)
-                    Application.Exit()
                     MsgBox("Failed to run via command line. Error: " & ex.Message)
+                    Application.Exit()
                     Exit Sub
                 End Try
                 ' A /l: path of five or more characters is kept. A shorter one, or no /l: at all,

@@ -19,10 +19,7 @@ Partial Public Class frmWizard
                     frmMapListFileWindow.txtFieldName.Items.Add(objRow.Cells(0).Value)
                 Next
                 If frmMapListFileWindow.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    ' The flag is taken from the existence check itself, so a missing file leaves
-                    ' the form unmapped.
-                    HasMappedListFile = IO.File.Exists(frmMapListFileWindow.txtFilename.Text)
-                    If HasMappedListFile = False Then
+                    If IO.File.Exists(frmMapListFileWindow.txtFilename.Text) = False Then
                         MsgBox("The file you selected does not exist.")
                         Exit Sub
                     End If
@@ -30,6 +27,7 @@ Partial Public Class frmWizard
                         MsgBox("You must select a field to map the list file to.")
                         Exit Sub
                     End If
+                    HasMappedListFile = True
                     MappedListFileField = frmMapListFileWindow.txtFieldName.Text
                     MappedListFileName = frmMapListFileWindow.txtFilename.Text
                     MappedListFileBatchSize = frmMapListFileWindow.txtBatchSize.Value

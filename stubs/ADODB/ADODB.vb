@@ -128,9 +128,13 @@ Public Class Connection
             ' A SQL Server IDENTITY column or a Jet COUNTER becomes SQLite's own row number.
             s = Regex.Replace(s, "(\[\w+\]|\w+)(\s*\(\s*\d+\s*(,\s*\d+\s*)?\))?\s+IDENTITY\s*(\(\s*\d+\s*,\s*\d+\s*\))?", "INTEGER PRIMARY KEY AUTOINCREMENT", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "(?<![\[\w])COUNTER(?![\]\w])", "INTEGER", RegexOptions.IgnoreCase)
-            s = Regex.Replace(s, "\bCOLLATE\s+(\w+)", Function(m) If(m.Groups(1).Value.ToUpper.Contains("_CI"), "COLLATE NOCASE", "COLLATE BINARY"), RegexOptions.IgnoreCase)
+            s = Regex.Replace(s, "\bCOLLATE\s+(?!NOCASE\b)(\w+)", Function(m) If(m.Groups(1).Value.ToUpper.Contains("_CI"), "COLLATE NOCASE", "COLLATE BINARY"), RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "\b(TEXTIMAGE_)?ON\s+\[PRIMARY\]", "", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "\[(" & SqlTypes & ")\]", "$1", RegexOptions.IgnoreCase)
+            ' Jet and SQL Server compare and sort text without case: so do the text columns of a new table.
+            If Regex.IsMatch(Sql, "^\s*CREATE\s+TABLE\b", RegexOptions.IgnoreCase) Then
+                s = Regex.Replace(s, "(?<=[(,]\s*(\[[^\]]+\]|\w+)\s+)(\w*(char|text|clob)\w*|memo)(\s*\(\s*\d+\s*\))?", "$0 COLLATE NOCASE", RegexOptions.IgnoreCase)
+            End If
             pieces(i) = s
         Next
         Return String.Concat(pieces)

@@ -532,7 +532,7 @@ Public Class QUERY
     ''' <summary>Direction 1 ascending, -1 descending.</summary>
     Public Sub AddOrderByField(ByVal FieldName As String, ByVal Direction As Integer)
         For Each F As Field In _App.Fields
-            If String.Equals(F.Name, FieldName, StringComparison.OrdinalIgnoreCase) Then _Order.Add("min(field" & F.Number & ")" & If(Direction < 0, " desc", ""))
+            If String.Equals(F.Name, FieldName, StringComparison.OrdinalIgnoreCase) Then _Order.Add("min(field" & F.Number & ") collate nocase" & If(Direction < 0, " desc", ""))
         Next
     End Sub
 
