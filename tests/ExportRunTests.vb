@@ -357,6 +357,27 @@ Public Class ExportRunTests
     End Sub
 
     ''' <summary>
+    ''' The program as started is not registered (the licence server refuses): of 101 documents
+    ''' the run exports 100, and its log says the evaluation stopped it there.
+    ''' </summary>
+    <Fact>
+    Public Sub UnregisteredRunExportsAtMostAHundredDocuments()
+        Dim Archive = ScanFileSourceTests.MakeArchive()
+        Dim Con As New ADODB.Connection
+        Con.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Archive, "Accounts.scf", "scfdata.mdb"))
+        For Document = 4 To 101
+            Con.Execute("insert into Search (Field1,Field2) values ('" & (2000 + Document).ToString & "','Doe')")
+            Con.Execute("insert into Images values (" & Document.ToString & ", 8)")
+        Next
+        Con.Close()
+        Dim Log = Path.Combine(Archive, "run.log")
+        Assert.True(RunHost("/d:" & Define(Archive, "ConverterOption:") & " /l:" & Log), "The unattended run did not end.")
+        Assert.Contains("This evaluation version exports up to 100 documents at a time.", File.ReadAllText(Log))
+        Assert.Contains("Export ended. Documents: 100,", File.ReadAllText(Log))
+        Assert.Equal(100, FirstValues(Path.Combine(Archive, "index.txt")).Length)
+    End Sub
+
+    ''' <summary>
     ''' The other flags: /s: fills the search grid's rows from a list file's lines, /c:pages=true
     ''' re-exports a document whose page count changed since its history, /pid: gives the run its
     ''' number and with it its ThisRun log, and /? stops at the help before any later argument.

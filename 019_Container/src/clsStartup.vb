@@ -823,10 +823,10 @@ Public Class clsStartup
                                 MasterForm.CurrentFrame = MasterForm.MaxFrames
                                 MasterForm.btnFinish_Click(Nothing, New EventArgs)
                                 MasterForm.WindowState = FormWindowState.Minimized
-                                ' This loop returns only once ShouldExit is set True elsewhere.
-                                ' Until then it pumps messages so the minimized wizard keeps
-                                ' processing events.
-                                While ShouldExit = False
+                                ' This loop returns only once ShouldExit is set True elsewhere and
+                                ' the export thread has ended. Until then it pumps messages so the
+                                ' minimized wizard keeps processing events.
+                                While ShouldExit = False OrElse (MasterForm.ConversionThread IsNot Nothing AndAlso MasterForm.ConversionThread.IsAlive)
                                     Application.DoEvents()
                                 End While
                                 MasterForm.Close()

@@ -328,6 +328,7 @@ Partial Public Class frmWizard
                 .SourceStats = ImportControl.CurrentStats
                 .Exceptions = ExceptionCount
                 .DocsPerMin = _DocsPerMin
+                .PagesPerMin = _PagesPerMin
                 .DocsSkippedViaError = _DocsSkippedViaError
                 .DocsSkippedViaHistory = _DocsSkippedViaHistory
                 .ExportProgress = _ExportProgress + 1

@@ -71,6 +71,11 @@ Partial Public Class frmWizard
 
                 For intResult As Long = 1 To ResultCount
                     If ShouldExit Then Exit For
+                    ' The evaluation exports up to 100 documents a run; only a registered program has no limit.
+                    If TotalDocs >= 100 AndAlso Not (_LicenseControl IsNot Nothing AndAlso _LicenseControl.IsRegistered) Then
+                        LogEvent("This evaluation version exports up to 100 documents at a time. The export ends here.", LogLevel.Standard)
+                        Exit Do
+                    End If
                     _ExportProgress = intResult - 1
                     intResultCount = intResult
                     Try

@@ -124,7 +124,7 @@ Partial Public Class frmWizard
     ''' running on this thread has to pass UI updates through Invoke or BeginInvoke rather than
     ''' setting control properties directly.
     ''' </summary>
-    Private ConversionThread As System.Threading.Thread
+    Friend ConversionThread As System.Threading.Thread
 #End Region
 
 
