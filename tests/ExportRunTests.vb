@@ -223,6 +223,8 @@ Public Class ExportRunTests
         Dim Files = Directory.GetFiles(Output, "*", SearchOption.AllDirectories).Select(Function(F) F.Substring(Output.Length + 1)).OrderBy(Function(F) F).ToArray
         Assert.Equal({"Smith_2_1/1001_001.png", "Smith_2_1/1001_001.txt", "Smith_2_1/1001_002.png", "Smith_2_1/1001_002.txt",
                       "Smithers_1_2/1003_001.png", "Smithers_1_2/1003_001.txt"}, Files)
+        ' The OCR text is Windows text: its lines end with CR LF.
+        Assert.EndsWith(vbCrLf, File.ReadAllText(Path.Combine(Output, Files(1))))
         ' The rule turned the pages wider than 150 pixels (200 x 50, 300 x 50) only.
         Dim Widths = Files.Where(Function(F) F.EndsWith(".png")).Select(Function(F)
                                       Using Page = Image.FromFile(Path.Combine(Output, F))

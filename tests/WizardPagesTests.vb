@@ -366,6 +366,25 @@ Public Class WizardPagesTests
         Wizard.Close()
     End Sub
 
+    ''' <summary>
+    ''' Frame 8: a conversion's properties open its converter's panel, whose Apply stores the
+    ''' settings and closes it; the closed panel's Apply, pressed again, reaches the wizard no more.
+    ''' </summary>
+    <Fact>
+    Public Sub ConverterPanelStoresItsSettingsAndClosesForGood()
+        Dim Wizard = NewWizard()
+        Dim Tree = CType(Part(Wizard, "tvConverters"), TreeView)
+        Tree.SelectedNode = Tree.Nodes.Cast(Of TreeNode).Single(Function(N) N.Text = "BelmeTec - Text to Image Converter").Nodes(0)
+        Click(Wizard, "cmdConverterProperties")
+        Dim Container = CType(Part(Wizard, "pnlConversionOptionsContainer"), Control), Panel = Container.Controls(0)
+        Click(Panel, "cmdSave")
+        Assert.Empty(Container.Controls)
+        Click(Panel, "cmdSave")
+        Assert.Contains("DPI=200|", CStr(CType(Part(Wizard, "ConversionOptions"), Collection)("BELMETEC - TEXT TO IMAGE CONVERTER:TXT:TIF")))
+        Assert.True(Tree.Enabled)
+        Wizard.Close()
+    End Sub
+
     <Fact>
     Public Sub PluginLogLinesGoIntoTheProgramLog()
         Dim LogPath = Path.Combine(Path.GetTempPath(), "log" & Guid.NewGuid.ToString("N") & ".txt")

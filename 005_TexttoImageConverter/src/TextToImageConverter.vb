@@ -220,7 +220,7 @@ Public Class TextToImageConverter
 
     ''' <summary>
     ''' Adds the page to the TIF through PixTools in the chosen compression, by way of an
-    ''' uncompressed TIFF that keeps the page's resolution.
+    ''' uncompressed TIFF; the page's resolution is set on it, as Bitmap.Save may not keep it.
     ''' </summary>
     Private Sub SaveTiffPage(ByVal PageImage As Bitmap, ByVal OutFilename As String)
         Dim Compression As PixCompression = PixCompression.CcittGroup4
@@ -234,6 +234,8 @@ Public Class TextToImageConverter
         Try
             PageImage.Save(TempFile, ImageFormat.Tiff)
             Using Storage As PixImageStorage = PixImageStorage.Open(TempFile)
+                Storage.Images(0).XResolution = New PixCore.Rational(CInt(PageImage.HorizontalResolution), 1)
+                Storage.Images(0).YResolution = New PixCore.Rational(CInt(PageImage.VerticalResolution), 1)
                 PixImageStorage.Save(Storage.Images(0), PixFileType.PIXTYPE_TIF, OutFilename, New PixCompressionSettings(PageColor, Compression), OpenFileMode.Append)
             End Using
         Finally

@@ -58,6 +58,8 @@ Partial Public Class frmWizard
 
         ' Close this screen...
         pnlConversionOptionsContainer.Controls.Clear()
+        RemoveHandler tmpConverterDll.CancelSettingsChange, AddressOf CancelConversionSettings
+        RemoveHandler tmpConverterDll.SaveSettingsChange, AddressOf SaveConversionSettings
         UnloadObject(tmpConverterDll)
         pnlConversionOptions.Visible = False
         tvConverters.Enabled = True
@@ -72,6 +74,8 @@ Partial Public Class frmWizard
     ''' </summary>
     Private Sub CancelConversionSettings()
         pnlConversionOptionsContainer.Controls.Clear()
+        RemoveHandler tmpConverterDll.CancelSettingsChange, AddressOf CancelConversionSettings
+        RemoveHandler tmpConverterDll.SaveSettingsChange, AddressOf SaveConversionSettings
         UnloadObject(tmpConverterDll)
         pnlConversionOptions.Visible = False
         tvConverters.Enabled = True

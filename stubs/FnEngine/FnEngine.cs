@@ -75,10 +75,10 @@ namespace FnEngine
                     File.WriteAllText(fileName, Rtf(lines), Encoding.ASCII);
                     break;
                 case 1: case 2: case 3:
-                    File.WriteAllLines(fileName, lines, TextEncoding((int)format));
+                    File.WriteAllText(fileName, string.Join("\r\n", lines) + "\r\n", TextEncoding((int)format));
                     break;
                 case 5: case 6: case 7:
-                    File.WriteAllLines(fileName, lines.Select(line => "\"" + line.Replace("\"", "\"\"") + "\""), TextEncoding((int)format - 4));
+                    File.WriteAllText(fileName, string.Join("\r\n", lines.Select(line => "\"" + line.Replace("\"", "\"\"") + "\"")) + "\r\n", TextEncoding((int)format - 4));
                     break;
                 case 9:
                     this.ExportPages(fileName, "hocr");

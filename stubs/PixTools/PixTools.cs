@@ -63,8 +63,8 @@ namespace PixTools
 
         public int Width { get; internal set; }
         public int Height { get; internal set; }
-        public Rational XResolution { get; internal set; }
-        public Rational YResolution { get; internal set; }
+        public Rational XResolution { get; set; }
+        public Rational YResolution { get; set; }
         public ColorFormat ColorFormat { get; internal set; }
         public PixStorageInformation StorageInformation { get; internal set; }
 
