@@ -332,6 +332,7 @@ Partial Public Class frmWizard
                 .SourceStats = ImportControl.CurrentStats
                 .Exceptions = ExceptionCount
                 .DocsPerMin = _DocsPerMin
+                .PagesPerMin = _PagesPerMin
                 .DocsSkippedViaError = _DocsSkippedViaError
                 .DocsSkippedViaHistory = _DocsSkippedViaHistory
                 .ExportProgress = _ExportProgress + 1
