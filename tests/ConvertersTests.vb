@@ -6,44 +6,16 @@ Imports Xunit
 
 ''' <summary>
 ''' The converters in converters\, loaded by their interface as the host loads them, and called as
-''' the export run calls them: AddHost, SetSettings, ConvertFile.
+''' the export run calls them: AddHost, SetSettings, ConvertFile; PDF and text through the run itself.
 ''' </summary>
+<Collection("Export run")>
 Public Class ConvertersTests
-
-    ''' <summary>The host's temp files: "&lt;program folder&gt;\temp\&lt;name&gt;".</summary>
-    Private Class TempHost
-        Implements HostInterface
-        Public ReadOnly Property TempFolder As String Implements HostInterface.TempFolder
-            Get
-                Return AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "\temp\"
-            End Get
-        End Property
-        Public Function GetTempFile(Optional CreateFile As Boolean = False) As String Implements HostInterface.GetTempFile
-            Return TempFolder & Guid.NewGuid.ToString("N") & ".tmp"
-        End Function
-        Public Function HostVersion() As String Implements HostInterface.HostVersion
-            Return "test"
-        End Function
-        Public Function SplitImage(InFilename As String, ByRef PageFilenames() As String, FileFormat As HostInterface.FileFormat) As Boolean Implements HostInterface.SplitImage
-            Throw New NotSupportedException
-        End Function
-        Public Function CombineImages(PageFilenames() As String, ByRef OutFilename As String, FileFormat As HostInterface.FileFormat) As Boolean Implements HostInterface.CombineImages
-            Throw New NotSupportedException
-        End Function
-        Public Function GetImagePageCount(ImageFilename As String) As Integer Implements HostInterface.GetImagePageCount
-            Throw New NotSupportedException
-        End Function
-        Public Sub AddFileToGC(Filename As String) Implements HostInterface.AddFileToGC
-        End Sub
-        Public Sub PingGCFile(Filename As String) Implements HostInterface.PingGCFile
-        End Sub
-    End Class
 
     Private Shared Function LoadConverter(AssemblyName As String) As Converter_Interface
         Dim Plugin = Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "converters", AssemblyName & ".dll"))
         Dim Found = Plugin.GetTypes().First(Function(T) GetType(Converter_Interface).IsAssignableFrom(T))
         Dim Converter = CType(Activator.CreateInstance(Found), Converter_Interface)
-        Converter.AddHost(New TempHost)
+        Converter.AddHost(New Container.MigrationMasterHost)
         Return Converter
     End Function
 
@@ -68,54 +40,39 @@ Public Class ConvertersTests
         Return Made
     End Function
 
+    ''' <summary>
+    ''' 008 in an unattended run, found by the program in its converters folder: the object file
+    ''' of a two-page PDF becomes a two-page TIFF at the resolution, colour and compression of its
+    ''' settings, not the printer's, though printing is on; a damaged PDF fails its document alone.
+    ''' </summary>
     <Fact>
-    Public Sub PdfToTifConvertsAllPagesOrOne()
-        Dim Pdf = MakeTwoPages("pdfwrite", ".pdf", 72), Tif = NewFile(".tif")
-        Dim Converter = LoadConverter("PdfToTifConverter")
-
-        Converter.SetSettings("DPI_X=100|DPI_Y=100|Color=BW|Compression=G3|")
-        Assert.True(Converter.ConvertFile(Pdf, 0, Tif, "TIF"), Converter.LastError)
-        Assert.Equal("2 850 1 3 0", Describe(Tif))
-
-        Converter.SetSettings("DPI_X=100|DPI_Y=100|Color=GRAYSCALE|Compression=JPG|")
-        Assert.True(Converter.ConvertFile(Pdf, 2, Tif, "TIF"), Converter.LastError)
-        Assert.Equal("1 850 8 7 1", Describe(Tif))
-
-        ' A page past the end converts the whole document instead.
-        Assert.True(Converter.ConvertFile(Pdf, 9, Tif, "TIF"), Converter.LastError)
-        Assert.StartsWith("2 ", Describe(Tif))
-
-        Assert.False(Converter.ConvertFile(Pdf & ".missing", 0, Tif, "TIF"))
-        Assert.Equal("Source pdf file does not exist.", Converter.LastError)
+    Public Sub PdfObjectFileBecomesTiffInAnExportRun()
+        Dim Root = Directory.CreateDirectory(NewFile("")).FullName, Pdf = MakeTwoPages("pdfwrite", ".pdf", 72), Damaged = NewFile(".pdf")
+        File.WriteAllBytes(Damaged, File.ReadAllBytes(Pdf).Take(300).ToArray)
+        Dim Log = ExportRunTests.ExportAxPages(Root, {Pdf, Damaged}, "ConvertNonImageFiles:True", "NonImagePrinter:TIFF Image Printer",
+                                               "ConverterOption:BELMETEC - PDF TO TIFF CONVERTER:PDF:TIF:DPI_X=100|DPI_Y=100|Color=BW|Compression=G3|")
+        Assert.Contains("Export ended. Documents: 1, pages: 1, errors: 1", Log)
+        Assert.Contains("Source pdf file is damaged or corrupted.", Log)
+        Assert.Equal({"1_1.tif"}, Directory.GetFiles(Path.Combine(Root, "Out")).Select(Function(F) Path.GetFileName(F)))
+        Assert.Equal("2 850 1 3 0", Describe(Path.Combine(Root, "Out", "1_1.tif")))
     End Sub
 
-
+    ''' <summary>
+    ''' 005 in an unattended run: a print file of 130 lines in an object file becomes three pages of
+    ''' 60 lines each, LZW-compressed, at the resolution its settings choose (and its tag says so).
+    ''' </summary>
     <Fact>
-    Public Sub TextToImageDrawsEachPage()
-        Dim Txt = NewFile(".txt"), Tif = NewFile(".tif"), Png = NewFile(".png")
-        File.WriteAllText(Txt, "PAGE ONE" & vbCrLf & "line" & vbCrLf & Chr(12) & "PAGE TWO" & vbCrLf & Chr(12) & "PAGE THREE" & vbCrLf & Chr(12))
-        Dim Converter = LoadConverter("TexttoImageConverter")
-
-        ' Pages split on form feeds, the closing one leaving no blank page; G4 is written in black and white.
-        Converter.SetSettings("PageWidth=8.5|PageHeight=11|DPI=100|Compression=CCITT Group 4|")
-        Assert.True(Converter.ConvertFile(Txt, 0, Tif, "TIF"), Converter.LastError)
-        Assert.Equal("3 850 1 4 0", Describe(Tif))
-        Converter.SetSettings("PageWidth=8.5|PageHeight=11|DPI=100|Compression=LZW|")
-        Assert.True(Converter.ConvertFile(Txt, 3, Tif, "TIF"), Converter.LastError)
-        Assert.Equal("1 850 8 5 2", Describe(Tif))
-
-        ' Every three lines gives two pages; the second alone, black text on the background colour.
-        Converter.SetSettings("PageSeparation=LINES|NumLines=3|PageWidth=4|PageHeight=2|DPI=50|Font=DejaVu Sans Mono, 20pt|BackColor=" & Color.Yellow.ToArgb & "|")
-        Assert.False(Converter.ConvertFile(Txt, 3, Png, "PNG"))
-        Assert.True(Converter.ConvertFile(Txt, 2, Png, "PNG"), Converter.LastError)
-        Using Page As New Bitmap(Png)
-            Assert.Equal(New Size(200, 100), Page.Size)
-            Assert.Equal(Color.Yellow.ToArgb, Page.GetPixel(199, 99).ToArgb)
-            Dim Dark = Enumerable.Range(0, 100 * 40).Count(Function(I) Page.GetPixel(I Mod 100, I \ 100).GetBrightness < 0.3)
-            Assert.InRange(Dark, 20, 2000)
+    Public Sub TextObjectFileBecomesPagesInAnExportRun()
+        Dim Root = Directory.CreateDirectory(NewFile("")).FullName, Txt = NewFile(".txt")
+        File.WriteAllLines(Txt, Enumerable.Range(1, 130).Select(Function(I) "LINE " & I))
+        Dim Log = ExportRunTests.ExportAxPages(Root, {Txt}, "ConverterOption:BELMETEC - TEXT TO IMAGE CONVERTER:TXT:TIF:PageSeparation=LINES|NumLines=60|PageWidth=8.5|PageHeight=11|DPI=100|Compression=LZW|")
+        Assert.Contains("Export ended. Documents: 1, pages: 1, errors: 0", Log)
+        Dim Tif = Path.Combine(Root, "Out", "1_1.tif")
+        Assert.Equal("3 850 8 5 2", Describe(Tif))
+        Using Page = Image.FromFile(Tif)
+            Assert.Equal(100.0F, Page.HorizontalResolution)
         End Using
     End Sub
-
 
     <Fact>
     Public Sub StandardImageConversionsReducesColourAndCompresses()

@@ -357,6 +357,34 @@ Public Class ExportRunTests
     End Sub
 
     ''' <summary>
+    ''' Exports unattended (/d:) an ApplicationXtender database in Root holding one document a page
+    ''' file (Number its place, from 1) into Root\Out, pages named Number_page, with Define's
+    ''' definition and the Options; the TIFF printer is set up for the program. Returns the run's log.
+    ''' </summary>
+    Friend Shared Function ExportAxPages(ByVal Root As String, ByVal Pages() As String, ByVal ParamArray Options() As String) As String
+        Dim Db = Path.Combine(Root, "ax.mdb"), Log = Path.Combine(Root, "run.log"), Panel As Panel = Nothing
+        AxDatabase.Create(Db, "APP1", {"Name", "Number"})
+        For i = 0 To Pages.Length - 1
+            AxDatabase.AddDocument(Db, Path.Combine(Root, "objects"), "APP1", {Path.GetFileName(Pages(i)), (i + 1).ToString}, {Pages(i)})
+        Next
+        Dim Name = Define(Root, {"SourceModel:ApplicationXtender-Database Direct", "ExportField:Name", "ExportField:Number", "ExportFieldFormat:", "ConverterOption:",
+            "NamingPartCount:2", "NamingPart:0|Type|3", "NamingPart:0|FieldID|Source: Number", "NamingPart:0|FormatString|",
+            "NamingPart:1|Type|1", "NamingPart:1|Format|1", "NamingPart:1|FormatString|_0", "FolderPartCount:", "FolderPart:"}.Concat(Options).ToArray)
+        Try
+            Dim Source = ApplicationXtenderSourceTests.ConnectDirect(Db, Panel)
+            Assert.True(Source.SaveSettings(Path.Combine(Folder, "definitions", Name & ".source")))
+            Source.Disconnet()
+            StartHost("/install", "TiffImagePrinter.exe").WaitForExit()
+            Assert.True(RunHost("/d:" & Name & " /l:" & Log), "The unattended run did not end.")
+        Finally
+            For Each Saved In Directory.GetFiles(Path.Combine(Folder, "definitions"), Name & ".*")
+                File.Delete(Saved)
+            Next
+        End Try
+        Return File.ReadAllText(Log)
+    End Function
+
+    ''' <summary>
     ''' The other flags: /s: fills the search grid's rows from a list file's lines, /c:pages=true
     ''' re-exports a document whose page count changed since its history, /pid: gives the run its
     ''' number and with it its ThisRun log, and /? stops at the help before any later argument.

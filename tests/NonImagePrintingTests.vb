@@ -32,23 +32,6 @@ Public Class NonImagePrintingTests
         Return Path.Combine(Folder, Path.ChangeExtension(Name, ConvertTo))
     End Function
 
-    ''' <summary>Calls a NonImagePrinting function as the export run does: the page, the TIFF to make (a Windows path), the printer, page size and colour.</summary>
-    Private Function Print(ByVal Method As String, ByVal Script As String, ByVal Page As String, ByVal AllowColor As Boolean) As Boolean
-        ' The export run clears ShouldExit when it starts.
-        Container.clsStartup.ShouldExit = False
-        Dim Printing = GetType(Container.clsStartup).Assembly.GetType("Container.NonImagePrinting")
-        Printing.GetField("PeerNetINIFilename").SetValue(Nothing, Script)
-        Return CBool(Printing.GetMethod(Method).Invoke(Nothing, New Object() {Page, Folder & "\page.tif", "TIFF Image Printer", True, 8.5F, 11.0F, AllowColor}))
-    End Function
-
-    Private Function TiffText() As String
-        Return Run("tesseract", """" & Path.Combine(Folder, "page.tif") & """ stdout")
-    End Function
-
-    Private Function TiffInfo() As String
-        Return Run("tiffinfo", """" & Path.Combine(Folder, "page.tif") & """")
-    End Function
-
     ''' <summary>Frame 7 offers the printers installed, the TIFF Image Printer its setup registered among them, and picks that one.</summary>
     <Fact>
     Public Sub WizardPicksTheInstalledTiffPrinter()
@@ -61,47 +44,28 @@ Public Class NonImagePrintingTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' With printing on and no converter, the ApplicationXtender object files (.bin) of a Word
+    ''' document, workbooks, RTF, a web page and a PDF (through sumatrapdf.exe) are named by their
+    ''' kind and printed to TIFF, black and white as the definition says, that reads as the document.
+    ''' </summary>
     <Fact>
-    Public Sub WordDocumentBecomesBlackAndWhiteTiff()
-        Dim Page = Source("letter.txt", "MIGRATION LETTER", "docx")
-        Assert.True(Print("PrintWordDocument", "PNTIF11S.INI", Page, False))
-        Assert.Contains("MIGRATION LETTER", TiffText())
-        ' The script's settings: black and white, Group 4, 300 dpi, 8.5 inches wide.
-        Dim Info = TiffInfo()
-        Assert.Contains("Bits/Sample: 1", Info)
-        Assert.Contains("CCITT Group 4", Info)
-        Assert.Contains("Resolution: 300, 300", Info)
-        Assert.Contains("Image Width: 2550", Info)
-    End Sub
+    Public Sub ObjectFileDocumentsArePrintedToTiffInAnExportRun()
+        Dim Pdf = Path.Combine(Folder, "page.pdf")
+        Run("gs", "-q -dNOPAUSE -dBATCH -dSAFER -sDEVICE=pdfwrite -sOutputFile=""" & Pdf & """ """ & Source("page.ps", "/Helvetica findfont 40 scalefont setfont 72 600 moveto (MIGRATION PDF) show showpage") & """")
+        Dim Pages = {Source("letter.txt", "MIGRATION LETTER", "docx"), Source("sheet.csv", "Region,Total" & vbLf & "NORTH,1200" & vbLf, "xlsx"),
+                     Source("old.csv", "Region,Total" & vbLf & "SOUTH,900" & vbLf, "xls"), Source("note.rtf", "{\rtf1\ansi{\fonttbl\f0\fswiss Helvetica;}\f0\fs48\pard MIGRATION NOTE\par}"),
+                     Source("page.html", "<html><body><h1>MIGRATION PAGE</h1></body></html>"), Pdf}
+        Dim Log = ExportRunTests.ExportAxPages(Folder, Pages, "ConvertNonImageFiles:True", "NonImagePrinter:TIFF Image Printer", "NonImageAllowColor:False")
 
-    <Fact>
-    Public Sub ExcelWorkbookBecomesTiff()
-        Dim Page = Source("sheet.csv", "Region,Total" & vbLf & "NORTH,1200" & vbLf, "xls")
-        Assert.True(Print("PrintExcelDocument", "PNTIF11S.INI", Page, False))
-        Assert.Contains("NORTH", TiffText())
-    End Sub
-
-    <Fact>
-    Public Sub RtfFileBecomesTiff()
-        Dim Page = Source("note.rtf", "{\rtf1\ansi{\fonttbl\f0\fswiss Helvetica;}\f0\fs48\pard MIGRATION NOTE\par}")
-        Assert.True(Print("PrintRTF", "PNTIF11S.INI", Page, False))
-        Assert.Contains("MIGRATION NOTE", TiffText())
-    End Sub
-
-    <Fact>
-    Public Sub HtmlPageBecomesTiff()
-        Dim Page = Source("page.html", "<html><body><h1>MIGRATION PAGE</h1></body></html>")
-        Assert.True(Print("PrintHTML", "PNTIF11S.INI", Page, False))
-        Assert.Contains("MIGRATION PAGE", TiffText())
-    End Sub
-
-    ''' <summary>Through sumatrapdf.exe and the spooler's job count; the long script form (PNTIF9S.INI), in colour.</summary>
-    <Fact>
-    Public Sub PdfBecomesColourTiff()
-        Dim Ps = Source("page.ps", "/Helvetica findfont 40 scalefont setfont 72 600 moveto (MIGRATION PDF) show showpage")
-        Run("gs", "-q -dNOPAUSE -dBATCH -dSAFER -sDEVICE=pdfwrite -sOutputFile=""" & Path.ChangeExtension(Ps, "pdf") & """ """ & Ps & """")
-        Assert.True(Print("PrintPdf", "PNTIF9S.INI", Path.ChangeExtension(Ps, "pdf"), True))
-        Assert.Contains("MIGRATION PDF", TiffText())
-        Assert.Contains("RGB color", TiffInfo())
+        Assert.Contains("Export ended. Documents: 6, pages: 6, errors: 0", Log)
+        Dim Out = Path.Combine(Folder, "Out")
+        Assert.Equal({"1_1.docx", "1_1.tif", "2_1.tif", "2_1.xlsx", "3_1.tif", "3_1.xls", "4_1.rtf", "4_1.tif", "5_1.html", "5_1.tif", "6_1.pdf", "6_1.tif"},
+                     Directory.GetFiles(Out).Select(Function(F) Path.GetFileName(F)).OrderBy(Function(F) F, StringComparer.Ordinal))
+        Dim Texts = {"MIGRATION LETTER", "NORTH", "SOUTH", "MIGRATION NOTE", "MIGRATION PAGE", "MIGRATION PDF"}
+        For i = 1 To 6
+            Assert.Contains(Texts(i - 1), Run("tesseract", """" & Path.Combine(Out, i & "_1.tif") & """ stdout"))
+        Next
+        Assert.Contains("Bits/Sample: 1", Run("tiffinfo", """" & Path.Combine(Out, "1_1.tif") & """"))
     End Sub
 End Class

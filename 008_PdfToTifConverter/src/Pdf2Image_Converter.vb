@@ -200,13 +200,13 @@ Public Class Pdf2Image_Converter
             ' handle.
             TempFilename = _HostProcess.GetTempFile(False)
 
-            ' The host temp file name is split into a directory and a bare name. Those become
-            ' the library's output directory and file prefix. For "C:\Temp\abc" that gives
-            ' "C:\Temp" and "abc".
-            tmpApDir = TempFilename.Substring(0, TempFilename.LastIndexOf("\"))
+            ' The host temp file name is split at its last separator ("\" or this system's "/")
+            ' into a directory and a bare name. Those become the library's output directory and
+            ' file prefix. For "C:\Temp\abc" that gives "C:\Temp" and "abc".
+            tmpApDir = TempFilename.Substring(0, TempFilename.LastIndexOfAny("\/".ToCharArray))
             tmpApDir = tmpApDir.TrimEnd("\")
 
-            tmpApFile = TempFilename.Substring(TempFilename.LastIndexOf("\") + 1)
+            tmpApFile = TempFilename.Substring(TempFilename.LastIndexOfAny("\/".ToCharArray) + 1)
 
             cOutDir = GetChars(tmpApDir.Replace("\", "/"))
             cOutFile = GetChars(InFilename)

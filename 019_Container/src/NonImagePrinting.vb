@@ -470,13 +470,13 @@ Module NonImagePrinting
             intVersion = 7
         End If
 
-        ' OutFile must contain a backslash, and its name part a dot. Otherwise LastIndexOf gives
-        ' -1 and Substring throws outside the Try, so the exception reaches the caller. Example:
-        ' "C:\Out\doc1.tif" gives folder "C:\Out\" and name "doc1".
-        strOutFolder = OutFile.Substring(0, OutFile.LastIndexOf("\"))
+        ' OutFile must contain a separator ("\" or this system's "/"), and its name part a dot.
+        ' Otherwise LastIndexOfAny gives -1 and Substring throws outside the Try, so the exception
+        ' reaches the caller. Example: "C:\Out\doc1.tif" gives folder "C:\Out\" and name "doc1".
+        strOutFolder = OutFile.Substring(0, OutFile.LastIndexOfAny("\/".ToCharArray))
         If strOutFolder.EndsWith("\") = False Then strOutFolder &= "\"
 
-        strOutFilename = OutFile.Substring(OutFile.LastIndexOf("\") + 1)
+        strOutFilename = OutFile.Substring(OutFile.LastIndexOfAny("\/".ToCharArray) + 1)
         If strOutFilename.StartsWith("\") Then strOutFilename.TrimStart("\")
         strOutFilename = strOutFilename.Substring(0, strOutFilename.LastIndexOf("."))
         ' Drops dots left in front of the extension: "doc1..tif" becomes "doc1." and then "doc1".

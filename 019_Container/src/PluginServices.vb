@@ -24,7 +24,9 @@ Public Class PluginServices
         Dim Found As New List(Of AvailablePlugin)
         If Not IO.Directory.Exists(Folder) Then Return Nothing
 
-        For Each DllFile As String In IO.Directory.GetFiles(Folder, "*.dll")
+        ' In this system's form: Mono looks for a plug-in's native library (008's pdf2tiff) in the
+        ' assembly's folder as written, where a "\" leaves it unfound.
+        For Each DllFile As String In IO.Directory.GetFiles(Folder.Replace("\"c, IO.Path.DirectorySeparatorChar), "*.dll")
             Dim Types() As Type
             Try
                 Types = Assembly.LoadFrom(DllFile).GetExportedTypes()

@@ -263,6 +263,7 @@ Partial Public Class frmWizard
     End Sub
 
     Private Shared ReadOnly ImageExtensions As New Dictionary(Of String, String) From {{"tif", "TIFF"}, {"tiff", "TIFF"}, {"jpg", "JPEG"}, {"jpeg", "JPEG"}, {"png", "PNG"}, {"gif", "GIF"}, {"bmp", "BMP"}, {"jp2", "JPEG2000"}}
+    Private Shared ReadOnly DocumentExtensions() As String = {"pdf", "rtf", "htm", "html", "doc", "dot", "docx", "xls", "xlsx", "csv", "msg", "txt", "prn"}
 
     ''' <summary>
     ''' Copies, prints, converts, enhances, names and OCRs the pages of one version. Returns
@@ -284,7 +285,8 @@ Partial Public Class frmWizard
                 If Extension.Length < 2 Then Extension = ".tif"
                 Dim PageFile As String = _HostInterface.GetTempFile() & Extension.ToLower
                 PageFile = CopyPage(Page, PageFile, Version)
-                Dim Format As String = Inspector.InspectFile(PageFile, False).ImageFormat
+                Dim Found As FileInspector.FileInspector.FileInfo = Inspector.InspectFile(PageFile, False)
+                Dim Format As String = Found.ImageFormat
                 Dim IsImage As Boolean = Format.Length > 0
                 Dim Native As String = Nothing
                 Dim Kind As FileType = FileType.Image
@@ -298,15 +300,21 @@ Partial Public Class frmWizard
                 End If
                 If IsImage Then SubPage = 0
                 FileExtension = IO.Path.GetExtension(PageFile).TrimStart("."c).ToLower
-                ' An image in a file whose name tells no image kind (ApplicationXtender's .bin) is named by its format.
+                ' A page in a file whose name tells no kind of it (ApplicationXtender's .bin) is named by
+                ' its content: an image by its format, a document the run hands on by its kind.
                 If IsImage AndAlso Not ImageExtensions.ContainsKey(FileExtension) Then
                     FileExtension = ImageExtensions.First(Function(E) E.Value = Format).Key
+                ElseIf Not IsImage AndAlso Found.DocumentFormat.Length > 0 AndAlso Not DocumentExtensions.Contains(FileExtension) Then
+                    FileExtension = Found.DocumentFormat.ToLower
+                End If
+                If IO.Path.GetExtension(PageFile).TrimStart("."c).ToLower <> FileExtension Then
                     SafeRename(PageFile, IO.Path.ChangeExtension(PageFile, FileExtension))
                     PageFile = IO.Path.ChangeExtension(PageFile, FileExtension)
                 End If
 
                 If Not IsImage Then
-                    If optConvertNonImageFiles.Checked Then
+                    ' A kind that a chosen converter takes goes to it, not to the printer.
+                    If optConvertNonImageFiles.Checked AndAlso Not Converted.ContainsKey(FileExtension.ToUpper) Then
                         _CurrentStage = "Printing page " & Page.ToString
                         Dim Printed As String = PrintToTiff(PageFile)
                         If Printed IsNot Nothing Then
