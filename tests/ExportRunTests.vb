@@ -223,6 +223,8 @@ Public Class ExportRunTests
         Dim Files = Directory.GetFiles(Output, "*", SearchOption.AllDirectories).Select(Function(F) F.Substring(Output.Length + 1)).OrderBy(Function(F) F).ToArray
         Assert.Equal({"Smith_2_1/1001_001.png", "Smith_2_1/1001_001.txt", "Smith_2_1/1001_002.png", "Smith_2_1/1001_002.txt",
                       "Smithers_1_2/1003_001.png", "Smithers_1_2/1003_001.txt"}, Files)
+        ' The OCR text is Windows text: its lines end with CR LF.
+        Assert.EndsWith(vbCrLf, File.ReadAllText(Path.Combine(Output, Files(1))))
         ' The rule turned the pages wider than 150 pixels (200 x 50, 300 x 50) only.
         Dim Widths = Files.Where(Function(F) F.EndsWith(".png")).Select(Function(F)
                                       Using Page = Image.FromFile(Path.Combine(Output, F))
@@ -354,6 +356,27 @@ Public Class ExportRunTests
                                  End Sub)
         Assert.Equal({"ACME/1001_1.png", "Cog/2003_1.png", "Cog/2003_2.png"}, Listed(Path.Combine(Root, "Out")))
         Assert.Equal({"Cog|2003", "ACME|1001"}, File.ReadAllLines(Path.Combine(Root, "index.txt")).Where(Function(L) L.Length > 0))
+    End Sub
+
+    ''' <summary>
+    ''' The program as started is not registered (the licence server refuses): of 101 documents
+    ''' the run exports 100, and its log says the evaluation stopped it there.
+    ''' </summary>
+    <Fact>
+    Public Sub UnregisteredRunExportsAtMostAHundredDocuments()
+        Dim Archive = ScanFileSourceTests.MakeArchive()
+        Dim Con As New ADODB.Connection
+        Con.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Archive, "Accounts.scf", "scfdata.mdb"))
+        For Document = 4 To 101
+            Con.Execute("insert into Search (Field1,Field2) values ('" & (2000 + Document).ToString & "','Doe')")
+            Con.Execute("insert into Images values (" & Document.ToString & ", 8)")
+        Next
+        Con.Close()
+        Dim Log = Path.Combine(Archive, "run.log")
+        Assert.True(RunHost("/d:" & Define(Archive, "ConverterOption:") & " /l:" & Log), "The unattended run did not end.")
+        Assert.Contains("This evaluation version exports up to 100 documents at a time.", File.ReadAllText(Log))
+        Assert.Contains("Export ended. Documents: 100,", File.ReadAllText(Log))
+        Assert.Equal(100, FirstValues(Path.Combine(Archive, "index.txt")).Length)
     End Sub
 
     ''' <summary>
