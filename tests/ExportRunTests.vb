@@ -397,8 +397,14 @@ Public Class ExportRunTests
             Con.Execute("insert into Images values (" & Document.ToString & ", 8)")
         Next
         Con.Close()
-        Dim Log = Path.Combine(Archive, "run.log")
-        Assert.True(RunHost("/d:" & Define(Archive, "ConverterOption:") & " /l:" & Log), "The unattended run did not end.")
+        Dim Log = Path.Combine(Archive, "run.log"), Name = Define(Archive, "ConverterOption:")
+        Try
+            Assert.True(RunHost("/d:" & Name & " /l:" & Log), "The unattended run did not end.")
+        Finally
+            For Each Saved In Directory.GetFiles(Path.Combine(Folder, "definitions"), Name & ".*")
+                File.Delete(Saved)
+            Next
+        End Try
         Assert.Contains("This evaluation version exports up to 100 documents at a time.", File.ReadAllText(Log))
         Assert.Contains("Export ended. Documents: 100,", File.ReadAllText(Log))
         Assert.Equal(100, FirstValues(Path.Combine(Archive, "index.txt")).Length)
