@@ -146,9 +146,7 @@ Public Class ExportRunTests
                 "ExportField:Name", "ExportField:Number", "ExportField:" & Chr(250) & "StaticValue:5:{%FILENAME%}"})
             Assert.True(RunHost("/d:" & Name & Search), "The unattended run did not end.")
         Finally
-            For Each Saved In Directory.GetFiles(Path.GetDirectoryName(Definition), Name & ".*")
-                File.Delete(Saved)
-            Next
+            RemoveDefinition(Name)
         End Try
         Dim Files = Directory.GetFiles(Output).OrderBy(Function(F) F).ToArray
         Assert.All(Files, Sub(F) Assert.Equal(1, PixTools.PixImaging.PixImageStorage.Open(F).Images.Count))
@@ -200,9 +198,7 @@ Public Class ExportRunTests
         Try
             Assert.True(RunHost("/d:" & Name), "The unattended run did not end.")
         Finally
-            For Each Saved In Directory.GetFiles(Path.Combine(Folder, "definitions"), Name & ".*")
-                File.Delete(Saved)
-            Next
+            RemoveDefinition(Name)
         End Try
         Assert.Equal({"1001", "1002", "1003"}, FirstValues(Path.Combine(Output, "Index.txt")))
     End Sub
@@ -235,9 +231,7 @@ Public Class ExportRunTests
             Assert.True(RunHost("/d:" & Name & " /f:customer=smith* /h:Accounts /l:" & Path.Combine(LogFolder, "Again.log")), "The second run did not end.")
             Log2 = File.ReadAllText(Path.Combine(LogFolder, "again.log"))
         Finally
-            For Each Saved In Directory.GetFiles(Path.Combine(Folder, "definitions"), Name & ".*")
-                File.Delete(Saved)
-            Next
+            RemoveDefinition(Name)
             If SavedRules Is Nothing Then File.Delete(RulesFile) Else File.WriteAllBytes(RulesFile, SavedRules)
             If HistoryBefore Is Nothing Then Key.DeleteValue("History Database", False) Else Key.SetValue("History Database", HistoryBefore)
             Key.Flush()
@@ -270,6 +264,13 @@ Public Class ExportRunTests
         Assert.Equal({"accounts", "2", "3", "True"}, {Recorded.Name.Trim, Recorded.totalDocs.ToString, Recorded.TotalPages.ToString, Recorded.Completed.ToString})
     End Sub
 
+    ''' <summary>Removes a test's saved definition (one left behind changes the next wizard's start).</summary>
+    Private Shared Sub RemoveDefinition(ByVal Name As String)
+        For Each Saved In Directory.GetFiles(Path.Combine(Folder, "definitions"), Name & ".*")
+            File.Delete(Saved)
+        Next
+    End Sub
+
     ''' <summary>
     ''' A definition made by SaveDefinition on the archive, output in Archive\Out and the index
     ''' file Archive\index.txt; no OCR, rule or history unless Options say otherwise.
@@ -296,9 +297,7 @@ Public Class ExportRunTests
         Try
             WizardPagesTests.Answering(Reply, Sub() Assert.True(Wizard.LoadExportDefinition(Name)))
         Finally
-            For Each Saved In Directory.GetFiles(Path.Combine(Folder, "definitions"), Name & ".*")
-                File.Delete(Saved)
-            Next
+            RemoveDefinition(Name)
         End Try
         GetType(frmWizard).GetField("CurrentFrame", Flags).SetValue(Wizard, 11S)
         GetType(frmWizard).GetMethod("ShowFrame", Flags).Invoke(Wizard, Nothing)
@@ -401,9 +400,7 @@ Public Class ExportRunTests
         Try
             Assert.True(RunHost("/d:" & Name & " /l:" & Log), "The unattended run did not end.")
         Finally
-            For Each Saved In Directory.GetFiles(Path.Combine(Folder, "definitions"), Name & ".*")
-                File.Delete(Saved)
-            Next
+            RemoveDefinition(Name)
         End Try
         Assert.Contains("This evaluation version exports up to 100 documents at a time.", File.ReadAllText(Log))
         Assert.Contains("Export ended. Documents: 100,", File.ReadAllText(Log))
@@ -431,9 +428,7 @@ Public Class ExportRunTests
             StartHost("/install", "TiffImagePrinter.exe").WaitForExit()
             Assert.True(RunHost("/d:" & Name & " /l:" & Log), "The unattended run did not end.")
         Finally
-            For Each Saved In Directory.GetFiles(Path.Combine(Folder, "definitions"), Name & ".*")
-                File.Delete(Saved)
-            Next
+            RemoveDefinition(Name)
         End Try
         Return File.ReadAllText(Log)
     End Function
