@@ -177,8 +177,7 @@ Public Class APP
 End Class
 
 Public Class Fields
-    Implements IEnumerable
-    Private _Items As New List(Of Field)
+    Inherits ListFrom1(Of Field)
 
     Friend Sub New(ByVal App As APP)
         Dim Rs = App.Connection.Run("select colnum, coldesc, colwidth, datatypeid, listtable, required, readonly from ae_adefs where appid = ? order by colnum", App.Id)
@@ -196,27 +195,10 @@ Public Class Fields
                 End While
                 F.FormatString = String.Join(vbTab, Items)
             End If
-            _Items.Add(F)
+            Add(F)
             Rs.MoveNext()
         End While
     End Sub
-
-    Public ReadOnly Property Count As Integer
-        Get
-            Return _Items.Count
-        End Get
-    End Property
-
-    ''' <summary>From 1.</summary>
-    Public ReadOnly Property Item(ByVal Index As Integer) As Field
-        Get
-            Return _Items(Index - 1)
-        End Get
-    End Property
-
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return _Items.GetEnumerator
-    End Function
 End Class
 
 Public Class Field
@@ -337,33 +319,20 @@ End Class
 
 ''' <summary>The document's index rows.</summary>
 Public Class DocIndexes
-    Private _Items As New List(Of DOCINDEX)
+    Inherits ListFrom1(Of DOCINDEX)
 
     Friend Sub New(ByVal Doc As DOC)
-        Dim Count As Integer = Doc.App.Fields.Count
+        Dim FieldCount As Integer = Doc.App.Fields.Count
         Dim Rs = Doc.App.Connection.Run("select rowid, * from " & Doc.App.DataTable & " where docid = ? order by rowid", Doc.Id)
         While Not Rs.EOF
-            Dim Values(Count - 1) As String
-            For i As Integer = 0 To Count - 1
+            Dim Values(FieldCount - 1) As String
+            For i As Integer = 0 To FieldCount - 1
                 Values(i) = DBConnection.Text(Rs.Fields("field" & (i + 1)).Value)
             Next
-            _Items.Add(New DOCINDEX(Doc, CLng(Rs.Fields(0).Value), Values))
+            Add(New DOCINDEX(Doc, CLng(Rs.Fields(0).Value), Values))
             Rs.MoveNext()
         End While
     End Sub
-
-    Public ReadOnly Property Count As Integer
-        Get
-            Return _Items.Count
-        End Get
-    End Property
-
-    ''' <summary>From 1.</summary>
-    Public ReadOnly Property Item(ByVal Index As Integer) As DOCINDEX
-        Get
-            Return _Items(Index - 1)
-        End Get
-    End Property
 End Class
 
 Public Class DOCINDEX
@@ -419,7 +388,7 @@ Public Class DOCINDEX
 End Class
 
 Public Class Pages
-    Private _Items As New List(Of PAGE)
+    Inherits ListFrom1(Of PAGE)
 
     Friend Sub New(ByVal Doc As DOC)
         Dim App As APP = Doc.App
@@ -433,8 +402,8 @@ Public Class Pages
         Rs = App.Connection.Run("select pagenum, pagever, subpagenum, objectid, pathid, (select count(*) from " & App.PageTable & " o where o.objectid = p.objectid) from " & App.PageTable & " p where docid = ? order by pagenum, pagever", Doc.Id)
         While Not Rs.EOF
             Dim Number As Integer = CInt(Rs.Fields("pagenum").Value)
-            If _Items.Count = 0 OrElse _Items(_Items.Count - 1).Number <> Number Then _Items.Add(New PAGE With {.Number = Number})
-            Dim Page As PAGE = _Items(_Items.Count - 1)
+            If Count = 0 OrElse Me(Count).Number <> Number Then Add(New PAGE With {.Number = Number})
+            Dim Page As PAGE = Me(Count)
             Dim ObjectId As Long = CLng(Rs.Fields("objectid").Value)
             ' Where ApplicationXtender keeps an object: two folder levels of 1048576 and 1024 ids.
             Dim File As String = Paths(CInt(Rs.Fields("pathid").Value)) & "\" & App.Name & "\" & (ObjectId \ 1048576) & "\" & ((ObjectId Mod 1048576) \ 1024) & "\" & ObjectId & ".bin"
@@ -443,19 +412,6 @@ Public Class Pages
             Rs.MoveNext()
         End While
     End Sub
-
-    Public ReadOnly Property Count As Integer
-        Get
-            Return _Items.Count
-        End Get
-    End Property
-
-    ''' <summary>From 1.</summary>
-    Public ReadOnly Property Item(ByVal Index As Integer) As PAGE
-        Get
-            Return _Items(Index - 1)
-        End Get
-    End Property
 End Class
 
 Public Class PAGE
@@ -464,10 +420,14 @@ Public Class PAGE
 End Class
 
 Public Class PageVersions
-    Inherits List(Of PAGEVERSION)
+    Inherits ListFrom1(Of PAGEVERSION)
+End Class
 
-    ''' <summary>From 1.</summary>
-    Default Public Shadows ReadOnly Property Item(ByVal Index As Integer) As PAGEVERSION
+''' <summary>A list whose items count from 1, as ApplicationXtender's collections do.</summary>
+Public Class ListFrom1(Of T)
+    Inherits List(Of T)
+
+    Default Public Shadows ReadOnly Property Item(ByVal Index As Integer) As T
         Get
             Return MyBase.Item(Index - 1)
         End Get
@@ -578,27 +538,9 @@ Public Class QUERY
 End Class
 
 Public Class QueryResults
-    Implements IEnumerable
-    Private _Items As List(Of QUERYRESULT)
+    Inherits ListFrom1(Of QUERYRESULT)
 
     Friend Sub New(ByVal Items As List(Of QUERYRESULT))
-        _Items = Items
+        AddRange(Items)
     End Sub
-
-    Public ReadOnly Property Count As Integer
-        Get
-            Return _Items.Count
-        End Get
-    End Property
-
-    ''' <summary>From 1.</summary>
-    Default Public ReadOnly Property Item(ByVal Index As Integer) As QUERYRESULT
-        Get
-            Return _Items(Index - 1)
-        End Get
-    End Property
-
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return _Items.GetEnumerator
-    End Function
 End Class
