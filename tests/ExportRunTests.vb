@@ -61,7 +61,7 @@ Public Class ExportRunTests
         modImageConversionAndEnhancements.TotalRules = 0
         Dim Engine As New ImageEnhancementEngine("")
         Engine.LoadDataFiles(Folder)
-        Answer(Sub(Dialog)
+        WizardPagesTests.Answering(Sub(Dialog)
                    Dim Box = Function(Name As String) Dialog.Controls.Find(Name, True)(0)
                    CType(Box("optItem1"), ComboBox).SelectedItem = "Image Width"
                    CType(Box("lstCheckType1"), ComboBox).SelectedItem = "More Than"
@@ -73,25 +73,6 @@ Public Class ExportRunTests
         Engine.SaveRules(Path.Combine(Folder, "enhancements.data"))
         Return Engine.CreateDescription(0)
     End Function
-
-    ''' <summary>
-    ''' Runs the job while answering the first dialog it opens.
-    ''' </summary>
-    Private Shared Sub Answer(ByVal Reply As Action(Of Form), ByVal Job As Action)
-        Dim Clock As New Timer With {.Interval = 50}
-        AddHandler Clock.Tick, Sub()
-                                   Dim Dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.Visible AndAlso F.Modal)
-                                   If Dialog Is Nothing Then Return
-                                   Clock.Stop()
-                                   Reply(Dialog)
-                               End Sub
-        Clock.Start()
-        Try
-            Job()
-        Finally
-            Clock.Stop()
-        End Try
-    End Sub
 
     ''' <summary>
     ''' Runs Container.exe with the arguments and waits for it to end. The first start of a fresh
@@ -117,11 +98,12 @@ Public Class ExportRunTests
         End Using
     End Function
 
-    Private Shared Function StartHost(ByVal Arguments As String, Optional ByVal Program As String = "Container.exe") As Process
+    ''' <summary>Starts Program beside the tests (the built program) in the user profile Profile, or the tests' own.</summary>
+    Friend Shared Function StartHost(ByVal Arguments As String, Optional ByVal Program As String = "Container.exe", Optional ByVal Profile As String = Nothing) As Process
         Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(Folder, Program) & """ " & Arguments)
         Info.UseShellExecute = False
         Info.WorkingDirectory = Folder
-        Info.EnvironmentVariables("HOME") = Home
+        Info.EnvironmentVariables("HOME") = If(Profile, Home)
         Info.EnvironmentVariables("MONO_IOMAP") = "all"
         Return Process.Start(Info)
     End Function
@@ -218,7 +200,7 @@ Public Class ExportRunTests
         Dim Log1 As String, Log2 As String
         Try
             ' The history database, its tables made on request, is the one the program connects to.
-            Answer(Sub(Dialog) Dialog.DialogResult = DialogResult.Yes, Sub() Call New clsHistory(HistoryDb).Dispose())
+            WizardPagesTests.Answering(Sub(Dialog) Dialog.DialogResult = DialogResult.Yes, Sub() Call New clsHistory(HistoryDb).Dispose())
             Key.SetValue("History Database", HistoryDb)
             Key.Flush()
             SaveDefinition(Name, Archive, Output, IndexFile, SaveRule())
@@ -450,7 +432,7 @@ Public Class ExportRunTests
         Dim HistoryDb = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Archive, "history.mdb") & ";"
         Dim Log1 As String, Log2 As String, Log3 As String = ""
         Try
-            Answer(Sub(Dialog) Dialog.DialogResult = DialogResult.Yes, Sub() Call New clsHistory(HistoryDb).Dispose())
+            WizardPagesTests.Answering(Sub(Dialog) Dialog.DialogResult = DialogResult.Yes, Sub() Call New clsHistory(HistoryDb).Dispose())
             Key.SetValue("History Database", HistoryDb)
             Key.Flush()
             SaveDefinition(Name, Archive, Path.Combine(Archive, "Out"), Path.Combine(Archive, "index.txt"), "")

@@ -14,7 +14,7 @@ Public Class HostStartTests
         Dim Home = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "home" & Guid.NewGuid.ToString("N"))).FullName
         Dim Started = Date.Now
 
-        Using FirstRun = StartHost(Folder, Home)
+        Using FirstRun = ExportRunTests.StartHost("", Profile:=Home)
             ' The evaluation notice is up once the install record exists.
             Assert.True(WaitFor(Function() Directory.GetFiles(Home, "values.xml", SearchOption.AllDirectories).Length > 0))
             Threading.Thread.Sleep(1000)
@@ -22,7 +22,7 @@ Public Class HostStartTests
             FirstRun.Kill()
         End Using
 
-        Using SecondRun = StartHost(Folder, Home)
+        Using SecondRun = ExportRunTests.StartHost("", Profile:=Home)
             Dim Log As String = Nothing
             Try
                 Assert.True(WaitFor(Function()
@@ -43,15 +43,6 @@ Public Class HostStartTests
             Assert.Contains("Components Loaded.", Log)
         End Using
     End Sub
-
-    Private Shared Function StartHost(ByVal Folder As String, ByVal Home As String) As Process
-        Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(Folder, "Container.exe") & """")
-        Info.UseShellExecute = False
-        Info.WorkingDirectory = Folder
-        Info.EnvironmentVariables("HOME") = Home
-        Info.EnvironmentVariables("MONO_IOMAP") = "all"
-        Return Process.Start(Info)
-    End Function
 
     Private Shared Function WaitFor(ByVal Condition As Func(Of Boolean)) As Boolean
         Dim Limit = Date.Now.AddSeconds(90)
