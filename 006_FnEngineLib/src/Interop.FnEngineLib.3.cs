@@ -5,11 +5,11 @@ namespace FnEngineLib
     using System.Runtime.InteropServices;
     
     /// <summary>
-    /// The interface and ImageInfoClass carry the same GUID on purpose: CoClass lets callers write
-    /// "new ImageInfo()", which the runtime turns into creating ImageInfoClass. Changing either
-    /// GUID alone breaks that mapping.
+    /// The interface carries the GUID of its default interface IFnImageInfo, and CoClass lets callers write
+    /// "new ImageInfo()", which the runtime turns into creating ImageInfoClass. The class identifier
+    /// stays on ImageInfoClass.
     /// </summary>
-    [Guid("DDA993F3-7BA9-11D2-B44B-008048AE8D99")]
+    [Guid("DDA99401-7BA9-11D2-B44B-008048AE8D99")]
     [CoClass(typeof(ImageInfoClass))]
     [ComImport()]
     public interface ImageInfo : IFnImageInfo
@@ -443,8 +443,8 @@ namespace FnEngineLib
     }
     
     /// <summary>
-    /// Must keep the same GUID as ImageInfo, because CoClass on that interface resolves to this
-    /// class by type. The GUID is also the class identifier used to create the COM object.
+    /// CoClass on ImageInfo resolves to this class by type, not by GUID. The GUID is the class
+    /// identifier used to create the COM object.
     /// </summary>
     [Guid("DDA993F3-7BA9-11D2-B44B-008048AE8D99")]
     [ClassInterface(ClassInterfaceType.None)]
