@@ -41,7 +41,7 @@ Public Class ConvertersTests
     End Function
 
     ''' <summary>
-    ''' 008 in an unattended run, found by the program in its converters folder: the object file
+    ''' PdfToTifConverter in an unattended run, found by the program in its converters folder: the object file
     ''' of a two-page PDF becomes a two-page TIFF at the resolution, colour and compression of its
     ''' settings, not the printer's, though printing is on; a damaged PDF fails its document alone.
     ''' </summary>
@@ -58,7 +58,7 @@ Public Class ConvertersTests
     End Sub
 
     ''' <summary>
-    ''' 005 in an unattended run: a print file of 130 lines in an object file becomes three pages of
+    ''' TexttoImageConverter in an unattended run: a print file of 130 lines in an object file becomes three pages of
     ''' 60 lines each, LZW-compressed, at the resolution its settings choose (and its tag says so).
     ''' </summary>
     <Fact>

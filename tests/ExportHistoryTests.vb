@@ -9,7 +9,7 @@ Imports Xunit
 ''' <summary>
 ''' Export history as the wizard joins it: the connection string set from the menu, documents
 ''' recorded as the export run records them, Manage History listing and deleting with undo through
-''' the source plug-in (020's ScanFile source over a made archive).
+''' the source plug-in (App's ScanFile source over a made archive).
 ''' </summary>
 <Collection("Export run")>
 Public Class ExportHistoryTests

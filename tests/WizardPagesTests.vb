@@ -5,7 +5,7 @@ Imports Xunit
 
 ''' <summary>
 ''' The wizard's pages as the program builds them: frmWizard with the plug-ins PluginServices finds
-''' beside the program, the ScanFile source (020) over a made archive and the text export (002).
+''' beside the program, the ScanFile source (App) over a made archive and the text export (BasicIndexExport).
 ''' </summary>
 Public Class WizardPagesTests
 
@@ -240,7 +240,7 @@ Public Class WizardPagesTests
         Wizard.Close()
     End Sub
 
-    ''' <summary>Links need an export with fields of its own: the microfilm export (017) has three.</summary>
+    ''' <summary>Links need an export with fields of its own: the microfilm export (KodakArchiveWriterExport) has three.</summary>
     <Fact>
     Public Sub FieldLinksAreAddedEditedAndRemoved()
         Dim Wizard = Named(ScanFileSourceTests.MakeArchive(), "BelmeTec - Kodak Archive Writer Interface")

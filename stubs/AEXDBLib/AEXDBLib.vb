@@ -1,9 +1,9 @@
 ' Stand-in for AEXDBLib, the COM API of ApplicationXtender (aexdb.dll), which can't be had here. It works,
 ' through the ADODB stand-in, on the tables and object files that the AxDatabase stand-in makes and that
-' 010_ApplicationXtenderDbaseDirect reads. The database is the file named by the value "DataSource" under
+' ApplicationXtenderDbaseDirect reads. The database is the file named by the value "DataSource" under
 ' the registry key handed in as RegistryKey. No users are kept, so any login is let in; check-out and
 ' check-in succeed and keep nothing; there are no revisions, annotations or form overlays. It is built as
-' aexdb.dll, the file whose version 018 reads as ApplicationXtender's. Only the members 018 calls are here.
+' aexdb.dll, the file whose version LegatoBridge reads as ApplicationXtender's. Only the members LegatoBridge calls are here.
 
 Public Enum AX_DB_FIELDTYPES
     AX_DB_FIELDTYPE_SHORT_TEXT = 1

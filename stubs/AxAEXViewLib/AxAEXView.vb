@@ -3,7 +3,7 @@
 ' own format, through the PixTools stand-in and System.Drawing. A text (COLD) file saved as an image is
 ' drawn line by line. Annotation and form-overlay settings are kept but draw nothing: the ApplicationXtender
 ' stand-in holds none, so NeedForm, which asks for a COLD page's form, is not raised.
-' Only the members 018 (MigrationMasterExport, frmAexViewer) uses are here.
+' Only the members LegatoBridge (MigrationMasterExport, frmAexViewer) uses are here.
 Imports System.Drawing
 Imports System.Windows.Forms
 Imports PixTools.PixImaging

@@ -1,5 +1,5 @@
 ' Stand-in for an ApplicationXtender installation, which can't be had here: its database and its object
-' files. The tables hold only the columns that 010_ApplicationXtenderDbaseDirect and the AEXDBLib stand-in
+' files. The tables hold only the columns that ApplicationXtenderDbaseDirect and the AEXDBLib stand-in
 ' read, and are made through the ADODB stand-in (the database is the file an Access connection names):
 '   ae_apps (appid, appname, dtname, dlname)       one row per application
 '   ae_paths (pathid, path)                        the folders that hold object files

@@ -1,7 +1,7 @@
 // Stand-in for the OCR engine's server (what FnEngineLib.FnEngineClass creates), outside code that
-// can't be had here. It is registered under the ProgId "FnEngineLib.FnEngine", which 006's
-// EngineServerAttribute hands FnEngineClass's calls to, and holds only the members that 019
-// (frmWizard CreateOCR) and 009 call. Recognition is real, by Debian's tesseract-ocr program:
+// can't be had here. It is registered under the ProgId "FnEngineLib.FnEngine", which FnEngineLib's
+// EngineServerAttribute hands FnEngineClass's calls to, and holds only the members that Container
+// (frmWizard CreateOCR) and BelmeTec call. Recognition is real, by Debian's tesseract-ocr program:
 // AnalyzeRecognize reads ImageFileName (appending to the pages read before when AppendToEnd is
 // set), Export writes the text as RTF, text or CSV in the requested encoding, or as HTML (hOCR),
 // ExportToPDF writes a searchable PDF, ClearImage forgets the pages. The spreadsheet (BIFF) and

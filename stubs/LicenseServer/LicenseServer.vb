@@ -1,4 +1,4 @@
-' Stand-in for the vendor's licence server, a server that can't be had here. 015's
+' Stand-in for the vendor's licence server, a server that can't be had here. BelmeTecLicensing's
 ' LicensingClient reaches it through CreateObject("BelmeTec.LicenseServer") to register a licence
 ' key. It always refuses: no key is accepted.
 

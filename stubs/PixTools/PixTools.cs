@@ -1,5 +1,5 @@
 // Stand-in for the PixTools imaging SDK, outside code that can't be had here. It holds only the
-// members that Migration Master's parts call (009 BelmeTec, 017, 018, 019) and does their work on
+// members that Migration Master's parts call (BelmeTec, KodakArchiveWriterExport, LegatoBridge, Container) and does their work on
 // real files: TIFF pages through BitMiracle.LibTiff.NET, JPEG/BMP/PNG/GIF through System.Drawing
 // (libgdiplus), JPEG 2000 through OpenJPEG's opj_compress/opj_decompress (Debian libopenjp2-tools).
 // PixView is a plain picture box.

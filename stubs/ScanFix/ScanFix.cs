@@ -1,5 +1,5 @@
 // Stand-in for the ScanFix image-cleanup ActiveX control's server (SCANFIXLib._DScanFix), outside
-// code that can't be had here. It is registered under the ProgId "SCANFIXLib.ScanFix", where 001's
+// code that can't be had here. It is registered under the ProgId "SCANFIXLib.ScanFix", where AxSCANFIXLib's
 // AxScanFix obtains its control object. The jobs call SetToDefault, LoadSettings and EnhanceFile:
 // it keeps the settings it is given and writes the input image to the output unchanged. It does
 // no cleanup of its own; the members no job calls throw NotSupportedException.

@@ -1,5 +1,5 @@
 ' Stand-in for WScript.Shell of the Windows Script Host, outside code that can't be had here.
-' CreateObject("WScript.Shell") finds this class by its ProgId. Only Run is called (009's
+' CreateObject("WScript.Shell") finds this class by its ProgId. Only Run is called (BelmeTec's
 ' ApplicationRun rules): it starts the command line and, when asked, waits for it to end.
 
 <System.Runtime.InteropServices.ProgId("WScript.Shell")> _

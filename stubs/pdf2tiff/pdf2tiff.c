@@ -1,5 +1,5 @@
 /*
- * Stand-in for the native Windows library pdf2tiff.dll that 008_PdfToTifConverter declares
+ * Stand-in for the native Windows library pdf2tiff.dll that PdfToTifConverter declares
  * (apOpen, apSetProperty, apConvert, apConvertPage, apClose). Built by the converter's project
  * as converters/libpdf2tiff.so, which Mono reaches for "pdf2tiff.dll". It hands the work on to
  * Ghostscript (gs), and to tiffcp (libtiff-tools) for JPEG compression, which gs can't write.
