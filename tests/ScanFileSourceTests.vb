@@ -6,7 +6,7 @@ Imports MigrationMaster.Objects
 Imports Xunit
 
 ''' <summary>
-''' Until 019's MigrationMasterHost lands, this minimal host gives the plug-in what it calls:
+''' A minimal host that gives the plug-in what it calls:
 ''' SplitImage (one file per TIFF page) and AddFileToGC.
 ''' </summary>
 Public Class TestHost
