@@ -1797,7 +1797,7 @@ checkloop:  If EOF(FileId) = False Then GoTo mainloop
             ' Documents under retention are excluded on AX 6 and later.
             If CurrentAxVersion >= 6 Then Me._Query.ExcludeRetentionDocs = True
 
-            Me._Query.MaxResultSetSize = Integer.MaxValue 'Workaround for ART-1703
+            Me._Query.MaxResultSetSize = Integer.MaxValue 'No limit on the size of the result set
 
             'Process the sort data if any
             If (Not Me._SortData Is Nothing) AndAlso (Me._SortData.Count > 0) Then
