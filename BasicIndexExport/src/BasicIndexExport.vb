@@ -183,7 +183,7 @@ Public Class BasicIndexExport
                         For Each fsFileInfo In DocPages
                             ' Only a change of ImageFileName starts a new record, so consecutive
                             ' pages of one multipage image give a single line. This check is
-                            ' case-sensitive, unlike the one on 173.
+                            ' case-sensitive, unlike the file-name match below.
                             If Not strLastFile = fsFileInfo.ImageFileName Then
 
                                 If strLastFile.Length > 0 Then
