@@ -19,7 +19,7 @@ Public Class ScanFileSource
     Private DatabasePath As String
     Private FolderName As String
     Private AdoCon As ADODB.Connection
-    Private FieldIds As New System.Collections.Specialized.NameValueCollection
+    Private FieldColumns As New System.Collections.Specialized.NameValueCollection
     ''' <summary>
     ''' Holds the Connect values from the last Query, in the order the rows came back.
     ''' </summary>
@@ -202,7 +202,7 @@ Public Class ScanFileSource
             _FieldCount += 3
             ' SetFieldValue finds a field's column through its name.
             For i = 0 To _FieldCount - 1
-                FieldIds(FieldProperties(i).Name) = FieldProperties(i).InternalName
+                FieldColumns(FieldProperties(i).Name) = FieldProperties(i).InternalName
             Next
 
         Catch ex As Exception
@@ -717,9 +717,9 @@ Public Class ScanFileSource
                     QueryCommand &= "(" & Column & " <'" & QueryItem.QueryData(0).ToString.Replace("'", "''") & "') "
                 Case QueryType.IsOneOf
                     QueryCommand &= "(" & Column & " in("
-                    For Each FieldID As String In QueryItem.QueryData
-                        If Not FieldID Is Nothing AndAlso FieldID.Trim.Length > 0 Then
-                            QueryCommand &= "'" & FieldID.ToString.Replace("'", "''").Replace("*", "%").Trim & "',"
+                    For Each ListValue As String In QueryItem.QueryData
+                        If Not ListValue Is Nothing AndAlso ListValue.Trim.Length > 0 Then
+                            QueryCommand &= "'" & ListValue.ToString.Replace("'", "''").Replace("*", "%").Trim & "',"
                         End If
                     Next
                     ' Removes the comma after the last value, and closes the list and the condition.
@@ -786,14 +786,14 @@ Public Class ScanFileSource
 
     Public Function SetFieldValue(ByVal FieldName As String, ByVal FieldValue As String) As Boolean Implements SourceModel.SetFieldValue
         Try
-            Dim DevTest As String = "update search set " & FieldIds(FieldName)
+            Dim UpdateCommand As String = "update search set " & FieldColumns(FieldName)
             ' Quotes are doubled, and a Nothing value is written as the empty string ''.
-            DevTest &= "='" & If(FieldValue Is Nothing, FieldValue, FieldValue.Replace("'", "''"))
+            UpdateCommand &= "='" & If(FieldValue Is Nothing, FieldValue, FieldValue.Replace("'", "''"))
             ' The update targets the loaded document. With none loaded the id is -1 or 0, no row
             ' matches, and True is still returned.
-            DevTest &= "' where Connect=" & _CurrentDocId
-            DevTest &= ";"
-            AdoCon.Execute(DevTest)
+            UpdateCommand &= "' where Connect=" & _CurrentDocId
+            UpdateCommand &= ";"
+            AdoCon.Execute(UpdateCommand)
             Return True
         Catch ex As Exception
             RaiseEvent LogEvent("ERROR: Failed to update field value for field '" & FieldName & "' to '" & FieldValue & "'. Description: " & ex.Message)
