@@ -18,7 +18,7 @@ Public Class BasicIndexExport
     Private bFileOpen As Boolean = False
 
     Private _LastError As String
-    Public Event CancelExport(ByVal Error_Renamed As String) Implements MigrationMaster.ExportModel.CancelExport
+    Public Event CancelExport(ByVal Reason As String) Implements MigrationMaster.ExportModel.CancelExport
     Public Event UpdateIndex(ByVal FieldName As String, ByVal NewValue As Object) Implements MigrationMaster.ExportModel.UpdateIndex
     Public Event LogEvent(ByVal Log As String) Implements MigrationMaster.ExportModel.LogEvent
 
