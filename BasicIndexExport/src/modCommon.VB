@@ -20,41 +20,41 @@ EF:
 
         On Error GoTo ComputeTime_Err
 
-        Dim Sec As Single, Min As Single, Hour As Single, Day As Integer
-        Dim nMin As Single
-        Dim h As String
+        Dim Sec As Single, Hours As Single, Hour As Single, Day As Integer
+        Dim Minutes As Single
+        Dim Result As String
 
         NumSeconds = Math.Abs(NumSeconds)
 
-        If NumSeconds >= 60 Then nMin = CDbl(NumSeconds / 60) Else nMin = 0
-        If nMin >= 60 Then Min = CDbl(nMin / 60) Else Min = 0
-        If Min >= 24 Then Day = Int(Min / 24) Else Day = 0
+        If NumSeconds >= 60 Then Minutes = CDbl(NumSeconds / 60) Else Minutes = 0
+        If Minutes >= 60 Then Hours = CDbl(Minutes / 60) Else Hours = 0
+        If Hours >= 24 Then Day = Int(Hours / 24) Else Day = 0
 
-        Min = Int(Min - Int(Day * 24))
-        nMin = Int(nMin - Int((Day * 24 + Min) * 60))
-        Sec = NumSeconds - (Int(nMin * 60) + Int(Min * 3600) + Day * 86400.0F)
-        h = ""
+        Hours = Int(Hours - Int(Day * 24))
+        Minutes = Int(Minutes - Int((Day * 24 + Hours) * 60))
+        Sec = NumSeconds - (Int(Minutes * 60) + Int(Hours * 3600) + Day * 86400.0F)
+        Result = ""
         If Day > 1 Then
-            h = h & Format(Day, "#,##0") & " days "
+            Result = Result & Format(Day, "#,##0") & " days "
         ElseIf Day = 1 Then
-            h = h & Format(Day, "#,##0") & " day "
+            Result = Result & Format(Day, "#,##0") & " day "
         End If
-        If Min > 1 Then
-            h = h & Min & " hours "
-        ElseIf Min = 1 Then
-            h = h & Min & " hour "
+        If Hours > 1 Then
+            Result = Result & Hours & " hours "
+        ElseIf Hours = 1 Then
+            Result = Result & Hours & " hour "
         End If
-        If nMin > 1 Then
-            h = h & nMin & " minutes "
-        ElseIf nMin = 1 Then
-            h = h & nMin & " minute "
+        If Minutes > 1 Then
+            Result = Result & Minutes & " minutes "
+        ElseIf Minutes = 1 Then
+            Result = Result & Minutes & " minute "
         End If
-        If Len(h) > 2 Then
-            h = h & Format(Sec, "#0") & " seconds."
+        If Len(Result) > 2 Then
+            Result = Result & Format(Sec, "#0") & " seconds."
         Else
-            h = h & Format(Sec, "#0") & " seconds."
+            Result = Result & Format(Sec, "#0") & " seconds."
         End If
-        ComputeTime = h
+        ComputeTime = Result
         Exit Function
 ComputeTime_Err:
         ComputeTime = "Unable to compute " & Format(NumSeconds, "#,##0") & " seconds."
