@@ -17,8 +17,8 @@ DoesNotExist:
     End Function
 
     ''' <summary>
-    ''' Splits a seconds count into days, hours, minutes and seconds. varMinutes ends up holding
-    ''' hours and varWork minutes. For 3725 seconds the result is "1 hour 2 minutes 5 seconds."
+    ''' Splits a seconds count into days, hours, minutes and seconds. For 3725 seconds the result
+    ''' is "1 hour 2 minutes 5 seconds."
     ''' </summary>
     Public Function ComputeTime(ByVal NumSeconds As Single) As String
 
@@ -26,33 +26,33 @@ DoesNotExist:
 
         Dim varDays As Integer
         Dim varSeconds As Single
+        Dim varHours As Single
         Dim varMinutes As Single
-        Dim varWork As Single
 
         ' Negative durations are shown as positive.
         NumSeconds = Math.Abs(NumSeconds)
 
         If NumSeconds >= 60 Then
-            varWork = NumSeconds / 60
-        Else
-            varWork = 0
-        End If
-
-        If varWork >= 60 Then
-            varMinutes = varWork / 60
+            varMinutes = NumSeconds / 60
         Else
             varMinutes = 0
         End If
 
-        If varMinutes >= 24 Then
-            varDays = Int(varMinutes / 24)
+        If varMinutes >= 60 Then
+            varHours = varMinutes / 60
+        Else
+            varHours = 0
+        End If
+
+        If varHours >= 24 Then
+            varDays = Int(varHours / 24)
         Else
             varDays = 0
         End If
 
-        varMinutes = Int(varMinutes - (Int(varDays * 24)))
-        varWork = Int(varWork - (Int((varDays * 24 + varMinutes) * 60)))
-        varSeconds = NumSeconds - ((Int(varWork * 60)) + (Int((varDays * 24 + varMinutes) * 3600)))
+        varHours = Int(varHours - (Int(varDays * 24)))
+        varMinutes = Int(varMinutes - (Int((varDays * 24 + varHours) * 60)))
+        varSeconds = NumSeconds - ((Int(varMinutes * 60)) + (Int((varDays * 24 + varHours) * 3600)))
 
         Dim strReturn As String = ""
 
@@ -62,16 +62,16 @@ DoesNotExist:
             strReturn = strReturn & Format(varDays, "#,##0") & " day "
         End If
 
-        If varMinutes > 1 Then
-            strReturn = strReturn & varMinutes & " hours "
-        ElseIf varMinutes = 1 Then
-            strReturn = strReturn & varMinutes & " hour "
+        If varHours > 1 Then
+            strReturn = strReturn & varHours & " hours "
+        ElseIf varHours = 1 Then
+            strReturn = strReturn & varHours & " hour "
         End If
 
-        If varWork > 1 Then
-            strReturn = strReturn & varWork & " minutes "
-        ElseIf varWork = 1 Then
-            strReturn = strReturn & varWork & " minute "
+        If varMinutes > 1 Then
+            strReturn = strReturn & varMinutes & " minutes "
+        ElseIf varMinutes = 1 Then
+            strReturn = strReturn & varMinutes & " minute "
         End If
 
 
