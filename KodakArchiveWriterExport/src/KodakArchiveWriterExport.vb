@@ -320,11 +320,11 @@ Public Class KodakArchiveWriterExport
             ' The first entry of a document is written bare, and each further page adds a line
             ' prefixed with "-".
             UpdateArchiveWriterListFile(False, DocPages(0).ImageFileName, ListFileHandle)
-            Dim PageCount As Integer
-            For PageCount = 1 To DocPages.Length - 1
+            Dim PageIndex As Integer
+            For PageIndex = 1 To DocPages.Length - 1
 
 
-                UpdateArchiveWriterListFile(True, DocPages(PageCount).ImageFileName, ListFileHandle)
+                UpdateArchiveWriterListFile(True, DocPages(PageIndex).ImageFileName, ListFileHandle)
             Next
 
             FileClose(ListFileHandle)
@@ -753,9 +753,9 @@ Public Class KodakArchiveWriterExport
                 Using CurrentImage As PixTools.PixImage = oImageStore.Images(x)
                     With CurrentImage
                         CurrentImageLength = 0
-                        Dim xLen As Single = .XResolution.Numerator / .XResolution.Denominator
-                        Dim yLen As Single = .YResolution.Numerator / .YResolution.Denominator
-                        Dim ImageRes As Single = yLen
+                        Dim xRes As Single = .XResolution.Numerator / .XResolution.Denominator
+                        Dim yRes As Single = .YResolution.Numerator / .YResolution.Denominator
+                        Dim ImageRes As Single = yRes
 
                         If IsDuplex Then
                             'Check for front or back side, and add additional margin if needed
