@@ -675,23 +675,23 @@ Public Class ApplicationXtender_DbaseDirect
 
     Public Function LoadSettings(ByVal SettingsName As String) As Boolean Implements MigrationMaster.SourceModel.LoadSettings
         _LastError = ""
-        Dim OutFileNum As Integer 'file handle
+        Dim InFileNum As Integer 'file handle
         Try
-            OutFileNum = FreeFile()
-            FileOpen(OutFileNum, SettingsName, OpenMode.Input, OpenAccess.Read)
+            InFileNum = FreeFile()
+            FileOpen(InFileNum, SettingsName, OpenMode.Input, OpenAccess.Read)
 
             'Read the first line to verify that this is the type of file we are looking for
-            Dim tInput As String = LineInput(OutFileNum)
+            Dim tInput As String = LineInput(InFileNum)
             ' A wrong header returns False without throwing. Any other failure is rethrown after
             ' the file is closed.
             If tInput <> FileHeader Then
-                FileClose(OutFileNum)
+                FileClose(InFileNum)
                 Return False
             End If
 
             ' loop until the end of the file
-            While Not EOF(OutFileNum)
-                tInput = LineInput(OutFileNum)
+            While Not EOF(InFileNum)
+                tInput = LineInput(InFileNum)
 
                 ' The line is split at the first ":" only, so values containing colons survive.
                 ' For example, "Direct Path:C:\Images" gives "Direct Path" and "C:\Images".
@@ -730,11 +730,11 @@ Public Class ApplicationXtender_DbaseDirect
                 End Select
 
             End While
-            FileClose(OutFileNum)
+            FileClose(InFileNum)
             Return True
         Catch ex As Exception
             Try
-                FileClose(OutFileNum)
+                FileClose(InFileNum)
             Catch ex2 As Exception
 
             End Try
@@ -810,7 +810,7 @@ Public Class ApplicationXtender_DbaseDirect
             Dim SubPageNum As Int16 = 0
 
             ''''' SEARCH INFORMATION ABOUT FILES
-            Dim tTablePath As Text.StringBuilder
+            Dim PageEntry As Text.StringBuilder
 
             Dim tObjectID As Long
 
@@ -822,21 +822,21 @@ Public Class ApplicationXtender_DbaseDirect
                 tObjectID = Long.Parse(tRS.Fields("objectid").Value)
                 SubPageNum = CShort(Integer.Parse(tRS.Fields("subpagenum").Value))
 
-                tTablePath = New Text.StringBuilder
-                tTablePath.Append(tRS.Fields("pathid").Value.ToString)
-                tTablePath.Append(";")
-                tTablePath.Append(tObjectID.ToString())
-                tTablePath.Append(";")
-                tTablePath.Append(SubPageNum.ToString)
+                PageEntry = New Text.StringBuilder
+                PageEntry.Append(tRS.Fields("pathid").Value.ToString)
+                PageEntry.Append(";")
+                PageEntry.Append(tObjectID.ToString())
+                PageEntry.Append(";")
+                PageEntry.Append(SubPageNum.ToString)
 
                 ' Rows arrive ordered by pagever, so when a page has several versions each later
                 ' row overwrites the same slot and the highest pagever wins. Each entry is
                 ' "pathid;objectid;subpagenum", and GetSourceFilename and GetSourceSubpageNumber
                 ' split it on ";".
-                PageFilenames(CurrentPage - 1) = tTablePath.ToString
+                PageFilenames(CurrentPage - 1) = PageEntry.ToString
 
                 tRS.MoveNext()
-                tTablePath = Nothing
+                PageEntry = Nothing
 
                 'Done...validate its one document or not
                 If CurrentDocumentObjectId > -1 And CurrentDocumentObjectId = tObjectID = False Then
@@ -875,10 +875,10 @@ Public Class ApplicationXtender_DbaseDirect
 
         'Get user selected DefNums
         Dim UserSelectedDefNums As New List(Of String)
-        Dim CountSQL As String
+        Dim ResultsSQL As String
 
         'Get Results
-        CountSQL = "select docid,numobjects from " & DbSchema & dtTableName
+        ResultsSQL = "select docid,numobjects from " & DbSchema & dtTableName
 
         For Each field As Objects.QueryData In FieldVals
             ' A term is skipped when its first value is empty; for Range, only the lower bound is
@@ -1037,14 +1037,14 @@ Public Class ApplicationXtender_DbaseDirect
         End Try
 
         'Run the final results query
-        RaiseEvent LogEvent("   DEBUG ->  SQL Used for Results: " & CountSQL & sQuery)
+        RaiseEvent LogEvent("   DEBUG ->  SQL Used for Results: " & ResultsSQL & sQuery)
         Try
             ' Results is sized from the count query. A count of 0 gives an empty array. If the
             ' second query returns more rows than were counted, the write past the end throws and
             ' Query returns False.
             ReDim Results(_TotalResults - 1)
             Dim CurrentRecord As Long = 0
-            tRS = adoCon.Execute(CountSQL & sQuery)
+            tRS = adoCon.Execute(ResultsSQL & sQuery)
             Dim tItem As ResultItem
             While Not tRS.EOF
                 tItem = New ResultItem

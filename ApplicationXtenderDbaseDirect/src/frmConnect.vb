@@ -93,18 +93,18 @@ ErrorHandler:
     Public Sub DoLogin()
         Dim adoCon As New ADODB.Connection
         Dim adoRS As ADODB.Recordset = Nothing
-        Dim strUserName As String = ""
+        Dim strSchemaPrefix As String = ""
 
         ' A schema such as "dbo" makes the query read "dbo.ae_apps".
         If txtSchema.TextLength > 0 Then
-            strUserName = txtSchema.Text & "."
+            strSchemaPrefix = txtSchema.Text & "."
         End If
         Try
             txtAxApp.Items.Clear()
 
             ConnectToDBase(adoCon)
 
-            adoRS = adoCon.Execute("select * from " & strUserName & "ae_apps")
+            adoRS = adoCon.Execute("select * from " & strSchemaPrefix & "ae_apps")
 
             Do Until adoRS.EOF
                 txtAxApp.Items.Add(adoRS.Fields.Item("appname").Value.ToString.Trim)
