@@ -31,7 +31,7 @@ Public Class MigrationMasterExport
     Private _Results As QueryResults
     Private _Fields As Fields
     Private _Doc As DOC
-    Private tmpInspect As FileInspector.FileInspector
+    Private Inspector As FileInspector.FileInspector
     Private _AxViewForm As frmAexViewer
 
     Public Event LogEvent(ByRef LogText As String) Implements SourceModel.LogEvent
@@ -844,7 +844,7 @@ Public Class MigrationMasterExport
                 Dim myIdx As Integer = myRelPath.ToUpper.LastIndexOf(frmSettings.lstApplication.Text.ToUpper)
                 myRelPath = myRelPath.Substring(myIdx)
                 If myRelPath.StartsWith("\") Then myRelPath = myRelPath.Substring(1)
-                Dim myTi As String = myRelPath
+                Dim myAppRelPath As String = myRelPath
                 ' The typed direct path is tried first, then each saved root in list order,
                 ' stopping at the first that holds the file. If none does, the last combination
                 ' tried is kept and the copy below fails on it.
@@ -853,7 +853,7 @@ Public Class MigrationMasterExport
                     If IO.File.Exists(myRelPath) = False AndAlso frmSettings.lstRootPaths.Items.Count > 0 Then
                         'Try some other views
                         For Each myPath As String In frmSettings.lstRootPaths.Items
-                            myRelPath = IO.Path.Combine(myPath, myTi)
+                            myRelPath = IO.Path.Combine(myPath, myAppRelPath)
                             If IO.File.Exists(myRelPath) = True Then
                                 Exit For
                             End If
@@ -862,7 +862,7 @@ Public Class MigrationMasterExport
 
                 ElseIf frmSettings.lstRootPaths.Items.Count > 0 Then
                     For Each myPath As String In frmSettings.lstRootPaths.Items
-                        myRelPath = IO.Path.Combine(myPath, myTi)
+                        myRelPath = IO.Path.Combine(myPath, myAppRelPath)
                         If IO.File.Exists(myRelPath) = True Then
                             Exit For
                         End If
@@ -963,9 +963,9 @@ Public Class MigrationMasterExport
                             ' whose object file is reachable. Otherwise the file counts as not an
                             ' image and the viewer exports it.
                             If (Not CBool(Me._Doc.IsCom)) AndAlso IO.File.Exists(mySourceFile) Then
-                                myTmp = tmpInspect.InspectFile(mySourceFile, False)
+                                myTmp = Inspector.InspectFile(mySourceFile, False)
                                 myTmp = Nothing
-                                AxSaysItIsImage = tmpInspect.IsImageFile
+                                AxSaysItIsImage = Inspector.IsImageFile
                             End If
                             ' PixTools or a plain copy is used only for image files with no
                             ' annotations to include and when the viewer is not forced. Everything
@@ -1367,7 +1367,7 @@ Public Class MigrationMasterExport
         If Not frmSettings.myAxDb.Connected Then Return False 'Not connected to the AX DB
         If frmSettings.myAxApp.Connection.connected = False Then Return False 'Connection to AX lost
 
-        tmpInspect = New FileInspector.FileInspector
+        Inspector = New FileInspector.FileInspector
 
         Try
             Me._App = frmSettings.myAxApp
@@ -1414,7 +1414,7 @@ Public Class MigrationMasterExport
             UnloadObject(frmSettings)
             UnloadObject(_HostProcess)
 
-            tmpInspect = Nothing
+            Inspector = Nothing
 
             Return True
 
@@ -1624,7 +1624,7 @@ Public Class MigrationMasterExport
     ''' </summary>
     Public Function LoadSettings(ByVal SettingsName As String) As Boolean Implements SourceModel.LoadSettings
 
-        Dim walkie As String
+        Dim SettingsLine As String
         Dim FileId As Integer
 
         Me._LastError = ""
@@ -1636,8 +1636,8 @@ Public Class MigrationMasterExport
             FileOpen(FileId, SettingsName, OpenMode.Input, OpenAccess.Read)
 
             'First Line is the header, make sure it is OK and load data
-            walkie = LineInput(FileId)
-            If walkie = FileHeader Then
+            SettingsLine = LineInput(FileId)
+            If SettingsLine = FileHeader Then
                 ' The header check jumps to the EOF test, so a file holding only the header loads
                 ' as success.
                 GoTo checkloop
@@ -1647,10 +1647,10 @@ Public Class MigrationMasterExport
             End If
 
             'Load Options
-mainloop:   walkie = LineInput(FileId)
+mainloop:   SettingsLine = LineInput(FileId)
             ' The split is at the first colon only, so values may contain colons: "Direct
             ' Path:C:\Images" gives "Direct Path" and "C:\Images".
-            Dim myArr() As String = walkie.Split(CType(":", Char()), 2)
+            Dim myArr() As String = SettingsLine.Split(CType(":", Char()), 2)
             Select Case myArr(0).ToUpper
                 Case "USERNAME"
                     frmSettings.txtUserName.Text = myArr(1)
@@ -1743,7 +1743,7 @@ checkloop:  If EOF(FileId) = False Then GoTo mainloop
 
         Me._LastError = ""
 
-        Dim MyTmp As String = "Query called to AX. Query Data: "
+        Dim QueryDescription As String = "Query called to AX. Query Data: "
 
         Try
 
@@ -1759,7 +1759,7 @@ checkloop:  If EOF(FileId) = False Then GoTo mainloop
                 Select Case QueryData.Type
                     Case QueryType.Exact
                         If UBound(QueryData.QueryData) >= 0 Then
-                            MyTmp &= QueryData.FieldName & "=" & QueryData.QueryData(0) & vbNewLine
+                            QueryDescription &= QueryData.FieldName & "=" & QueryData.QueryData(0) & vbNewLine
                             ' "*" as an exact value means no criterion on that field.
                             If QueryData.QueryData(0) <> "*" Then
                                 Me._Query.CriteriaSet(1, QueryData.FieldID + 1, QueryData.QueryData(0), axQueryFieldTypes.axQueryFieldTypeEQ)
@@ -1778,19 +1778,19 @@ checkloop:  If EOF(FileId) = False Then GoTo mainloop
                         Else
                             Me._Query.CriteriaSet(1, QueryData.FieldID + 1, MyQ, axQueryFieldTypes.axQueryFieldTypeIN)
                         End If
-                        MyTmp &= QueryData.FieldName & "= List:" & MyQ & vbNewLine
+                        QueryDescription &= QueryData.FieldName & "= List:" & MyQ & vbNewLine
                     Case QueryType.ExpressionGreaterThan
                         ' Expression criteria use AX's text form, e.g. "Expression: >100".
                         Me._Query.CriteriaSet(1, QueryData.FieldID + 1, "Expression: >" & QueryData.QueryData(0), axQueryFieldTypes.axQueryFieldTypeEXPR)
-                        MyTmp &= QueryData.FieldName & ">" & QueryData.QueryData(0) & vbNewLine
+                        QueryDescription &= QueryData.FieldName & ">" & QueryData.QueryData(0) & vbNewLine
                     Case QueryType.ExpressionLessThan
                         Me._Query.CriteriaSet(1, QueryData.FieldID + 1, "Expression: <" & QueryData.QueryData(0), axQueryFieldTypes.axQueryFieldTypeEXPR)
-                        MyTmp &= QueryData.FieldName & "<" & QueryData.QueryData(0) & vbNewLine
+                        QueryDescription &= QueryData.FieldName & "<" & QueryData.QueryData(0) & vbNewLine
                     Case QueryType.ExpressionBetween
                         ' Between reads QueryData(0) and QueryData(1) and gives e.g. "Expression:
                         ' ['1','5']".
                         Me._Query.CriteriaSet(1, QueryData.FieldID + 1, "Expression: ['" & QueryData.QueryData(0) & "','" & QueryData.QueryData(1) & "']", axQueryFieldTypes.axQueryFieldTypeEXPR)
-                        MyTmp &= QueryData.FieldName & " Between:" & QueryData.QueryData(0) & " and " & QueryData.QueryData(1) & vbNewLine
+                        QueryDescription &= QueryData.FieldName & " Between:" & QueryData.QueryData(0) & " and " & QueryData.QueryData(1) & vbNewLine
                 End Select
             Next
 
@@ -1825,13 +1825,13 @@ checkloop:  If EOF(FileId) = False Then GoTo mainloop
             ' 200 MiB baseline the viewer is unloaded once the working set passes 968 MiB.
             Me.MemoryUsageThreashold = Math.Max(805306368L, Me.BaseMemoryUsed + 805306368L)
 
-            RaiseEvent LogEvent(MyTmp)
+            RaiseEvent LogEvent(QueryDescription)
 
             Return True
 
         Catch ex As Exception
             Me._LastError = "Exception occurred while searching AX." & vbNewLine & _
-                            "QueryData: " & MyTmp & vbNewLine & _
+                            "QueryData: " & QueryDescription & vbNewLine & _
                             "Error: " & ex.Message & vbNewLine & _
                             "Stack:" & vbNewLine & _
                             ex.StackTrace
@@ -1843,7 +1843,7 @@ checkloop:  If EOF(FileId) = False Then GoTo mainloop
             Return False
         Finally
             UnloadObject(myAxQueryList)
-            UnloadObject(MyTmp)
+            UnloadObject(QueryDescription)
         End Try
 
     End Function
@@ -1932,8 +1932,8 @@ checkloop:  If EOF(FileId) = False Then GoTo mainloop
 
         Dim MyFieldList As DocIndexes = Me._Doc.Indexes
         Dim MyDocIndex As DOCINDEX = MyFieldList.Item(1)
-        Dim FieldLength As Integer = -1
-        Dim FieldIsString As Boolean
+        Dim FieldNumber As Integer = -1
+        Dim FieldIsInteger As Boolean
 
         Try
 
@@ -1941,15 +1941,14 @@ checkloop:  If EOF(FileId) = False Then GoTo mainloop
             For Each MyFieldDef As Field In Me._Fields
 
                 If MyFieldDef.Name.ToString.ToUpper = FieldName.ToUpper Then
-                    ' FieldLength holds the AX field number, used below as the field position.
-                    FieldLength = CInt(MyFieldDef.Number)
+                    ' The AX field number, used below as the field position.
+                    FieldNumber = CInt(MyFieldDef.Number)
 
                     Select Case CInt(MyFieldDef.TypeId)
                         Case AX_DB_FIELDTYPES.AX_DB_FIELDTYPE_LONG_INTEGER, AX_DB_FIELDTYPES.AX_DB_FIELDTYPE_SHORT_INTEGER
-                            ' FieldIsString is True for the two integer types.
-                            FieldIsString = True
+                            FieldIsInteger = True
                         Case Else
-                            FieldIsString = False
+                            FieldIsInteger = False
                     End Select
                     UnloadObject(MyFieldDef)
                     Exit For
@@ -1958,17 +1957,17 @@ checkloop:  If EOF(FileId) = False Then GoTo mainloop
 
             Next
 
-            If FieldLength = -1 Then
+            If FieldNumber = -1 Then
                 Me._LastError = "Error in SetFieldValue. Could not find field '" & FieldName & "'"
                 Return False
             End If
 
             Try
                 ' A blank value for an integer field is stored as 0 without validation.
-                If FieldValue.Trim.Length = 0 And FieldIsString = True Then
-                    MyDocIndex.FieldValue(FieldLength) = 0
-                ElseIf MyDocIndex.Validate(FieldName, FieldLength, 1, True) = True Then
-                    MyDocIndex.FieldValue(FieldLength) = FieldValue
+                If FieldValue.Trim.Length = 0 And FieldIsInteger = True Then
+                    MyDocIndex.FieldValue(FieldNumber) = 0
+                ElseIf MyDocIndex.Validate(FieldName, FieldNumber, 1, True) = True Then
+                    MyDocIndex.FieldValue(FieldNumber) = FieldValue
                 Else
                     Me._LastError = "Failed to validate [" & FieldValue & "] for field [" & FieldName & "]"
                     Return False
