@@ -153,8 +153,8 @@ Public Class Pdf2Image_Converter
         Dim hDoc As Long
         Try
             Dim cRtn As Integer
-            Dim strPdfFile As String
-            Dim strOut As String
+            Dim strOwnerPw As String
+            Dim strUserPw As String
 
             Dim cOutDir As Char()
             Dim cOutFile As Char()
@@ -174,12 +174,12 @@ Public Class Pdf2Image_Converter
             Dim nImageType As Integer = AP_IMAGE_TIFF
             Dim TempFilename As String
 
-            strOut = ""
-            strPdfFile = ""
+            strUserPw = ""
+            strOwnerPw = ""
 
             ' Empty owner and user passwords are passed. Only -1 to -4 are treated as open
             ' failures here, and any other value is used as the handle.
-            hDoc = apOpen(InFilename, strPdfFile, strOut)
+            hDoc = apOpen(InFilename, strOwnerPw, strUserPw)
             If hDoc = -1 Then
                 _LastError = "Over the limit amount of threads, please retry later."
                 Return False
