@@ -170,7 +170,7 @@ Public Class Pdf2Image_Converter
             Dim YDPI As Integer = 200
             Dim BitCount As Integer = 1
             Dim bGrayscale As Boolean = False
-            Dim Compression As Integer = 4
+            Dim Compression As Integer = AP_TIFF_COMPRESSION_CCITTG4
             Dim nImageType As Integer = AP_IMAGE_TIFF
             Dim TempFilename As String
 
@@ -180,16 +180,16 @@ Public Class Pdf2Image_Converter
             ' Empty owner and user passwords are passed. Only -1 to -4 are treated as open
             ' failures here, and any other value is used as the handle.
             hDoc = apOpen(InFilename, strOwnerPw, strUserPw)
-            If hDoc = -1 Then
+            If hDoc = ERR_OVER_MAXTHREADS Then
                 _LastError = "Over the limit amount of threads, please retry later."
                 Return False
-            ElseIf hDoc = -2 Then
+            ElseIf hDoc = ERR_FILE_UNEXIST Then
                 _LastError = "Source pdf file does not exist."
                 Return False
-            ElseIf hDoc = -3 Then
+            ElseIf hDoc = ERR_FILE_DAMAGED Then
                 _LastError = "Source pdf file is damaged or corrupted."
                 Return False
-            ElseIf hDoc = -4 Then
+            ElseIf hDoc = ERR_FILE_RESTRICTED Then
                 _LastError = "Source pdf file is restricted."
                 Return False
             End If
@@ -262,8 +262,8 @@ Public Class Pdf2Image_Converter
                 End Try
 
                 Try
-                    ' A missing Compression key throws here, so the default of 4 set above is
-                    ' kept. An unrecognised value also keeps 4.
+                    ' A missing Compression key throws here, so the G4 default set above is
+                    ' kept. An unrecognised value also keeps G4.
                     Select Case _Settings("Compression").ToUpper
                         Case "NONE"
                             Compression = AP_TIFF_COMPRESSION_NONE
@@ -596,7 +596,7 @@ Public Class Pdf2Image_Converter
         End If
 
         ' With no compression option checked, no Compression key is written, and ConvertFile
-        ' uses the value 4.
+        ' uses G4.
         If SettingsForm.optCompression_G3.Checked Then
             _Settings.Add("Compression", "G3")
         End If
