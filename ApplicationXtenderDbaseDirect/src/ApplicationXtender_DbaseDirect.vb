@@ -1079,7 +1079,7 @@ Public Class ApplicationXtender_DbaseDirect
             ' carries its own vbCrLf.
             FileOpen(OutFileNum, SettingsName, OpenMode.Output, OpenAccess.Write)
             ' This line must equal FileHeader, or LoadSettings will reject the file.
-            Print(OutFileNum, "BelmeTec-MigrationMaster-AxDirectBridge-v1" & vbCrLf)
+            Print(OutFileNum, FileHeader & vbCrLf)
             Print(OutFileNum, "Driver:" & frmSettings.lstDriver.Text() & vbCrLf)
             Print(OutFileNum, "Server:" & frmSettings.txtServer.Text() & vbCrLf)
             Print(OutFileNum, "Scheme:" & frmSettings.txtSchema.Text() & vbCrLf)
