@@ -1661,24 +1661,24 @@ mainloop:   SettingsLine = LineInput(FileId)
                 Case "PASS"
                     frmSettings.txtPassword.Text = modEncryption.DecryptString(myArr(1), "SETTINGS_ENCRYPTION_KEY_PLACEHOLDER")
                 Case "FORCEUSINGVIEWER"
-                    frmSettings.optForceUsingViewer.Checked = CBool(CStr(myArr(1)).Trim)
+                    frmSettings.optForceUsingViewer.Checked = CBool(myArr(1).Trim)
                 Case "EXPORT ANNOS"
-                    frmSettings.optExportAnnotations.Checked = CBool(CStr(myArr(1)).Trim)
+                    frmSettings.optExportAnnotations.Checked = CBool(myArr(1).Trim)
                 Case "USE OVERLAYS"
-                    frmSettings.optUseOverlays.Checked = CBool(CStr(myArr(1)).Trim)
+                    frmSettings.optUseOverlays.Checked = CBool(myArr(1).Trim)
                 Case "IMAGE OVERLAY"
                     ' Only a True value selects the option; False leaves the current choice.
-                    If CBool(CStr(myArr(1)).Trim) = True Then
+                    If CBool(myArr(1).Trim) = True Then
                         frmSettings.optUseImageOverlay.Checked = True
                     End If
                 Case "TEXT OVERLAY", "TEXT OVERLAYS"
-                    If CBool(CStr(myArr(1)).Trim) = True Then
+                    If CBool(myArr(1).Trim) = True Then
                         frmSettings.optUseTextOverlay.Checked = True
                     End If
                 Case "JPG QUALITY"
                     frmSettings.txtJpgQuality.Value = Integer.Parse(myArr(1))
                 Case "IMAGE FORMAT"
-                    Select Case CStr(myArr(1)).Trim.ToUpper
+                    Select Case myArr(1).Trim.ToUpper
                         Case "JPG"
                             frmSettings.optJpg.Checked = True
                         Case "TIF"
@@ -1693,21 +1693,21 @@ mainloop:   SettingsLine = LineInput(FileId)
                     ' Every "Direct Path" line goes to the root path list. That includes the line
                     ' SaveSettings writes from the typed direct path, which therefore loads back
                     ' as the first root.
-                    frmSettings.lstRootPaths.Items.Add(CStr(myArr(1)))
+                    frmSettings.lstRootPaths.Items.Add(myArr(1))
                 Case "COLD FORMAT"
-                    Select Case CStr(myArr(1)).ToUpper.Trim
+                    Select Case myArr(1).ToUpper.Trim
                         Case "TEXT"
                             frmSettings.optColdAsText.Checked = True
                         Case Else
                             frmSettings.optColdAsImage.Checked = True
                     End Select
                 Case "DON'T TRY OTHER OVERLAY"
-                    frmSettings.optDontTryOtherOverlay.Checked = CBool(CStr(myArr(1)).Trim)
+                    frmSettings.optDontTryOtherOverlay.Checked = CBool(myArr(1).Trim)
                 Case "APPLICATION"
                     ' DoLogin runs before the application is picked so the list can be filled. It
                     ' uses the username and password, which SaveSettings writes before this line.
                     frmSettings.DoLogin()
-                    frmSettings.lstApplication.Text = CStr(myArr(1))
+                    frmSettings.lstApplication.Text = myArr(1)
             End Select
 checkloop:  If EOF(FileId) = False Then GoTo mainloop
 
