@@ -549,9 +549,8 @@ Public Class ApplicationXtender_DbaseDirect
     Public Function GetSourceFilename(ByVal PageNum As Long, ByVal WantedType As MigrationMaster.Objects.FileType) As String Implements MigrationMaster.SourceModel.GetSourceFilename
         Try
             Dim PageFileParts() As String
-            Dim Temp As String = PageFilenames(PageNum - 1)
 
-            PageFileParts = Temp.Split(";")
+            PageFileParts = PageFilenames(PageNum - 1).Split(";")
 
             Dim PathId As Int16 = CShort(Integer.Parse(PageFileParts(0)))
             Dim ObjectId As Long = Long.Parse(PageFileParts(1))
@@ -576,8 +575,7 @@ Public Class ApplicationXtender_DbaseDirect
 
             'build the path
 
-            Dim tTemp As String = AxPaths(PathId.ToString).ToString
-            Dim finalFile As String = System.IO.Path.Combine(tTemp.TrimEnd("\"), frmSettings.txtAxApp.Text)
+            Dim finalFile As String = System.IO.Path.Combine(AxPaths(PathId.ToString).ToString.TrimEnd("\"), frmSettings.txtAxApp.Text)
             finalFile = finalFile & "\" & Second.ToString & "\" & Third.ToString & "\" & ObjectId.ToString & ".bin"
 
             If File.Exists(finalFile) = False Then
