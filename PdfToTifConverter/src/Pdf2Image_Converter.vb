@@ -407,8 +407,7 @@ Public Class Pdf2Image_Converter
 
     ReadOnly Property OutputFormats() As String() Implements MigrationMaster.Converter_Interface.OutputFormats
         Get
-            Dim strReturn() As String = {"TIF"}
-            Return strReturn
+            Return New String() {"TIF"}
         End Get
     End Property
 
