@@ -929,7 +929,7 @@ Public Class MigrationMasterExport
             Else
                 ' This mode exports through the path AX reports, logging the page version details
                 ' first.
-                Dim myTmp As FileInspector.FileInspector.FileInfo
+                Dim myFileInfo As FileInspector.FileInspector.FileInfo
                 Dim myFirst As DateTime
 
                 mySBa = New System.Text.StringBuilder(20)
@@ -958,19 +958,19 @@ Public Class MigrationMasterExport
                 Select Case WantedType
                     Case FileType.Image
                         Try
-                            Dim AxSaysItIsImage As Boolean = False
+                            Dim FileIsImage As Boolean = False
                             ' The file inspector runs only for documents that are not COM and
                             ' whose object file is reachable. Otherwise the file counts as not an
                             ' image and the viewer exports it.
                             If (Not CBool(Me._Doc.IsCom)) AndAlso IO.File.Exists(mySourceFile) Then
-                                myTmp = Inspector.InspectFile(mySourceFile, False)
-                                myTmp = Nothing
-                                AxSaysItIsImage = Inspector.IsImageFile
+                                myFileInfo = Inspector.InspectFile(mySourceFile, False)
+                                myFileInfo = Nothing
+                                FileIsImage = Inspector.IsImageFile
                             End If
                             ' PixTools or a plain copy is used only for image files with no
                             ' annotations to include and when the viewer is not forced. Everything
                             ' else goes through the viewer.
-                            If (AxSaysItIsImage = True) AndAlso frmSettings.optForceUsingViewer.Checked = False Then
+                            If (FileIsImage = True) AndAlso frmSettings.optForceUsingViewer.Checked = False Then
                                 If (frmSettings.optExportAnnotations.Checked = False) OrElse (MyVersion.AnnotationFile = "") Then
                                     Dim MyBigImage As PixTools.PixImaging.PixImageStorage = PixTools.PixImaging.PixImageStorage.Open(mySourceFile)
                                     Try
