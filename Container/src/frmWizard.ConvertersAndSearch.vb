@@ -391,12 +391,12 @@ Partial Public Class frmWizard
     Private Sub SafeDelete(ByVal Filename As String)
         LogEvent("SafeDelete called for file: " + Filename, LogLevel.Debugging)
         ' StartUnit and EndUnit are paired on every exit path of this method.
-        If _UnitTiming = True Then MyTester.StartUnit("DeleteFile", True)
+        If _UnitTiming = True Then UnitTimer.StartUnit("DeleteFile", True)
         ' A null, empty or missing filename is a quiet no-op.
         If Filename Is Nothing OrElse Filename.Length <= 0 OrElse _
            My.Computer.FileSystem.FileExists(Filename) = False Then
             LogEvent(vbTab + " - File does not exist.", LogLevel.Debugging)
-            If _UnitTiming = True Then MyTester.EndUnit("DeleteFile")
+            If _UnitTiming = True Then UnitTimer.EndUnit("DeleteFile")
             Exit Sub
         End If
 
@@ -412,7 +412,7 @@ Partial Public Class frmWizard
             LogEvent("Could not delete file [" + Filename + "]. Adding to GC", LogLevel.Debugging)
         End Try
 
-        If _UnitTiming = True Then MyTester.EndUnit("DeleteFile")
+        If _UnitTiming = True Then UnitTimer.EndUnit("DeleteFile")
     End Sub
 
     ' Try to move a file. If it can't move try copy it. If it can't do that, try to delete it...
@@ -425,7 +425,7 @@ Partial Public Class frmWizard
         End If
 
         LogEvent("SafeRename called. Source file = [" + SourceFile + "], Destination = [" + NewName + "].", LogLevel.Debugging)
-        If _UnitTiming = True Then MyTester.StartUnit("RenameFile", True)
+        If _UnitTiming = True Then UnitTimer.StartUnit("RenameFile", True)
 
         If My.Computer.FileSystem.FileExists(SourceFile) = False Then Exit Sub
         ' An existing target is removed first so the move does not collide with it. If it cannot
@@ -435,7 +435,7 @@ Partial Public Class frmWizard
             Try
                 My.Computer.FileSystem.DeleteFile(NewName)
             Catch ex As Exception
-                If _UnitTiming = True Then MyTester.EndUnit("RenameFile")
+                If _UnitTiming = True Then UnitTimer.EndUnit("RenameFile")
                 Throw New Exception("Failed to rename file. [" + NewName + "] already exists and cannot be overwritten.", ex)
             End Try
         End If
@@ -448,7 +448,7 @@ Partial Public Class frmWizard
             SafeDelete(SourceFile)
         End Try
 
-        If _UnitTiming = True Then MyTester.EndUnit("RenameFile")
+        If _UnitTiming = True Then UnitTimer.EndUnit("RenameFile")
     End Sub
 #End Region
 
@@ -539,7 +539,7 @@ Partial Public Class frmWizard
 #Region "Menu > Unit Timing part 1"
     Private Sub mnuUnitTiming_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUnitTiming.Click
         mnuUnitTiming.Checked = Not mnuUnitTiming.Checked
-        ' _UnitTiming controls the MyTester calls in SafeDelete and SafeRename.
+        ' _UnitTiming controls the UnitTimer calls in SafeDelete and SafeRename.
         _UnitTiming = mnuUnitTiming.Checked
     End Sub
 #End Region

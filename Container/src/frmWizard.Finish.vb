@@ -31,7 +31,7 @@ Partial Public Class frmWizard
 
             ' With Unit Timing on, the timings taken so far go into the log.
             If _UnitTiming Then
-                For Each Unit As Unit_Timing.UnitTiming.UnitInfo In MyTester.GetAllUnitInfo
+                For Each Unit As Unit_Timing.UnitTiming.UnitInfo In UnitTimer.GetAllUnitInfo
                     LogEvent("Unit timing: " & Unit.UnitName & " x" & Unit.NumberOf.ToString & ", min " & Unit.MinTime.ToString & ", max " & Unit.MaxTime.ToString & ", average " & Unit.AverageTime.ToString & ", total " & Unit.TotalTime.ToString, LogLevel.Standard)
                 Next
             End If

@@ -100,8 +100,8 @@ Partial Public Class frmWizard
 	Private Shared _UnitTiming As Boolean = False
 
 	'   ********************************************************
-	'   ******************** MyTester ********************
-	Private Shared MyTester As New Unit_Timing.UnitTiming
+	'   ******************** UnitTimer ********************
+	Private Shared UnitTimer As New Unit_Timing.UnitTiming
 
 #End Region
 
