@@ -610,13 +610,13 @@ Partial Public Class frmWizard
                 cmdConverterProperties_Click(e.Node, Nothing)
             Else
                 'Now check if all siblings are unchecked and if so, uncheck the parent node.
-                Dim AllUnchecked As Boolean = False
+                Dim AnyChecked As Boolean = False
                 For Each Node As TreeNode In e.Node.Parent.Nodes
                     If Node.Checked = True Then
-                        AllUnchecked = True
+                        AnyChecked = True
                     End If
                 Next
-                If AllUnchecked = False Then
+                If AnyChecked = False Then
                     e.Node.Parent.Checked = False
                 End If
             End If
