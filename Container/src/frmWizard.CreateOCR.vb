@@ -34,7 +34,7 @@ Partial Public Class frmWizard
         Dim pdfFinalDestination As PdfSharp.Pdf.PdfDocument
         Dim pdfTemp As PdfSharp.Pdf.PdfDocument
         Dim sTemp_OCR_File As String
-        Dim sTempOCR_File As String
+        Dim sMergedPDF_File As String
 
         Dim sPageFile As String
 
@@ -188,8 +188,8 @@ Partial Public Class frmWizard
                                             Try
                                                 ' The merged PDF is saved to a second temp file. The
                                                 ' output file is replaced only after the save.
-                                                sTempOCR_File = TempFolder & ProcessID.ToString & "." & Format(Rnd() * 100000000, "00000000") & ".temp"
-                                                If My.Computer.FileSystem.FileExists(sTempOCR_File) = True Then My.Computer.FileSystem.DeleteFile(sTempOCR_File)
+                                                sMergedPDF_File = TempFolder & ProcessID.ToString & "." & Format(Rnd() * 100000000, "00000000") & ".temp"
+                                                If My.Computer.FileSystem.FileExists(sMergedPDF_File) = True Then My.Computer.FileSystem.DeleteFile(sMergedPDF_File)
 
                                                 Try
                                                     Try
@@ -233,7 +233,7 @@ Partial Public Class frmWizard
                                                         ' all earlier pages.
                                                         pdfFinalDestination.AddPage(pdfTemp.Pages(iPageID))
                                                     Next
-                                                    pdfFinalDestination.Save(sTempOCR_File)
+                                                    pdfFinalDestination.Save(sMergedPDF_File)
                                                     pdfFinalDestination.Close()
 
                                                 Catch ex
@@ -261,13 +261,13 @@ Partial Public Class frmWizard
                                                 ' The old output is removed so the merged temp file
                                                 ' can take its name.
                                                 If System.IO.File.Exists(sOCR_File) = True Then My.Computer.FileSystem.DeleteFile(sOCR_File)
-                                                SafeRename(sTempOCR_File, sOCR_File)
-                                                SafeDelete(sTempOCR_File)
+                                                SafeRename(sMergedPDF_File, sOCR_File)
+                                                SafeDelete(sMergedPDF_File)
                                             Catch ex
                                                 LogEvent("Error combining PDF pages. Error: " & ex.Message & ControlChars.NewLine & "Stack:" & ControlChars.NewLine & ex.StackTrace, LogLevel.ErrorOnly)
-                                                If My.Computer.FileSystem.FileExists(sTempOCR_File) = True Then My.Computer.FileSystem.DeleteFile(sTempOCR_File)
+                                                If My.Computer.FileSystem.FileExists(sMergedPDF_File) = True Then My.Computer.FileSystem.DeleteFile(sMergedPDF_File)
                                             Finally
-                                                sTempOCR_File = Nothing
+                                                sMergedPDF_File = Nothing
                                             End Try
 
                                         ' For these formats, only the first page's export is kept.

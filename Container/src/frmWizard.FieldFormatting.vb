@@ -169,7 +169,7 @@ Partial Public Class frmWizard
                 Dim intResultCount As Integer
                 Dim Values() As String
                 Dim intFieldCount As Integer
-                Dim ctr3 As Integer
+                Dim intUnknownField As Integer
                 Dim dt As DataTable
                 Dim fProps As FieldFormat
 
@@ -210,14 +210,14 @@ Partial Public Class frmWizard
                     ' Passes GetVersionCount as the version number, so the count is for the
                     ' version numbered like the version total.
                     Values(Values.Length - 1) = CStr(ImportControl.GetPageCount(ImportControl.GetVersionCount))
-                    ctr3 = 1
+                    intUnknownField = 1
                     ' DataTable.Rows.Add throws when given more values than there are columns, so
                     ' any extra values get "Unknown Field n" placeholder columns first.
                     If Values.Length > dt.Columns.Count Then
                         For ctr2 = dt.Columns.Count To Values.Length - 1
-                            dt.Columns.Add("Unknown Field " & ctr3.ToString)
+                            dt.Columns.Add("Unknown Field " & intUnknownField.ToString)
 
-                            ctr3 = ctr3 + 1
+                            intUnknownField = intUnknownField + 1
                         Next
                     End If
 
@@ -492,8 +492,8 @@ Partial Public Class frmWizard
     End Sub
 
     Private Sub lnkMoveExportField_Up_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkMoveExportField_Up.LinkClicked
-        Dim TestData As Boolean
-        Dim strTest As String
+        Dim NeighborChecked As Boolean
+        Dim NeighborText As String
         Dim ctr As Integer
 
         ' No selection or the first item: nothing to move.
@@ -504,15 +504,15 @@ Partial Public Class frmWizard
         ctr = lstExportFields.SelectedIndex
 
         ' CBool of a CheckState makes Indeterminate count as checked.
-        TestData = CBool(lstExportFields.GetItemCheckState(ctr - 1))
-        strTest = lstExportFields.Items(ctr - 1)
+        NeighborChecked = CBool(lstExportFields.GetItemCheckState(ctr - 1))
+        NeighborText = lstExportFields.Items(ctr - 1)
 
         ' The item above is saved first because it is overwritten here, and the checked state
         ' moves with the text.
         lstExportFields.Items(ctr - 1) = lstExportFields.Items(ctr)
         lstExportFields.SetItemChecked(ctr - 1, CBool(lstExportFields.GetItemCheckState(ctr)))
-        lstExportFields.Items(ctr) = strTest
-        lstExportFields.SetItemChecked(ctr, TestData)
+        lstExportFields.Items(ctr) = NeighborText
+        lstExportFields.SetItemChecked(ctr, NeighborChecked)
 
         ' Setting SelectedIndex raises SelectedIndexChanged, which reloads the formatting panel
         ' for the moved field.
@@ -521,8 +521,8 @@ Partial Public Class frmWizard
     End Sub
 
     Private Sub lnkMoveExportField_Down_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkMoveExportField_Down.LinkClicked
-        Dim TestData As Boolean
-        Dim strTest As String
+        Dim NeighborChecked As Boolean
+        Dim NeighborText As String
         Dim ctr As Integer
 
         ' No selection or the last item: nothing to move.
@@ -532,13 +532,13 @@ Partial Public Class frmWizard
 
         ctr = lstExportFields.SelectedIndex
 
-        TestData = CBool(lstExportFields.GetItemCheckState(ctr + 1))
-        strTest = lstExportFields.Items(ctr + 1)
+        NeighborChecked = CBool(lstExportFields.GetItemCheckState(ctr + 1))
+        NeighborText = lstExportFields.Items(ctr + 1)
 
         lstExportFields.Items(ctr + 1) = lstExportFields.Items(ctr)
         lstExportFields.SetItemChecked(ctr + 1, CBool(lstExportFields.GetItemCheckState(ctr)))
-        lstExportFields.Items(ctr) = strTest
-        lstExportFields.SetItemChecked(ctr, TestData)
+        lstExportFields.Items(ctr) = NeighborText
+        lstExportFields.SetItemChecked(ctr, NeighborChecked)
 
         lstExportFields.SelectedIndex = ctr + 1
         lstExportFields.EndUpdate()

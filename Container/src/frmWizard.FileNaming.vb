@@ -34,9 +34,9 @@ Partial Public Class frmWizard
 
         Dim j As Integer
 
-        Dim nsCurrent As FieldFormat
+        Dim ffMatchedField As FieldFormat
 
-        Dim ffFieldValue As FieldFormat
+        Dim ffFieldInfo As FieldFormat
 
         ' When optCreateMediaFolders is checked no disc folder is added; when it is unchecked
         ' every path starts with "Disc " and MediaFolderID padded to three digits, e.g. 7 gives
@@ -86,10 +86,10 @@ Partial Public Class frmWizard
                         strTempField = strTempField.Substring(6)
                         For j = 1 To ExportControl.FieldCount
 
-                            ffFieldValue = ExportControl.FieldInfo(j)
-                            If ffFieldValue.Name = strTempField Then
-                                nsCurrent = ExportControl.FieldInfo(j)
-                                strFolderTemp = nsCurrent.Value
+                            ffFieldInfo = ExportControl.FieldInfo(j)
+                            If ffFieldInfo.Name = strTempField Then
+                                ffMatchedField = ExportControl.FieldInfo(j)
+                                strFolderTemp = ffMatchedField.Value
                                 Exit For
                             End If
                         Next
@@ -258,15 +258,15 @@ Partial Public Class frmWizard
 
     Private Sub RefreshRuleList()
         Dim intRule As Integer
-        Dim lstTemp As ListViewItem
+        Dim lviRule As ListViewItem
         lstEnhancementRules.Items.Clear()
         ' A rule's index is its list position. Deleting a rule shifts later indexes, so the whole
         ' list is rebuilt after every change.
         For intRule = 0 To _EnhancementEngine.RuleCount - 1
-            lstTemp = New ListViewItem(_EnhancementEngine.CreateDescription(CShort(intRule)))
-            lstTemp.SubItems.Add(intRule.ToString)
-            lstTemp.Tag = intRule
-            lstEnhancementRules.Items.Add(lstTemp)
+            lviRule = New ListViewItem(_EnhancementEngine.CreateDescription(CShort(intRule)))
+            lviRule.SubItems.Add(intRule.ToString)
+            lviRule.Tag = intRule
+            lstEnhancementRules.Items.Add(lviRule)
         Next
 
     End Sub
@@ -359,7 +359,7 @@ Partial Public Class frmWizard
         ClearFileNameData()
 
         Dim strPath As String
-        Dim files1() As String
+        Dim definitionFiles() As String
         Dim strFilename As String
         Dim strDefinitionName As String
 
@@ -370,9 +370,9 @@ Partial Public Class frmWizard
         'Find all .main files in this directory
         If System.IO.Directory.Exists(strPath) Then
 
-            files1 = System.IO.Directory.GetFiles(strPath, "*.main")
-            If files1.Length > 0 Then
-                For Each file As String In files1
+            definitionFiles = System.IO.Directory.GetFiles(strPath, "*.main")
+            If definitionFiles.Length > 0 Then
+                For Each file As String In definitionFiles
                     ' The definition name is the file name without its last extension, e.g.
                     ' "a.b.main" gives "a.b".
                     strFilename = IO.Path.GetFileName(file.Replace("\", "/"))

@@ -99,7 +99,7 @@ Partial Public Class frmWizard
                 Me.MappedListFileItems = New List(Of String)
                 Me.MappedListPosition = 0
                 Dim sr As StreamReader
-                Dim ln, l As String
+                Dim ln, previousLine As String
                 LogEvent("Importing list file contents", LogLevel.Debugging)
                 sr = New StreamReader(Me.MappedListFileName)
                 Try
@@ -107,9 +107,9 @@ Partial Public Class frmWizard
                         ln = sr.ReadLine
                         ' Blank lines are dropped, and so is any line equal to the one just before
                         ' it. Only adjacent duplicates are removed, so A, A, B, A becomes A, B, A.
-                        If ln = "" Or ln = l Then Continue Do
+                        If ln = "" Or ln = previousLine Then Continue Do
                         Me.MappedListFileItems.Add(ln)
-                        l = ln
+                        previousLine = ln
                     Loop
                 Finally
                     If Not sr Is Nothing Then sr.Dispose()

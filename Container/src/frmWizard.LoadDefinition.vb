@@ -509,16 +509,16 @@ cn_exportfield:
                             ' and b exactly. The option is stored only when the fourth part is
                             ' present, keyed by the first three parts.
                             Dim arOption() As String = arTemp(1).Split(New Char() {CChar(":")}, 4)
-                            Dim page As String = arOption(0) & ":" & arOption(1) & ":" & arOption(2)
+                            Dim optionKey As String = arOption(0) & ":" & arOption(1) & ":" & arOption(2)
                             ' Held True only while nodes are checked here and reset right after.
                             _InConverterCheck = True
                             For Each converterNode As TreeNode In tvConverters.Nodes
                                 If converterNode.Text.ToUpper = arOption(0).ToUpper Then
-                                    For Each InnenNode As TreeNode In converterNode.Nodes
-                                        Dim str As String = InnenNode.Tag.ToString
+                                    For Each conversionNode As TreeNode In converterNode.Nodes
+                                        Dim str As String = conversionNode.Tag.ToString
                                         Dim tagParts() As String = str.Split(":"c)
                                         If arOption(1) = tagParts(2) AndAlso arOption(2) = tagParts(3) Then
-                                            InnenNode.Checked = True
+                                            conversionNode.Checked = True
                                             converterNode.Checked = True
                                         End If
                                     Next
@@ -526,7 +526,7 @@ cn_exportfield:
                             Next
                             _InConverterCheck = False
                             If arOption.Length = 4 Then
-                                ConversionOptions.Add(arOption(3), page)
+                                ConversionOptions.Add(arOption(3), optionKey)
                             End If
                     End Select
                 End While

@@ -22,10 +22,10 @@ Partial Public Class frmWizard
         Dim intI As Integer
         Dim intJ As Integer
         Dim lviItem As ListViewItem
-        Dim lviCheckedItem As ListViewItem
+        Dim lviSortItem As ListViewItem
         Dim strEnhancementRuleKey As String
-        Dim tmpNode As TreeNode
-        Dim tmpChildNode As TreeNode
+        Dim converterNode As TreeNode
+        Dim conversionNode As TreeNode
         Dim strParts() As String
         Dim strID As String
         Dim tmpFieldFormat As IndexFieldFormat
@@ -184,8 +184,8 @@ Partial Public Class frmWizard
         ' subitem 1 holds the direction. Otherwise at most one SORTFIELD line is written. No count
         ' line precedes SORTFIELD entries.
         If ImportControl.SupportsMultiFieldSorting = True Then
-            For Each lviCheckedItem In lstSortFields.Items
-                Print(hFile, "SORTFIELD:" & lviCheckedItem.Text & "|" & lviCheckedItem.SubItems(1).Text & vbNewLine)
+            For Each lviSortItem In lstSortFields.Items
+                Print(hFile, "SORTFIELD:" & lviSortItem.Text & "|" & lviSortItem.SubItems(1).Text & vbNewLine)
             Next
         Else
             If optApplySingleSort.Checked = True Then
@@ -195,20 +195,20 @@ Partial Public Class frmWizard
 
         If ConversionOptions Is Nothing = False Then
             'Save the conversion options
-            For Each tmpNode In tvConverters.Nodes
-                If tmpNode.Checked = True Then
-                    For Each tmpChildNode In tmpNode.Nodes
-                        If tmpChildNode.Checked = True Then
+            For Each converterNode In tvConverters.Nodes
+                If converterNode.Checked = True Then
+                    For Each conversionNode In converterNode.Nodes
+                        If conversionNode.Checked = True Then
                             ' Part 1 of the parent node's tag is the index into Converters. Parts
                             ' 2 and 3 of the child's tag join the converter's name to form an
                             ' upper-case ID such as "NAME:PART2:PART3".
-                            strParts = tmpNode.Tag.ToString.Split(":")
+                            strParts = converterNode.Tag.ToString.Split(":")
                             ' An instance is created only to read its Name and is released right
                             ' after.
                             tmpConverterDll = PluginServices.CreateInstance(Converters(CInt(strParts(1))))
                             'Split again so we can get just the version number ...
                             strParts = Nothing
-                            strParts = tmpChildNode.Tag.ToString.Split(":")
+                            strParts = conversionNode.Tag.ToString.Split(":")
                             strID = tmpConverterDll.Name.ToUpper & ":" & strParts(2).ToUpper & ":" & strParts(3).ToUpper
                             UnloadObject(tmpConverterDll)
                             UnloadObject(strParts)

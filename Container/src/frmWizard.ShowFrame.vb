@@ -584,11 +584,11 @@ Partial Public Class frmWizard
             Me.frmSystemConnection.Controls.Clear()
 
             'get new object
-            Dim x As PluginServices.AvailablePlugin
-            For Each x In Plugins
+            Dim plugin As PluginServices.AvailablePlugin
+            For Each plugin In Plugins
                 ' The first plugin whose FriendlyName equals the selected text is used.
-                If x.FriendlyName = Me.lstSourceSystem.Text Then
-                    ImportControl = CType(PluginServices.CreateInstance(x), SourceModel)
+                If plugin.FriendlyName = Me.lstSourceSystem.Text Then
+                    ImportControl = CType(PluginServices.CreateInstance(plugin), SourceModel)
                     Exit For
                 End If
             Next
