@@ -13,9 +13,8 @@ Partial Public Class frmWizard
         lstConverterOutputFormats.Items.Clear()
         cmdConverterProperties.Enabled = False
 
-        Dim SelectedTag As String = e.Node.Tag.ToString
         Dim tmpConverterDll As Converter_Interface
-        Dim pieces() As String = SelectedTag.Split(":")
+        Dim pieces() As String = e.Node.Tag.ToString.Split(":")
         ' This instance is created only to read the converter's metadata and is unloaded right
         ' after.
         tmpConverterDll = PluginServices.CreateInstance(Converters(CInt(pieces(1))))

@@ -581,12 +581,10 @@ Partial Public Class frmWizard
     End Sub
 
     Private Sub tvConverters_AfterCheck(sender As Object, e As TreeViewEventArgs) Handles tvConverters.AfterCheck
-        Dim sMySplit As String
         Dim sSplit() As String
         ' Every node needs a Tag whose text before the first colon is "Converter" or "Conversion".
         ' A node without a Tag throws here, and any other prefix is ignored.
-        sMySplit = e.Node.Tag.ToString()
-        sSplit = sMySplit.Split(":"c)
+        sSplit = e.Node.Tag.ToString().Split(":"c)
         If sSplit(0) = "Converter" Then
             ' Setting Checked on a node raises AfterCheck again, so _InConverterCheck blocks the
             ' nested calls. Without it, checking a conversion would check its parent, and the

@@ -515,8 +515,7 @@ cn_exportfield:
                             For Each converterNode As TreeNode In tvConverters.Nodes
                                 If converterNode.Text.ToUpper = arOption(0).ToUpper Then
                                     For Each conversionNode As TreeNode In converterNode.Nodes
-                                        Dim str As String = conversionNode.Tag.ToString
-                                        Dim tagParts() As String = str.Split(":"c)
+                                        Dim tagParts() As String = conversionNode.Tag.ToString.Split(":"c)
                                         If arOption(1) = tagParts(2) AndAlso arOption(2) = tagParts(3) Then
                                             conversionNode.Checked = True
                                             converterNode.Checked = True
