@@ -48,11 +48,10 @@ Partial Public Class frmWizard
         Try
             LogEvent("Starting OCR process of file.", LogLevel.Standard)
 
-            ' LastIndexOf gives the position of the last dot, which is converted back to an
-            ' integer for Substring. For example, "C:\scan\doc.tif" has its dot at 11, which gives
-            ' "C:\scan\doc". A name with no dot gives -1, so Substring throws and the outer Catch
-            ' returns Nothing.
-            sOCR_File = Filename.Substring(0, Filename.LastIndexOf(".").ToString.TrimEnd("."c))
+            ' LastIndexOf gives the position of the last dot. For example, "C:\scan\doc.tif" has
+            ' its dot at 11, which gives "C:\scan\doc". A name with no dot gives -1, so Substring
+            ' throws and the outer Catch returns Nothing.
+            sOCR_File = Filename.Substring(0, Filename.LastIndexOf("."))
             sOCR_File &= txtOcrExtension.Text
             ' TempFolder is joined without a separator, so it must end with one. For example,
             ' process 4120 and Rnd() = 0.12345678 give "4120.12345678.temp".

@@ -199,7 +199,7 @@ Partial Public Class frmWizard
 
     Private Sub txtOcr_OutputFormat_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtOcr_OutputFormat.SelectedIndexChanged
         ' A format not listed here leaves the current extension as it is.
-        Select Case txtOcr_OutputFormat.Text.ToString.ToUpper
+        Select Case txtOcr_OutputFormat.Text.ToUpper
             Case "BIFF"
                 txtOcrExtension.Text = ".BIF"
             Case "CSV"

@@ -248,9 +248,9 @@ Partial Public Class frmWizard
         For intK = 0 To FieldLinkCount - 1
             If FieldLinks(intK).DestFieldName Is Nothing = False AndAlso FieldLinks(intK).DestFieldName.Length > 0 AndAlso FieldLinks(intK).SourceFieldName Is Nothing = False AndAlso FieldLinks(intK).SourceFieldName.Length > 0 Then
                 Print(hFile, "FieldLink:" & intK & "|DestFieldID|" & FieldLinks(intK).DestFieldID.ToString & vbNewLine)
-                Print(hFile, "FieldLink:" & intK & "|DestFieldName|" & FieldLinks(intK).DestFieldName.ToString & vbNewLine)
+                Print(hFile, "FieldLink:" & intK & "|DestFieldName|" & FieldLinks(intK).DestFieldName & vbNewLine)
                 Print(hFile, "FieldLink:" & intK & "|SourceFieldID|" & FieldLinks(intK).SourceFieldID.ToString & vbNewLine)
-                Print(hFile, "FieldLink:" & intK & "|SourceFieldName|" & FieldLinks(intK).SourceFieldName.ToString & vbNewLine)
+                Print(hFile, "FieldLink:" & intK & "|SourceFieldName|" & FieldLinks(intK).SourceFieldName & vbNewLine)
                 Print(hFile, "FieldLink:" & intK & "|Format|" & FieldLinks(intK).FormatMask.ToString & vbNewLine)
             End If
         Next
