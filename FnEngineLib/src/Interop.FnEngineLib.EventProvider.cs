@@ -9,7 +9,7 @@ namespace FnEngineLib {
         // Methods
         private void Init() {
             IConnectionPoint connectionPoint = null;
-            Guid g = new Guid(new byte[] {
+            Guid eventsInterfaceId = new Guid(new byte[] {
                         241,
                         0x93,
                         0xa9,
@@ -27,7 +27,7 @@ namespace FnEngineLib {
                         0x8d,
                         0x99
                     });
-            this.m_ConnectionPointContainer.FindConnectionPoint(ref g, out connectionPoint);
+            this.m_ConnectionPointContainer.FindConnectionPoint(ref eventsInterfaceId, out connectionPoint);
             this.m_ConnectionPoint = (IConnectionPoint)connectionPoint;
             this.m_aEventSinkHelpers = new ArrayList();
         }
