@@ -26,15 +26,15 @@ namespace IxroVik {
         /// Runs on whatever thread the engine raises progress on, so handlers attached here must
         /// not assume the caller's thread.
         /// </summary>
-        public void OcrProgress(object a) {
+        public void OcrProgress(object vPercent) {
             if ((m_OcrProgressDelegate != null)) {
-                m_OcrProgressDelegate(a);
+                m_OcrProgressDelegate(vPercent);
             }
         }
 
-        public void OcrAborted(object a) {
+        public void OcrAborted(object vCancelled) {
             if ((m_OcrAbortedDelegate != null)) {
-                m_OcrAbortedDelegate(a);
+                m_OcrAbortedDelegate(vCancelled);
             }
         }
 

@@ -451,12 +451,12 @@ namespace SCANFIXLib
 		public _DScanFixEvents_MessageEventHandler m_MessageDelegate;
 
 		// Methods
-		public void Message(short a, string b)
+		public void Message(short messageType, string message)
 		{
 			// With no handler attached, incoming messages are dropped instead of raising a
 			// NullReferenceException.
 			if (m_MessageDelegate != null)
-				m_MessageDelegate(a, b);
+				m_MessageDelegate(messageType, message);
 		}
 
 		/// <summary>
