@@ -25,7 +25,7 @@ namespace IxroVik {
                     137,
                     169});
             this.m_ConnectionPointContainer.FindConnectionPoint(ref tempGuid, out tempConnectionPoint);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(tempConnectionPoint));
+            this.m_ConnectionPoint = tempConnectionPoint;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
@@ -70,7 +70,7 @@ namespace IxroVik {
                         // Delegate equality compares target and method, so only the first matching
                         // sink goes; a handler added twice needs two removes.
                         if (((eventSinkHelper.m_OcrProgressDelegate != null) 
-                                    && eventSinkHelper.m_OcrProgressDelegate.Equals(((object)(handler))))) {
+                                    && eventSinkHelper.m_OcrProgressDelegate.Equals(handler))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
                             // count was taken before RemoveAt, so a value above 1 means other
@@ -123,7 +123,7 @@ namespace IxroVik {
                     index = (index + 1)) {
                         _IOcrEngineEvents_SinkHelper eventSinkHelper = ((_IOcrEngineEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((eventSinkHelper.m_OcrAbortedDelegate != null) 
-                                    && eventSinkHelper.m_OcrAbortedDelegate.Equals(((object)(handler))))) {
+                                    && eventSinkHelper.m_OcrAbortedDelegate.Equals(handler))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
                             if ((count > 1)) {

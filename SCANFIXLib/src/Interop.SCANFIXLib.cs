@@ -35,7 +35,7 @@ namespace SCANFIXLib {
             System.Runtime.InteropServices.ComTypes.IConnectionPoint connectionPoint = null;
             System.Guid eventsInterfaceId = new System.Guid(new byte[] { 102, 150, 210, 124, 171, 26, 211, 17, 145, 93, 0, 96, 8, 19, 11, 44 });
             this.m_ConnectionPointContainer.FindConnectionPoint(ref eventsInterfaceId, out connectionPoint);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(connectionPoint));
+            this.m_ConnectionPoint = connectionPoint;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         
