@@ -70,17 +70,17 @@ namespace FnEngine
         public void Export(string fileName, EXPORT_FILE_FORMAT format)
         {
             string[] lines = string.Concat(this.texts).Replace("\f", "").TrimEnd('\n').Split('\n');
-            switch ((int)format) {
-                case 0:
+            switch (format) {
+                case EXPORT_FILE_FORMAT.EFF_RTF:
                     File.WriteAllText(fileName, Rtf(lines), Encoding.ASCII);
                     break;
-                case 1: case 2: case 3:
+                case EXPORT_FILE_FORMAT.EFF_TEXT_WIN: case EXPORT_FILE_FORMAT.EFF_TEXT_DOS: case EXPORT_FILE_FORMAT.EFF_TEXT_UNICODE:
                     File.WriteAllText(fileName, string.Join("\r\n", lines) + "\r\n", TextEncoding((int)format));
                     break;
-                case 5: case 6: case 7:
+                case EXPORT_FILE_FORMAT.EFF_CSV: case EXPORT_FILE_FORMAT.EFF_CSV_DOS: case EXPORT_FILE_FORMAT.EFF_CSV_UNICODE:
                     File.WriteAllText(fileName, string.Join("\r\n", lines.Select(line => "\"" + line.Replace("\"", "\"\"") + "\"")) + "\r\n", TextEncoding((int)format - 4));
                     break;
-                case 9:
+                case EXPORT_FILE_FORMAT.EFF_HTML:
                     this.ExportPages(fileName, "hocr");
                     break;
                 default:
