@@ -188,10 +188,10 @@ Public Class Fields
             Dim List As String = DBConnection.Text(Rs.Fields("listtable").Value)
             If List <> "" Then
                 Dim Items As New List(Of String)
-                Dim Rs2 = App.Connection.Run("select item from " & List)
-                While Not Rs2.EOF
-                    Items.Add(DBConnection.Text(Rs2.Fields(0).Value))
-                    Rs2.MoveNext()
+                Dim ItemRs = App.Connection.Run("select item from " & List)
+                While Not ItemRs.EOF
+                    Items.Add(DBConnection.Text(ItemRs.Fields(0).Value))
+                    ItemRs.MoveNext()
                 End While
                 F.FormatString = String.Join(vbTab, Items)
             End If
