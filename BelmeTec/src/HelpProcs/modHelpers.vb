@@ -4,51 +4,51 @@ Namespace HelpProcs
     Public Module modHelpers
         Public Function ComputeTime(ByVal NumSeconds As Single) As String
             On Error GoTo ErrorHandler
-            Dim X As Integer
-            Dim Secs, MinInMin, HourInMin As Single
+            Dim NumDays As Integer
+            Dim Secs, NumMinutes, NumHours As Single
             ' Negative durations are formatted as their absolute value.
             NumSeconds = Math.Abs(NumSeconds)
             If NumSeconds >= 60 Then
-                MinInMin = NumSeconds / 60
+                NumMinutes = NumSeconds / 60
             Else
-                MinInMin = 0
+                NumMinutes = 0
             End If
-            If MinInMin >= 60 Then
-                HourInMin = MinInMin / 60
+            If NumMinutes >= 60 Then
+                NumHours = NumMinutes / 60
             Else
-                HourInMin = 0
+                NumHours = 0
             End If
-            If HourInMin >= 24 Then
-                X = Int(HourInMin / 24)
+            If NumHours >= 24 Then
+                NumDays = Int(NumHours / 24)
             Else
-                X = 0
+                NumDays = 0
             End If
             ' For 3725 seconds: 62.08 minutes and 1.03 hours, no days, so 1 hour. Minutes are
             ' Int(62.08 - 60) = 2 and seconds are 3725 - (120 + 3600) = 5, giving "1 hour 2
             ' minutes 5 seconds."
-            HourInMin = Int((HourInMin - Int(X * 24)))
-            MinInMin = Int(MinInMin - Int(HourInMin * 60))
-            Secs = NumSeconds - (Int(MinInMin * 60) + Int(HourInMin * 3600))
+            NumHours = Int((NumHours - Int(NumDays * 24)))
+            NumMinutes = Int(NumMinutes - Int(NumHours * 60))
+            Secs = NumSeconds - (Int(NumMinutes * 60) + Int(NumHours * 3600))
 
             Dim strTime As String
             strTime = ""
             ' A unit with a count of zero is left out. Seconds always appear, even when zero.
-            If X > 1 Then
-                strTime = strTime & Format(X, "#,##0") & " days "
-            ElseIf X = 1 Then
-                strTime = strTime & Format(X, "#,##0") & " day "
+            If NumDays > 1 Then
+                strTime = strTime & Format(NumDays, "#,##0") & " days "
+            ElseIf NumDays = 1 Then
+                strTime = strTime & Format(NumDays, "#,##0") & " day "
             End If
 
-            If HourInMin > 1 Then
-                strTime = strTime & (HourInMin) & " hours "
-            ElseIf HourInMin = 1 Then
-                strTime = strTime & (HourInMin) & " hour "
+            If NumHours > 1 Then
+                strTime = strTime & (NumHours) & " hours "
+            ElseIf NumHours = 1 Then
+                strTime = strTime & (NumHours) & " hour "
             End If
 
-            If MinInMin > 1 Then
-                strTime = strTime & (MinInMin) & " minutes "
-            ElseIf MinInMin = 1 Then
-                strTime = strTime & (MinInMin) & " minute "
+            If NumMinutes > 1 Then
+                strTime = strTime & (NumMinutes) & " minutes "
+            ElseIf NumMinutes = 1 Then
+                strTime = strTime & (NumMinutes) & " minute "
             End If
 
             If Len(strTime) > 2 Then
