@@ -444,13 +444,13 @@ ErrorHandler:
 
             Dim lPos As Integer
             Dim lPos2 As Integer
-            Dim lGtPos As Integer
+            Dim lSpacePos As Integer
             Dim strWork As String
             Dim strChar As String
 
             lPos = 0
             lPos2 = 0
-            lGtPos = 0
+            lSpacePos = 0
             If strUrlData = "" Then Exit Sub
             ' Whitespace is collapsed first so the searches below can match " title=", " alt=" and
             ' so on with exactly one space and no spaces around "=".
@@ -485,11 +485,11 @@ ErrorHandler:
                     ' An unquoted value ends at whichever comes first, the next space or the next
                     ' ">".
                     lPos2 = InStr(lPos + 8, strUrlData, ">", CompareMethod.Text)
-                    lGtPos = InStr(lPos + 8, strUrlData, " ", CompareMethod.Text)
-                    If lGtPos > 0 And lGtPos < lPos2 Then
-                        lPos2 = lGtPos
+                    lSpacePos = InStr(lPos + 8, strUrlData, " ", CompareMethod.Text)
+                    If lSpacePos > 0 And lSpacePos < lPos2 Then
+                        lPos2 = lSpacePos
                     End If
-                    If lPos2 = 0 Then lPos2 = lGtPos
+                    If lPos2 = 0 Then lPos2 = lSpacePos
                     strWork = Microsoft.VisualBasic.Mid(strUrlData, lPos, (lPos2 - lPos))
                 End If
                 strTitleTag = strWork
@@ -512,11 +512,11 @@ ErrorHandler:
                     strWork = Microsoft.VisualBasic.Mid(strUrlData, lPos, (lPos2 - lPos))
                 Else
                     lPos2 = InStr(lPos + 6, strUrlData, ">", CompareMethod.Text)
-                    lGtPos = InStr(lPos + 6, strUrlData, " ", CompareMethod.Text)
-                    If lGtPos > 0 And lGtPos < lPos2 Then
-                        lPos2 = lGtPos
+                    lSpacePos = InStr(lPos + 6, strUrlData, " ", CompareMethod.Text)
+                    If lSpacePos > 0 And lSpacePos < lPos2 Then
+                        lPos2 = lSpacePos
                     End If
-                    If lPos2 = 0 Then lPos2 = lGtPos
+                    If lPos2 = 0 Then lPos2 = lSpacePos
                     strWork = Microsoft.VisualBasic.Mid(strUrlData, lPos, (lPos2 - lPos))
                 End If
                 ' When the slice is six characters or shorter, strUrl is not assigned and keeps
@@ -555,11 +555,11 @@ ErrorHandler:
                     strWork = Microsoft.VisualBasic.Mid(strUrlData, lPos, (lPos2 - lPos)) & Chr(34)
                 Else
                     lPos2 = InStr(lPos + 6, strUrlData, ">", CompareMethod.Text)
-                    lGtPos = InStr(lPos + 6, strUrlData, " ", CompareMethod.Text)
-                    If lGtPos > 0 And lGtPos < lPos2 Then
-                        lPos2 = lGtPos
+                    lSpacePos = InStr(lPos + 6, strUrlData, " ", CompareMethod.Text)
+                    If lSpacePos > 0 And lSpacePos < lPos2 Then
+                        lPos2 = lSpacePos
                     End If
-                    If lPos2 = 0 Then lPos2 = lGtPos
+                    If lPos2 = 0 Then lPos2 = lSpacePos
                     strWork = Microsoft.VisualBasic.Mid(strUrlData, lPos, (lPos2 - lPos))
                 End If
                 ' Each of alt, name and src adds its own [IMG:] block, in that order.
@@ -577,11 +577,11 @@ ErrorHandler:
                     strWork = Microsoft.VisualBasic.Mid(strUrlData, lPos, (lPos2 - lPos)) & Chr(34)
                 Else
                     lPos2 = InStr(lPos + 7, strUrlData, ">", CompareMethod.Text)
-                    lGtPos = InStr(lPos + 7, strUrlData, " ", CompareMethod.Text)
-                    If lGtPos > 0 And lGtPos < lPos2 Then
-                        lPos2 = lGtPos
+                    lSpacePos = InStr(lPos + 7, strUrlData, " ", CompareMethod.Text)
+                    If lSpacePos > 0 And lSpacePos < lPos2 Then
+                        lPos2 = lSpacePos
                     End If
-                    If lPos2 = 0 Then lPos2 = lGtPos
+                    If lPos2 = 0 Then lPos2 = lSpacePos
                     strWork = Microsoft.VisualBasic.Mid(strUrlData, lPos, (lPos2 - lPos))
                 End If
                 strUrlTag = strUrlTag & " [IMG:" & strWork & "]"
@@ -598,11 +598,11 @@ ErrorHandler:
                     strWork = Microsoft.VisualBasic.Mid(strUrlData, lPos, (lPos2 - lPos)) & Chr(34)
                 Else
                     lPos2 = InStr(lPos + 6, strUrlData, ">", CompareMethod.Text)
-                    lGtPos = InStr(lPos + 6, strUrlData, " ", CompareMethod.Text)
-                    If lGtPos > 0 And lGtPos < lPos2 Then
-                        lPos2 = lGtPos
+                    lSpacePos = InStr(lPos + 6, strUrlData, " ", CompareMethod.Text)
+                    If lSpacePos > 0 And lSpacePos < lPos2 Then
+                        lPos2 = lSpacePos
                     End If
-                    If lPos2 = 0 Then lPos2 = lGtPos
+                    If lPos2 = 0 Then lPos2 = lSpacePos
                     strWork = Microsoft.VisualBasic.Mid(strUrlData, lPos, (lPos2 - lPos))
                 End If
                 strUrlTag = strUrlTag & " [IMG:" & strWork & "]"
