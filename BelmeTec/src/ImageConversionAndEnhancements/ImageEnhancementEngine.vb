@@ -73,14 +73,14 @@ Public Class ImageEnhancementEngine
     Public Sub CreateNewRule()
         ' Any error in the dialog or while storing is skipped and the next statement runs.
         On Error GoTo L0
-        Dim NewRule As frmEnhancementRule
+        Dim RuleForm As frmEnhancementRule
         ' A fresh rule is needed because SaveRuleData fills CurrentRule, which AddRule then
         ' stores.
         CurrentRule = New EnhancementRule
-        NewRule = New frmEnhancementRule
-        NewRule.Text = "Create New Rule"
-        If NewRule.ShowDialog = Windows.Forms.DialogResult.OK Then
-            SaveRuleData(NewRule)
+        RuleForm = New frmEnhancementRule
+        RuleForm.Text = "Create New Rule"
+        If RuleForm.ShowDialog = Windows.Forms.DialogResult.OK Then
+            SaveRuleData(RuleForm)
             AddRule(CurrentRule)
             _RulesDirty = True
         End If
@@ -324,184 +324,184 @@ L0:
     ''' </summary>
     Public Sub EditRule(ByVal RuleIndex As Integer)
         ' load the rule into the editor
-        Dim tmpFaxFiler As frmEnhancementRule
+        Dim RuleForm As frmEnhancementRule
         Dim tmp As String()
         Dim tmp2 As String()
         Dim ctr As Integer
         Dim lTemp As Short
 
         CurrentRule = EnhancementRules(RuleIndex)
-        tmpFaxFiler = New frmEnhancementRule
-        tmpFaxFiler.Text = "Modify Enhancment Rule"
+        RuleForm = New frmEnhancementRule
+        RuleForm.Text = "Modify Enhancment Rule"
         ' set rule type
 
         ' get the enhancement file
         Select Case CurrentRule.RuleType
             Case RuleType.FileEnhancement
-                tmpFaxFiler.optEnhance.Checked = True
-                tmpFaxFiler.txtScanfixFile.Text = CurrentRule.FileName
+                RuleForm.optEnhance.Checked = True
+                RuleForm.txtScanfixFile.Text = CurrentRule.FileName
             Case RuleType.ApplicationRun
-                tmpFaxFiler.optRunApp.Checked = True
+                RuleForm.optRunApp.Checked = True
                 ' Arguments are optional, so a rule without a tab shows only the app path.
                 tmp = CurrentRule.FileName.Split(vbTab)
-                tmpFaxFiler.txtExternalApp.Text = tmp(0)
+                RuleForm.txtExternalApp.Text = tmp(0)
                 If tmp.Length > 1 Then
-                    tmpFaxFiler.txtArguments.Text = tmp(1)
+                    RuleForm.txtArguments.Text = tmp(1)
                 End If
             Case RuleType.FormatChange
-                tmpFaxFiler.optConvert.Checked = True
+                RuleForm.optConvert.Checked = True
                 ' Expects three "|" parts, as SaveRuleData always writes.
                 tmp = CurrentRule.NewFormat.Split("|")
-                tmpFaxFiler.LoadFileTypes()
-                For ctr = 0 To tmpFaxFiler.txtConvert_ImageFormat.Items.Count - 1
-                    If tmpFaxFiler.txtConvert_ImageFormat.Items(ctr).ToString.ToUpper = tmp(0).ToUpper Then
-                        tmpFaxFiler.txtConvert_ImageFormat.SelectedIndex = ctr
+                RuleForm.LoadFileTypes()
+                For ctr = 0 To RuleForm.txtConvert_ImageFormat.Items.Count - 1
+                    If RuleForm.txtConvert_ImageFormat.Items(ctr).ToString.ToUpper = tmp(0).ToUpper Then
+                        RuleForm.txtConvert_ImageFormat.SelectedIndex = ctr
                         Exit For
                     End If
                 Next
 
                 ' The colour and compression lists are loaded only after the image format is
                 ' selected, then their text is set.
-                tmpFaxFiler.LoadColorFormats()
-                tmpFaxFiler.txtConvert_Colors.Text = tmp(1)
-                tmpFaxFiler.LoadCompressions()
-                tmpFaxFiler.txtConvert_Compression.Text = tmp(2)
+                RuleForm.LoadColorFormats()
+                RuleForm.txtConvert_Colors.Text = tmp(1)
+                RuleForm.LoadCompressions()
+                RuleForm.txtConvert_Compression.Text = tmp(2)
             Case RuleType.ImageTransform
-                tmpFaxFiler.optRotate.Checked = True
+                RuleForm.optRotate.Checked = True
                 Select Case CurrentRule.Rotation
                     Case 180
-                        tmpFaxFiler.optRotate180.Checked = True
+                        RuleForm.optRotate180.Checked = True
                     Case 90
-                        tmpFaxFiler.optRotate90.Checked = True
+                        RuleForm.optRotate90.Checked = True
                     Case 270
-                        tmpFaxFiler.optRotate270.Checked = True
+                        RuleForm.optRotate270.Checked = True
                     Case Else
-                        tmpFaxFiler.optRotateNone.Checked = True
+                        RuleForm.optRotateNone.Checked = True
                 End Select
                 Select Case CurrentRule.ResizeType
                     Case 0
-                        tmpFaxFiler.optResizeNone.Checked = True
+                        RuleForm.optResizeNone.Checked = True
                     Case 1
-                        tmpFaxFiler.optResizeFixed.Checked = True
-                        tmpFaxFiler.txtResizeHeight.Value = CurrentRule.ResizeHeight
-                        tmpFaxFiler.txtResizeWidth.Value = CurrentRule.ResizeWidth
+                        RuleForm.optResizeFixed.Checked = True
+                        RuleForm.txtResizeHeight.Value = CurrentRule.ResizeHeight
+                        RuleForm.txtResizeWidth.Value = CurrentRule.ResizeWidth
                     Case 2
-                        tmpFaxFiler.optResizePercent.Checked = True
+                        RuleForm.optResizePercent.Checked = True
                         ' Percent rules keep the value in ResizeHeight, as SaveRuleData writes it
                         ' to both.
-                        tmpFaxFiler.txtResizePercent.Value = CurrentRule.ResizeHeight
+                        RuleForm.txtResizePercent.Value = CurrentRule.ResizeHeight
                 End Select
-                tmpFaxFiler.optInvert.Checked = CurrentRule.bInvert
-                tmpFaxFiler.optMirrorImage.Checked = CurrentRule.bMirror
+                RuleForm.optInvert.Checked = CurrentRule.bInvert
+                RuleForm.optMirrorImage.Checked = CurrentRule.bMirror
         End Select
 
         ' get the rule data
         Select Case CurrentRule.Focus
             Case RuleFocus.FileSize
-                tmpFaxFiler.optItem1.Text = "File Size"
+                RuleForm.optItem1.Text = "File Size"
             Case RuleFocus.Width
-                tmpFaxFiler.optItem1.Text = "Image Width"
+                RuleForm.optItem1.Text = "Image Width"
             Case RuleFocus.Height
-                tmpFaxFiler.optItem1.Text = "Image Height"
+                RuleForm.optItem1.Text = "Image Height"
             Case RuleFocus.Tag
-                tmpFaxFiler.optItem1.Text = "Tag"
+                RuleForm.optItem1.Text = "Tag"
             Case RuleFocus.DPI
-                tmpFaxFiler.optItem1.Text = "DPI"
+                RuleForm.optItem1.Text = "DPI"
             Case RuleFocus.Format
-                tmpFaxFiler.optItem1.Text = "Format"
+                RuleForm.optItem1.Text = "Format"
             Case RuleFocus.Compression
-                tmpFaxFiler.optItem1.Text = "Compression"
+                RuleForm.optItem1.Text = "Compression"
             Case RuleFocus.ColorFormat
-                tmpFaxFiler.optItem1.Text = "Color Format"
+                RuleForm.optItem1.Text = "Color Format"
             Case RuleFocus.ImageFormat
-                tmpFaxFiler.optItem1.Text = "Image Format"
+                RuleForm.optItem1.Text = "Image Format"
 
         End Select
-        tmpFaxFiler.txtMinValue1.Text = CurrentRule.strValue
-        tmpFaxFiler.txtMaxValue1.Text = CurrentRule.MaxValue.ToString
-        tmpFaxFiler.txtTagNumber.Text = CurrentRule.TagId1.ToString
+        RuleForm.txtMinValue1.Text = CurrentRule.strValue
+        RuleForm.txtMaxValue1.Text = CurrentRule.MaxValue.ToString
+        RuleForm.txtTagNumber.Text = CurrentRule.TagId1.ToString
         Select Case CurrentRule.SizeType1
             Case SizeType.Pixels
-                tmpFaxFiler.optSize1_Pixels.Checked = True
+                RuleForm.optSize1_Pixels.Checked = True
             Case SizeType.Inches
-                tmpFaxFiler.optSize1_Inches.Checked = True
+                RuleForm.optSize1_Inches.Checked = True
             Case SizeType.Millimeters
-                tmpFaxFiler.optSize1_MM.Checked = True
+                RuleForm.optSize1_MM.Checked = True
         End Select
         Select Case CurrentRule.Reason
             Case CheckReason.MoreThan
-                tmpFaxFiler.lstCheckType1.Text = "More Than"
+                RuleForm.lstCheckType1.Text = "More Than"
             Case CheckReason.LessThan
-                tmpFaxFiler.lstCheckType1.Text = "Less Than"
+                RuleForm.lstCheckType1.Text = "Less Than"
             Case CheckReason.Between
-                tmpFaxFiler.lstCheckType1.Text = "Between"
+                RuleForm.lstCheckType1.Text = "Between"
             Case CheckReason.NotEqual
-                tmpFaxFiler.lstCheckType1.Text = "Not Equal To"
+                RuleForm.lstCheckType1.Text = "Not Equal To"
             Case CheckReason.Equals
-                tmpFaxFiler.lstCheckType1.Text = "Equal To"
+                RuleForm.lstCheckType1.Text = "Equal To"
         End Select
 
         Select Case CurrentRule.AndOr
             Case 0      ' no other conditions checked
-                tmpFaxFiler.optStepTwo.Text = ""
+                RuleForm.optStepTwo.Text = ""
                 ' No step two, so its fields are not shown.
                 GoTo L0
             Case 1      ' and
-                tmpFaxFiler.optStepTwo.Text = "And"
+                RuleForm.optStepTwo.Text = "And"
             Case 2      ' or
-                tmpFaxFiler.optStepTwo.Text = "Or"
+                RuleForm.optStepTwo.Text = "Or"
             Case 3      ' unless
-                tmpFaxFiler.optStepTwo.Text = "Unless"
+                RuleForm.optStepTwo.Text = "Unless"
         End Select
         Select Case CurrentRule.Focus2
             Case RuleFocus.FileSize
-                tmpFaxFiler.optItem2.Text = "File Size"
+                RuleForm.optItem2.Text = "File Size"
             Case RuleFocus.Width
-                tmpFaxFiler.optItem2.Text = "Image Width"
+                RuleForm.optItem2.Text = "Image Width"
             Case RuleFocus.Height
-                tmpFaxFiler.optItem2.Text = "Image Height"
+                RuleForm.optItem2.Text = "Image Height"
             Case RuleFocus.Tag
-                tmpFaxFiler.optItem2.Text = "Tag"
+                RuleForm.optItem2.Text = "Tag"
             Case RuleFocus.DPI
-                tmpFaxFiler.optItem2.Text = "DPI"
+                RuleForm.optItem2.Text = "DPI"
             Case RuleFocus.Format
-                tmpFaxFiler.optItem2.Text = "Format"
+                RuleForm.optItem2.Text = "Format"
             Case RuleFocus.Compression
-                tmpFaxFiler.optItem2.Text = "Compression"
+                RuleForm.optItem2.Text = "Compression"
             Case RuleFocus.ColorFormat
-                tmpFaxFiler.optItem2.Text = "Color Format"
+                RuleForm.optItem2.Text = "Color Format"
             Case RuleFocus.ImageFormat
-                tmpFaxFiler.optItem2.Text = "Image Format"
+                RuleForm.optItem2.Text = "Image Format"
 
         End Select
-        tmpFaxFiler.txtMinValue2.Text = CurrentRule.strValue2
-        tmpFaxFiler.txtMaxValue2.Text = CurrentRule.MaxValue2.ToString
-        tmpFaxFiler.txtTagNumber2.Text = CurrentRule.TagId2.ToString
+        RuleForm.txtMinValue2.Text = CurrentRule.strValue2
+        RuleForm.txtMaxValue2.Text = CurrentRule.MaxValue2.ToString
+        RuleForm.txtTagNumber2.Text = CurrentRule.TagId2.ToString
         Select Case CurrentRule.SizeType2
             Case SizeType.Pixels
-                tmpFaxFiler.optSize2_Pixels.Checked = True
+                RuleForm.optSize2_Pixels.Checked = True
             Case SizeType.Inches
-                tmpFaxFiler.optSize2_Inches.Checked = True
+                RuleForm.optSize2_Inches.Checked = True
             Case SizeType.Millimeters
-                tmpFaxFiler.optSize2_MM.Checked = True
+                RuleForm.optSize2_MM.Checked = True
         End Select
         Select Case CurrentRule.Reason2
             Case CheckReason.MoreThan
-                tmpFaxFiler.lstCheckType2.Text = "More Than"
+                RuleForm.lstCheckType2.Text = "More Than"
             Case CheckReason.LessThan
-                tmpFaxFiler.lstCheckType2.Text = "Less Than"
+                RuleForm.lstCheckType2.Text = "Less Than"
             Case CheckReason.Between
-                tmpFaxFiler.lstCheckType2.Text = "Between"
+                RuleForm.lstCheckType2.Text = "Between"
             Case CheckReason.NotEqual
-                tmpFaxFiler.lstCheckType2.Text = "Not Equal To"
+                RuleForm.lstCheckType2.Text = "Not Equal To"
             Case CheckReason.Equals
-                tmpFaxFiler.lstCheckType2.Text = "Equal To"
+                RuleForm.lstCheckType2.Text = "Equal To"
         End Select
 
 L0:
         ' On cancel nothing is written back and the dirty flag is unchanged.
-        If tmpFaxFiler.ShowDialog = Windows.Forms.DialogResult.OK Then
-            SaveRuleData(tmpFaxFiler)
+        If RuleForm.ShowDialog = Windows.Forms.DialogResult.OK Then
+            SaveRuleData(RuleForm)
             EnhancementRules(RuleIndex) = CurrentRule
             _RulesDirty = True
         End If
