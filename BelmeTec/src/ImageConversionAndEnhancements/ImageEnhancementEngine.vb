@@ -611,8 +611,8 @@ L0:
     ''' </summary>
     Public Function CreateDescription(ByVal RuleNumber As Short) As String
         Dim tmp As String
-        Dim tmp2 As String = ""
-        Dim tmp3 As String = ""
+        Dim ShownPath As String = ""
+        Dim Description As String = ""
         ' A failing statement is skipped and building continues, so a bad rule still yields
         ' partial text.
         On Error GoTo L2
@@ -622,54 +622,54 @@ L0:
             ' set up our filter text
             Select Case .Focus
                 Case RuleFocus.FileSize
-                    tmp3 = "Filesize"
+                    Description = "Filesize"
                 Case RuleFocus.Width
-                    tmp3 = "Width"
+                    Description = "Width"
                 Case RuleFocus.Height
-                    tmp3 = "Height"
+                    Description = "Height"
                 Case RuleFocus.Tag
-                    tmp3 = "Tag "
+                    Description = "Tag "
                 Case RuleFocus.DPI
-                    tmp3 = "DPI"
+                    Description = "DPI"
                 Case RuleFocus.Format
-                    tmp3 = "Format"
+                    Description = "Format"
                 Case RuleFocus.Compression
-                    tmp3 = "Compression"
+                    Description = "Compression"
                 Case RuleFocus.ColorFormat
-                    tmp3 = "Color Format"
+                    Description = "Color Format"
                 Case RuleFocus.ImageFormat
-                    tmp3 = "Image Format"
+                    Description = "Image Format"
             End Select
             Select Case .Reason
                 Case CheckReason.MoreThan
-                    tmp3 = tmp3 & "> "
+                    Description = Description & "> "
                     ' The typed text is preferred, and the formatted number is used only when no
                     ' text is stored.
-                    If Not IsNothing(.strValue) Then tmp3 = tmp3 & .strValue Else tmp3 = tmp3 & .Value.ToString("#,##0.00")
+                    If Not IsNothing(.strValue) Then Description = Description & .strValue Else Description = Description & .Value.ToString("#,##0.00")
                 Case CheckReason.LessThan
-                    tmp3 = tmp3 & "< "
-                    If Not IsNothing(.strValue) Then tmp3 = tmp3 & .strValue Else tmp3 = tmp3 & .Value.ToString("#,##0.00")
+                    Description = Description & "< "
+                    If Not IsNothing(.strValue) Then Description = Description & .strValue Else Description = Description & .Value.ToString("#,##0.00")
                 Case CheckReason.Between
-                    tmp3 = tmp3 & "(> "
-                    tmp3 = tmp3 & .Value.ToString("#,##0.00")
-                    tmp3 = tmp3 & " AND < " & .MaxValue.ToString("#,##0.00") & ")"
+                    Description = Description & "(> "
+                    Description = Description & .Value.ToString("#,##0.00")
+                    Description = Description & " AND < " & .MaxValue.ToString("#,##0.00") & ")"
                 Case CheckReason.NotEqual
                     If .Focus = RuleFocus.Tag Then
                         If Not Tags Is Nothing Then
                             For Each Dat As TagData In Tags
                                 If Dat.TagID = .TagId1 Then
-                                    tmp3 = tmp3 & Dat.TagName
-                                    tmp3 = tmp3 & "<>"
+                                    Description = Description & Dat.TagName
+                                    Description = Description & "<>"
                                     ' A tag's allowed values are "value:label" entries separated
                                     ' by Chr(4). With at most one entry, the stored value is shown
                                     ' instead.
                                     Dim tmpList As String() = Split(Dat.TagList, Chr(4))
                                     If tmpList.Length <= 1 Then
-                                        If Not IsNothing(.strValue) Then tmp3 = tmp3 & .strValue Else tmp3 = tmp3 & .Value.ToString("#,##0.00")
+                                        If Not IsNothing(.strValue) Then Description = Description & .strValue Else Description = Description & .Value.ToString("#,##0.00")
                                     Else
                                         For Each tagline As String In tmpList
                                             If CDbl(tagline.Substring(0, tagline.IndexOf(":"))) = .Value Then
-                                                tmp3 = tmp3 & tagline
+                                                Description = Description & tagline
                                                 Exit For
                                             End If
                                         Next
@@ -680,19 +680,19 @@ L0:
 
                             Next
                         Else
-                            tmp3 = tmp3 & .TagId1.ToString
-                            tmp3 = tmp3 & "<> "
-                            If Not IsNothing(.strValue) Then tmp3 = tmp3 & .strValue Else tmp3 = tmp3 & .Value.ToString("#,##0.00")
+                            Description = Description & .TagId1.ToString
+                            Description = Description & "<> "
+                            If Not IsNothing(.strValue) Then Description = Description & .strValue Else Description = Description & .Value.ToString("#,##0.00")
                         End If
                     Else
                         ' Non-tag rules with Value 0 were typed as text, so the text is shown
                         ' instead.
                         If .Value = 0 Then
-                            tmp3 = tmp3 & "<> "
-                            tmp3 = tmp3 & .strValue
+                            Description = Description & "<> "
+                            Description = Description & .strValue
                         Else
-                            tmp3 = tmp3 & "<> "
-                            tmp3 = tmp3 & .Value.ToString("#,##0.00")
+                            Description = Description & "<> "
+                            Description = Description & .Value.ToString("#,##0.00")
                         End If
                     End If
                 Case CheckReason.Equals
@@ -700,17 +700,17 @@ L0:
                         If Not Tags Is Nothing Then
                             For Each Dat As TagData In Tags
                                 If Dat.TagID = .TagId1 Then
-                                    tmp3 = tmp3 & Dat.TagName
-                                    tmp3 = tmp3 & "= "
+                                    Description = Description & Dat.TagName
+                                    Description = Description & "= "
                                     Dim tmpList As String() = Split(Dat.TagList, Chr(4))
                                     If tmpList.Length <= 1 Then
-                                        If Not IsNothing(.strValue) Then tmp3 = tmp3 & .strValue Else tmp3 = tmp3 & .Value.ToString("#,##0.00")
+                                        If Not IsNothing(.strValue) Then Description = Description & .strValue Else Description = Description & .Value.ToString("#,##0.00")
                                     Else
                                         For Each tagline As String In tmpList
                                             If CDbl(tagline.Substring(0, tagline.IndexOf(":"))) = .Value Then
                                                 ' Equals shows only the label after ":", while
                                                 ' NotEqual shows the whole "value:label" entry.
-                                                tmp3 = tmp3 & tagline.Substring(tagline.IndexOf(":") + 1)
+                                                Description = Description & tagline.Substring(tagline.IndexOf(":") + 1)
                                                 Exit For
                                             End If
                                         Next
@@ -722,18 +722,18 @@ L0:
 
                             Next
                         Else
-                            tmp3 = tmp3 & .TagId1.ToString
-                            tmp3 = tmp3 & "= "
-                            If Not IsNothing(.strValue) Then tmp3 = tmp3 & .strValue Else tmp3 = tmp3 & .Value.ToString("#,##0.00")
+                            Description = Description & .TagId1.ToString
+                            Description = Description & "= "
+                            If Not IsNothing(.strValue) Then Description = Description & .strValue Else Description = Description & .Value.ToString("#,##0.00")
                         End If
 
                     Else
                         If .Value = 0 Then
-                            tmp3 = tmp3 & "= "
-                            tmp3 = tmp3 & .strValue
+                            Description = Description & "= "
+                            Description = Description & .strValue
                         Else
-                            tmp3 = tmp3 & "= "
-                            tmp3 = tmp3 & .Value.ToString("#,##0.00")
+                            Description = Description & "= "
+                            Description = Description & .Value.ToString("#,##0.00")
                         End If
 
                     End If
@@ -743,68 +743,68 @@ L0:
             If .Focus = RuleFocus.Width Or .Focus = RuleFocus.Height Then
                 Select Case .SizeType1
                     Case SizeType.Pixels
-                        tmp3 = tmp3 & "px "
+                        Description = Description & "px "
                     Case SizeType.Inches
-                        tmp3 = tmp3 & "in "
+                        Description = Description & "in "
                     Case SizeType.Millimeters
-                        tmp3 = tmp3 & "mm "
+                        Description = Description & "mm "
                 End Select
             End If
             ' now set up step 2
             If .AndOr > 0 Then
                 Select Case .AndOr
                     Case 1      ' and
-                        tmp3 = tmp3 & " AND "
+                        Description = Description & " AND "
                     Case 2      ' or
-                        tmp3 = tmp3 & " OR "
+                        Description = Description & " OR "
                     Case 3      ' unless
-                        tmp3 = tmp3 & " UNLESS "
+                        Description = Description & " UNLESS "
                 End Select
                 Select Case .Focus2
                     Case RuleFocus.FileSize
-                        tmp3 = tmp3 & "Filesize"
+                        Description = Description & "Filesize"
                     Case RuleFocus.Width
-                        tmp3 = tmp3 & "Width"
+                        Description = Description & "Width"
                     Case RuleFocus.Height
-                        tmp3 = tmp3 & "Height"
+                        Description = Description & "Height"
                     Case RuleFocus.Tag
-                        tmp3 = tmp3 & "Tag "
+                        Description = Description & "Tag "
                     Case RuleFocus.DPI
-                        tmp3 = tmp3 & "DPI"
+                        Description = Description & "DPI"
                     Case RuleFocus.Format
-                        tmp3 = tmp3 & "Format"
+                        Description = Description & "Format"
                     Case RuleFocus.Compression
-                        tmp3 = tmp3 & "Compression"
+                        Description = Description & "Compression"
                     Case RuleFocus.ColorFormat
-                        tmp3 = tmp3 & "Color Format"
+                        Description = Description & "Color Format"
                     Case RuleFocus.ImageFormat
-                        tmp3 = tmp3 & "Image Format"
+                        Description = Description & "Image Format"
                 End Select
                 Select Case .Reason2
                     Case CheckReason.MoreThan
-                        tmp3 = tmp3 & "> "
-                        If Not IsNothing(.strValue2) Then tmp3 = tmp3 & .strValue2 Else tmp3 = tmp3 & .Value2.ToString("#,##0.00")
+                        Description = Description & "> "
+                        If Not IsNothing(.strValue2) Then Description = Description & .strValue2 Else Description = Description & .Value2.ToString("#,##0.00")
                     Case CheckReason.LessThan
-                        tmp3 = tmp3 & "< "
-                        If Not IsNothing(.strValue2) Then tmp3 = tmp3 & .strValue2 Else tmp3 = tmp3 & .Value2.ToString("#,##0.00")
+                        Description = Description & "< "
+                        If Not IsNothing(.strValue2) Then Description = Description & .strValue2 Else Description = Description & .Value2.ToString("#,##0.00")
                     Case CheckReason.Between
-                        tmp3 = tmp3 & "(> "
-                        tmp3 = tmp3 & .Value2.ToString("#,##0.00")
-                        tmp3 = tmp3 & " AND < " & .MaxValue2.ToString("#,##0.00") & ")"
+                        Description = Description & "(> "
+                        Description = Description & .Value2.ToString("#,##0.00")
+                        Description = Description & " AND < " & .MaxValue2.ToString("#,##0.00") & ")"
                     Case CheckReason.NotEqual
                         If .Focus2 = RuleFocus.Tag Then
                             If Not Tags Is Nothing Then
                                 For Each Dat As TagData In Tags
                                     If Dat.TagID = .TagId2 Then
-                                        tmp3 = tmp3 & Dat.TagName
-                                        tmp3 = tmp3 & "<>"
+                                        Description = Description & Dat.TagName
+                                        Description = Description & "<>"
                                         Dim tmpList As String() = Split(Dat.TagList, Chr(4))
                                         If tmpList.Length <= 1 Then
-                                            If Not IsNothing(.strValue2) Then tmp3 = tmp3 & .strValue2 Else tmp3 = tmp3 & .Value2.ToString("#,##0.00")
+                                            If Not IsNothing(.strValue2) Then Description = Description & .strValue2 Else Description = Description & .Value2.ToString("#,##0.00")
                                         Else
                                             For Each tagline As String In tmpList
                                                 If CDbl(tagline.Substring(0, tagline.IndexOf(":"))) = .Value2 Then
-                                                    tmp3 = tmp3 & tagline
+                                                    Description = Description & tagline
                                                     Exit For
                                                 End If
                                             Next
@@ -815,17 +815,17 @@ L0:
 
                                 Next
                             Else
-                                tmp3 = tmp3 & .TagId2.ToString
-                                tmp3 = tmp3 & "<> "
-                                If Not IsNothing(.strValue2) Then tmp3 = tmp3 & .strValue2 Else tmp3 = tmp3 & .Value2.ToString("#,##0.00")
+                                Description = Description & .TagId2.ToString
+                                Description = Description & "<> "
+                                If Not IsNothing(.strValue2) Then Description = Description & .strValue2 Else Description = Description & .Value2.ToString("#,##0.00")
                             End If
                         Else
                             If .Value2 = 0 Then
-                                tmp3 = tmp3 & "<> "
-                                tmp3 = tmp3 & .strValue2
+                                Description = Description & "<> "
+                                Description = Description & .strValue2
                             Else
-                                tmp3 = tmp3 & "<> "
-                                tmp3 = tmp3 & .Value2.ToString("#,##0.00")
+                                Description = Description & "<> "
+                                Description = Description & .Value2.ToString("#,##0.00")
                             End If
                         End If
                     Case CheckReason.Equals
@@ -833,15 +833,15 @@ L0:
                             If Not Tags Is Nothing Then
                                 For Each Dat As TagData In Tags
                                     If Dat.TagID = .TagId2 Then
-                                        tmp3 = tmp3 & Dat.TagName
-                                        tmp3 = tmp3 & "= "
+                                        Description = Description & Dat.TagName
+                                        Description = Description & "= "
                                         Dim tmpList As String() = Split(Dat.TagList, Chr(4))
                                         If tmpList.Length <= 1 Then
-                                            If Not IsNothing(.strValue2) Then tmp3 = tmp3 & .strValue2 Else tmp3 = tmp3 & .Value2.ToString("#,##0.00")
+                                            If Not IsNothing(.strValue2) Then Description = Description & .strValue2 Else Description = Description & .Value2.ToString("#,##0.00")
                                         Else
                                             For Each tagline As String In tmpList
                                                 If CDbl(tagline.Substring(0, tagline.IndexOf(":"))) = .Value2 Then
-                                                    tmp3 = tmp3 & tagline.Substring(tagline.IndexOf(":") + 1)
+                                                    Description = Description & tagline.Substring(tagline.IndexOf(":") + 1)
                                                     Exit For
                                                 End If
                                             Next
@@ -852,28 +852,28 @@ L0:
 
                                 Next
                             Else
-                                tmp3 = tmp3 & .TagId2.ToString
-                                tmp3 = tmp3 & "= "
-                                If Not IsNothing(.strValue2) Then tmp3 = tmp3 & .strValue2 Else tmp3 = tmp3 & .Value2.ToString("#,##0.00")
+                                Description = Description & .TagId2.ToString
+                                Description = Description & "= "
+                                If Not IsNothing(.strValue2) Then Description = Description & .strValue2 Else Description = Description & .Value2.ToString("#,##0.00")
                             End If
                         Else
                             If Not .strValue2 Is Nothing Then
-                                tmp3 = tmp3 & "= "
-                                tmp3 = tmp3 & .strValue2
+                                Description = Description & "= "
+                                Description = Description & .strValue2
                             Else
-                                tmp3 = tmp3 & "= "
-                                tmp3 = tmp3 & .Value2.ToString("#,##0.00")
+                                Description = Description & "= "
+                                Description = Description & .Value2.ToString("#,##0.00")
                             End If
                         End If
                 End Select
                 If .Focus2 = RuleFocus.Width Or .Focus2 = RuleFocus.Height Then
                     Select Case .SizeType2
                         Case SizeType.Pixels
-                            tmp3 = tmp3 & " px"
+                            Description = Description & " px"
                         Case SizeType.Inches
-                            tmp3 = tmp3 & " in"
+                            Description = Description & " in"
                         Case SizeType.Millimeters
-                            tmp3 = tmp3 & " mm"
+                            Description = Description & " mm"
                     End Select
                 End If
             End If
@@ -882,61 +882,61 @@ L0:
                 ' Long paths keep their last 50 characters, cut back to the next "\" and prefixed
                 ' with "..". For example, "..\folder\file".
                 If Len(Trim(.FileName)) > 50 Then
-                    tmp2 = Right(Trim(.FileName), 50)
-                    tmp2 = ".." & Right(tmp2, Len(tmp2) - (InStr(1, tmp2, "\") - 1))
+                    ShownPath = Right(Trim(.FileName), 50)
+                    ShownPath = ".." & Right(ShownPath, Len(ShownPath) - (InStr(1, ShownPath, "\") - 1))
                 Else
                     If .FileName = "" Then
-                        tmp2 = "{No File Selected!}"
+                        ShownPath = "{No File Selected!}"
                     Else
-                        tmp2 = .FileName.Trim
+                        ShownPath = .FileName.Trim
                     End If
                 End If
-                tmp3 = tmp3 & " then enhance with " & tmp2
+                Description = Description & " then enhance with " & ShownPath
             ElseIf .RuleType = RuleType.ApplicationRun Then
-                Dim tmp2s As String()
-                tmp2s = .FileName.Split(vbTab)
-                If Len(tmp2s(0)) > 50 Then
-                    tmp2 = Right(Trim(tmp2s(0)), 50)
-                    tmp2 = ".." & Right(tmp2, Len(tmp2) - (InStr(1, tmp2, "\") - 1))
+                Dim AppAndArguments As String()
+                AppAndArguments = .FileName.Split(vbTab)
+                If Len(AppAndArguments(0)) > 50 Then
+                    ShownPath = Right(Trim(AppAndArguments(0)), 50)
+                    ShownPath = ".." & Right(ShownPath, Len(ShownPath) - (InStr(1, ShownPath, "\") - 1))
                 Else
-                    tmp2 = tmp2s(0)
+                    ShownPath = AppAndArguments(0)
                 End If
                 ' Expects the tab-separated app and arguments written by SaveRuleData.
-                tmp3 = tmp3 & " then run [" & tmp2 & "] using arguments '" & tmp2s(1) & "'"
+                Description = Description & " then run [" & ShownPath & "] using arguments '" & AppAndArguments(1) & "'"
             ElseIf .RuleType = RuleType.FormatChange Then
-                tmp3 = tmp3 & " then convert to " & .NewFormat.Replace("|", ", ")
+                Description = Description & " then convert to " & .NewFormat.Replace("|", ", ")
             ElseIf .RuleType = RuleType.ImageTransform Then
-                tmp3 = tmp3 & " then "
+                Description = Description & " then "
                 Select Case .ResizeType
                     Case 1  ' resize fixed
-                        tmp3 = tmp3 & "Resize to " & .ResizeHeight.ToString & "x" & .ResizeWidth.ToString
+                        Description = Description & "Resize to " & .ResizeHeight.ToString & "x" & .ResizeWidth.ToString
                     Case 2  ' resize percent
-                        tmp3 = tmp3 & "Resize to " & .ResizeHeight.ToString & "%"
+                        Description = Description & "Resize to " & .ResizeHeight.ToString & "%"
                 End Select
                 If .Rotation <> 0 Then
-                    If tmp3.EndsWith(" ") Then
-                        tmp3 = tmp3 & " Rotate " & .Rotation.ToString
+                    If Description.EndsWith(" ") Then
+                        Description = Description & " Rotate " & .Rotation.ToString
                     Else
-                        tmp3 = tmp3 & ", Rotate " & .Rotation.ToString
+                        Description = Description & ", Rotate " & .Rotation.ToString
                     End If
                 End If
                 If .bMirror Then
-                    If tmp3.EndsWith("then ") Then
+                    If Description.EndsWith("then ") Then
                     Else
-                        tmp3 = tmp3 & " and "
+                        Description = Description & " and "
                     End If
-                    tmp3 = tmp3 & "Mirror"
+                    Description = Description & "Mirror"
                 End If
                 If .bInvert Then
-                    If tmp3.EndsWith("then ") = True Then
+                    If Description.EndsWith("then ") = True Then
                     Else
-                        tmp3 = tmp3 & " and "
+                        Description = Description & " and "
                     End If
-                    tmp3 = tmp3 & "Invert"
+                    Description = Description & "Invert"
                 End If
             End If
         End With
-        Return tmp3
+        Return Description
         Exit Function
 L2:
         Resume Next
