@@ -1348,9 +1348,9 @@ L2:
                                         ' gives Fix(3) = 3, so the scale is 1/3.
                                         Dim scaleWidth As Integer = Fix(bmp.Width / RuleToUse.ResizeWidth)
                                         Dim scaleHeight As Integer = Fix(bmp.Height / RuleToUse.ResizeHeight)
-                                        Dim rht As New PixCore.Rational(1, scaleWidth)
-                                        Dim rwd As New PixCore.Rational(1, scaleHeight)
-                                        Dim scaling As New Scaling(rht, rwd, True)
+                                        Dim WidthRatio As New PixCore.Rational(1, scaleWidth)
+                                        Dim HeightRatio As New PixCore.Rational(1, scaleHeight)
+                                        Dim scaling As New Scaling(WidthRatio, HeightRatio, True)
                                         Xform.Scale = scaling
                                     Case 2 ' resize percent
                                         ' ResizeWidth holds the percentage here, so 50 gives
