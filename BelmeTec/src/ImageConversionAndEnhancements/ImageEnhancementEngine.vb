@@ -1240,15 +1240,15 @@ L2:
                     While Not FileExists(OutFileName)
                         Application.DoEvents()
                     End While
-                    Dim strFile As String
+                    Dim strArguments As String
                     Dim strPath As String
                     Dim strProcess As String
                     Dim oShell As Object
                     Dim ID As Integer
                     ' FileName holds the program and its arguments joined by a tab (SaveRuleData).
                     strPath = Trim(RuleToUse.FileName.Split(vbTab)(0))
-                    strFile = Trim(Mid(RuleToUse.FileName, InStr(RuleToUse.FileName & vbTab, vbTab) + 1))
-                    strProcess = """" & strPath & """ " & strFile & " """ & OutFileName & """"
+                    strArguments = Trim(Mid(RuleToUse.FileName, InStr(RuleToUse.FileName & vbTab, vbTab) + 1))
+                    strProcess = """" & strPath & """ " & strArguments & " """ & OutFileName & """"
                     strMsg = "Running External App: " & strProcess & " (id: " & CStr(ID) & ")"
                     oShell = CreateObject("WScript.Shell")
                     ' Window style 3 opens the program maximised, and True makes Run block until
