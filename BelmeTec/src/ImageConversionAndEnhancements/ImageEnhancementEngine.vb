@@ -1428,10 +1428,10 @@ L2:
         ' extension will be replaced with the proper extension
 
         Dim FinalFile As String
-        Dim tmp As FnEngineLib.FnEngine
-        tmp = New FnEngineLib.FnEngine
+        Dim OcrEngine As FnEngineLib.FnEngine
+        OcrEngine = New FnEngineLib.FnEngine
         On Error GoTo L0
-        With tmp
+        With OcrEngine
             .ImageFileName = InFilePath
             ' .Read is not the correct method. Apparently, it's for handling a new ediatable
             ' image. The ImageFileName sets the current file, not .Read.
@@ -1478,7 +1478,7 @@ L2:
             End Select
             .ClearImage()
             .ImageFileName = ""
-            tmp = Nothing
+            OcrEngine = Nothing
         End With
         Exit Sub
 L0:
@@ -1488,7 +1488,7 @@ L0:
             Throw New Exception("OcrFile error " & Err.Description & " occurred at line: " & Err.Erl.ToString)
             If InDebug Then Stop
         Else
-            tmp.ClearImage()
+            OcrEngine.ClearImage()
             Resume Next
         End If
     End Sub
