@@ -147,64 +147,64 @@ Public Module modImageConversionAndEnhancements
         Dim temp As String = ""
         On Error GoTo JustReloadMe
         With EnhancementRules(RuleNumber)
-            If .Focus = 0 Then temp = "Size "
-            If .Focus = 1 Then temp = "Width "
-            If .Focus = 2 Then temp = "Height "
-            If .Focus = 3 Then temp = "Tag "
-            If .Focus = 4 Then temp = "DPI "
-            If .Focus = 5 Then temp = "Format "
-            If .Focus = 6 Then temp = "Compression "
-            If .Focus = 7 Then temp = "Color Format "
+            If .Focus = RuleFocus.FileSize Then temp = "Size "
+            If .Focus = RuleFocus.Width Then temp = "Width "
+            If .Focus = RuleFocus.Height Then temp = "Height "
+            If .Focus = RuleFocus.Tag Then temp = "Tag "
+            If .Focus = RuleFocus.DPI Then temp = "DPI "
+            If .Focus = RuleFocus.Format Then temp = "Format "
+            If .Focus = RuleFocus.Compression Then temp = "Compression "
+            If .Focus = RuleFocus.ColorFormat Then temp = "Color Format "
             Select Case .Reason
-                Case 0
+                Case CheckReason.MoreThan
                     temp &= "> "
                     Select Case .Focus
                         ' Only Reason 0 depends on Focus, and the other tests always print Value
                         ' as a number. Tags and formats print strValue, while compression and
                         ' color format add nothing.
-                        Case 0 To 2, 4
+                        Case RuleFocus.FileSize To RuleFocus.Height, RuleFocus.DPI
                             temp &= .Value.ToString("#,##0.00")
-                        Case 3, 5
+                        Case RuleFocus.Tag, RuleFocus.Format
                             temp &= .strValue
-                        Case 6
+                        Case RuleFocus.Compression
                             If Not CompressionFormats Is Nothing Then
                             End If
-                        Case 7
+                        Case RuleFocus.ColorFormat
                     End Select
-                Case 1
+                Case CheckReason.LessThan
                     temp &= "< "
                     temp &= .Value.ToString("#,##0.00")
-                Case 2
+                Case CheckReason.Between
                     temp &= "(> "
                     temp &= .Value.ToString("#,##0.00")
                     temp &= " AND < "
                     temp &= .MaxValue.ToString("#,##0.00") & ")"
-                Case 3
+                Case CheckReason.NotEqual
                     temp &= "<> "
                     temp &= .Value.ToString("#,##0.00")
-                Case 4
+                Case CheckReason.Equals
                     temp &= "= "
                     temp &= .Value.ToString("#,##0.00")
                 Case 5
-                    If .Focus2 = 1 Then
+                    If .Focus2 = RuleFocus.Width Then
                         temp &= "> Height"
                     Else
                         temp &= "> Width"
                     End If
                 Case 6
-                    If .Focus2 = 1 Then
+                    If .Focus2 = RuleFocus.Width Then
                         temp &= "< Height"
                     Else
                         temp &= "< Width"
                     End If
                 Case 7
-                    If .Focus2 = 1 Then
+                    If .Focus2 = RuleFocus.Width Then
                         temp &= "= Height"
                     Else
                         temp &= "= Width"
                     End If
                 Case 8
-                    If .Focus2 = 1 Then
+                    If .Focus2 = RuleFocus.Width Then
                         temp &= "<> Height"
                     Else
                         temp &= "<> Width"
@@ -214,52 +214,52 @@ Public Module modImageConversionAndEnhancements
                 If .AndOr = 1 Then temp &= " AND "
                 If .AndOr = 2 Then temp &= " OR "
                 If .AndOr = 3 Then temp &= " UNLESS "
-                If .Focus2 = 0 Then temp &= "Size "
-                If .Focus2 = 1 Then temp &= "Width "
-                If .Focus2 = 2 Then temp &= "Height "
-                If .Focus2 = 3 Then temp &= "Tag "
-                If .Focus2 = 4 Then temp &= "DPI "
-                If .Focus2 = 5 Then temp &= "Format "
-                If .Focus2 = 6 Then temp &= "Compression "
-                If .Focus2 = 7 Then temp &= "Color Format "
+                If .Focus2 = RuleFocus.FileSize Then temp &= "Size "
+                If .Focus2 = RuleFocus.Width Then temp &= "Width "
+                If .Focus2 = RuleFocus.Height Then temp &= "Height "
+                If .Focus2 = RuleFocus.Tag Then temp &= "Tag "
+                If .Focus2 = RuleFocus.DPI Then temp &= "DPI "
+                If .Focus2 = RuleFocus.Format Then temp &= "Format "
+                If .Focus2 = RuleFocus.Compression Then temp &= "Compression "
+                If .Focus2 = RuleFocus.ColorFormat Then temp &= "Color Format "
                 Select Case .Reason2
-                    Case 0
+                    Case CheckReason.MoreThan
                         temp &= "> "
                         temp &= .Value2.ToString("#,##0.00")
-                    Case 1
+                    Case CheckReason.LessThan
                         temp &= "< "
                         temp &= .Value2.ToString("#,##0.00")
-                    Case 2
+                    Case CheckReason.Between
                         temp &= "(> "
                         temp &= .Value2.ToString("#,##0.00")
                         temp &= " AND < "
                         temp &= .MaxValue2.ToString("#,##0.00") & ")"
-                    Case 3
+                    Case CheckReason.NotEqual
                         temp &= "<> "
                         temp &= .Value2.ToString("#,##0.00")
-                    Case 4
+                    Case CheckReason.Equals
                         temp &= "= "
                         temp &= .Value2.ToString("#,##0.00")
                     Case 5
-                        If .Focus2 = 1 Then
+                        If .Focus2 = RuleFocus.Width Then
                             temp &= "> Height"
                         Else
                             temp &= "> Width"
                         End If
                     Case 6
-                        If .Focus2 = 1 Then
+                        If .Focus2 = RuleFocus.Width Then
                             temp &= "< Height"
                         Else
                             temp &= "< Width"
                         End If
                     Case 7
-                        If .Focus2 = 1 Then
+                        If .Focus2 = RuleFocus.Width Then
                             temp &= "= Height"
                         Else
                             temp &= "= Width"
                         End If
                     Case 8
-                        If .Focus2 = 1 Then
+                        If .Focus2 = RuleFocus.Width Then
                             temp &= "<> Height"
                         Else
                             temp &= "<> Width"
@@ -272,15 +272,15 @@ Public Module modImageConversionAndEnhancements
             If Len(Trim(.FileName)) > 50 Then
                 s = Right(Trim(.FileName), 50)
                 s = Right(s, Len(s) - (InStr(1, s, "\") - 1))
-                If .RuleType = 0 Then
+                If .RuleType = RuleType.FileEnhancement Then
                     temp &= " then enhance with .." & s
-                ElseIf .RuleType = 1 Then
+                ElseIf .RuleType = RuleType.ApplicationRun Then
                     temp &= " then run .." & s
                 End If
             Else
-                If .RuleType = 0 Then
+                If .RuleType = RuleType.FileEnhancement Then
                     temp &= " then enhance with " & Trim(.FileName)
-                ElseIf .RuleType = 1 Then
+                ElseIf .RuleType = RuleType.ApplicationRun Then
                     temp &= " then run " & Trim(.FileName)
                 End If
             End If
@@ -299,45 +299,45 @@ JustReloadMe:
         Dim Number As Double
         Dim Number2 As Double
         Select Case RuleID.Focus
-            Case 0
+            Case RuleFocus.FileSize
                 ' File size is tested in kilobytes, so 2,048 bytes give 2.0.
                 Number = FileSize / 1024
-            Case 1
+            Case RuleFocus.Width
                 Number = ImageWidth
-            Case 2
+            Case RuleFocus.Height
                 Number = ImageHeight
         End Select
         If RuleID.AndOr > 0 Then
             Select Case RuleID.Focus2
-                Case 0
+                Case RuleFocus.FileSize
                     Number2 = FileSize / 1024
-                Case 1
+                Case RuleFocus.Width
                     Number2 = ImageWidth
-                Case 2
+                Case RuleFocus.Height
                     Number2 = ImageHeight
             End Select
         End If
         ' AND: the second test runs only when the first passed.
         If RuleID.AndOr = 1 Then
             Select Case RuleID.Reason
-                Case 0
+                Case CheckReason.MoreThan
                     If Number > RuleID.Value Then ToEnhance = True Else ToEnhance = False
-                Case 1
+                Case CheckReason.LessThan
                     If Number < RuleID.Value Then ToEnhance = True Else ToEnhance = False
-                Case 2
+                Case CheckReason.Between
                     ' Both bounds are exclusive: with Value 100 and MaxValue 200, exactly 100 or
                     ' 200 fails.
                     If Number > RuleID.Value And Number < RuleID.MaxValue Then ToEnhance = True Else ToEnhance = False
                 Case 5
-                    If RuleID.Focus = 1 Then
+                    If RuleID.Focus = RuleFocus.Width Then
                         If ImageWidth > ImageHeight Then ToEnhance = True Else ToEnhance = False
-                    ElseIf RuleID.Focus = 2 Then
+                    ElseIf RuleID.Focus = RuleFocus.Height Then
                         If ImageHeight > ImageWidth Then ToEnhance = True Else ToEnhance = False
                     End If
                 Case 6
-                    If RuleID.Focus = 1 Then
+                    If RuleID.Focus = RuleFocus.Width Then
                         If ImageWidth < ImageHeight Then ToEnhance = True Else ToEnhance = False
-                    ElseIf RuleID.Focus = 2 Then
+                    ElseIf RuleID.Focus = RuleFocus.Height Then
                         If ImageHeight < ImageWidth Then ToEnhance = True Else ToEnhance = False
                     End If
                 Case 7
@@ -350,22 +350,22 @@ JustReloadMe:
             ' A Reason2 not handled here leaves the first test's True in place.
             If ToEnhance = True Then
                 Select Case RuleID.Reason2
-                    Case 0
+                    Case CheckReason.MoreThan
                         If Number2 > RuleID.Value2 Then ToEnhance = True Else ToEnhance = False
-                    Case 1
+                    Case CheckReason.LessThan
                         If Number2 < RuleID.Value2 Then ToEnhance = True Else ToEnhance = False
-                    Case 2
+                    Case CheckReason.Between
                         If Number2 > RuleID.Value2 And Number2 < RuleID.MaxValue2 Then ToEnhance = True Else ToEnhance = False
                     Case 5
-                        If RuleID.Focus2 = 1 Then
+                        If RuleID.Focus2 = RuleFocus.Width Then
                             If ImageWidth > ImageHeight Then ToEnhance = True Else ToEnhance = False
-                        ElseIf RuleID.Focus2 = 2 Then
+                        ElseIf RuleID.Focus2 = RuleFocus.Height Then
                             If ImageHeight > ImageWidth Then ToEnhance = True Else ToEnhance = False
                         End If
                     Case 6
-                        If RuleID.Focus2 = 1 Then
+                        If RuleID.Focus2 = RuleFocus.Width Then
                             If ImageWidth < ImageHeight Then ToEnhance = True Else ToEnhance = False
-                        ElseIf RuleID.Focus2 = 2 Then
+                        ElseIf RuleID.Focus2 = RuleFocus.Height Then
                             If ImageHeight < ImageWidth Then ToEnhance = True Else ToEnhance = False
                         End If
                     Case 7
@@ -376,22 +376,22 @@ JustReloadMe:
             End If
         ElseIf RuleID.AndOr = 2 Then
             Select Case RuleID.Reason
-                Case 0
+                Case CheckReason.MoreThan
                     If Number > RuleID.Value Then ToEnhance = True Else ToEnhance = False
-                Case 1
+                Case CheckReason.LessThan
                     If Number < RuleID.Value Then ToEnhance = True Else ToEnhance = False
-                Case 2
+                Case CheckReason.Between
                     If Number > RuleID.Value And Number < RuleID.MaxValue Then ToEnhance = True Else ToEnhance = False
                 Case 5
-                    If RuleID.Focus = 1 Then
+                    If RuleID.Focus = RuleFocus.Width Then
                         If ImageWidth > ImageHeight Then ToEnhance = True Else ToEnhance = False
-                    ElseIf RuleID.Focus = 2 Then
+                    ElseIf RuleID.Focus = RuleFocus.Height Then
                         If ImageHeight > ImageWidth Then ToEnhance = True Else ToEnhance = False
                     End If
                 Case 6
-                    If RuleID.Focus = 1 Then
+                    If RuleID.Focus = RuleFocus.Width Then
                         If ImageWidth < ImageHeight Then ToEnhance = True Else ToEnhance = False
-                    ElseIf RuleID.Focus = 2 Then
+                    ElseIf RuleID.Focus = RuleFocus.Height Then
                         If ImageHeight < ImageWidth Then ToEnhance = True Else ToEnhance = False
                     End If
                 Case 7
@@ -403,22 +403,22 @@ JustReloadMe:
             Dim bFirstTest = ToEnhance
 
             Select Case RuleID.Reason2
-                Case 0
+                Case CheckReason.MoreThan
                     If Number2 > RuleID.Value2 Then ToEnhance = True Else ToEnhance = False
-                Case 1
+                Case CheckReason.LessThan
                     If Number2 < RuleID.Value2 Then ToEnhance = True Else ToEnhance = False
-                Case 2
+                Case CheckReason.Between
                     If Number2 > RuleID.Value2 And Number2 < RuleID.MaxValue2 Then ToEnhance = True Else ToEnhance = False
                 Case 5
-                    If RuleID.Focus2 = 1 Then
+                    If RuleID.Focus2 = RuleFocus.Width Then
                         If ImageWidth > ImageHeight Then ToEnhance = True Else ToEnhance = False
-                    ElseIf RuleID.Focus2 = 2 Then
+                    ElseIf RuleID.Focus2 = RuleFocus.Height Then
                         If ImageHeight > ImageWidth Then ToEnhance = True Else ToEnhance = False
                     End If
                 Case 6
-                    If RuleID.Focus2 = 1 Then
+                    If RuleID.Focus2 = RuleFocus.Width Then
                         If ImageWidth < ImageHeight Then ToEnhance = True Else ToEnhance = False
-                    ElseIf RuleID.Focus2 = 2 Then
+                    ElseIf RuleID.Focus2 = RuleFocus.Height Then
                         If ImageHeight < ImageWidth Then ToEnhance = True Else ToEnhance = False
                     End If
                 Case 7
@@ -429,22 +429,22 @@ JustReloadMe:
             ToEnhance = ToEnhance Or bFirstTest
         Else
             Select Case RuleID.Reason
-                Case 0
+                Case CheckReason.MoreThan
                     If Number > RuleID.Value Then ToEnhance = True Else ToEnhance = False
-                Case 1
+                Case CheckReason.LessThan
                     If Number < RuleID.Value Then ToEnhance = True Else ToEnhance = False
-                Case 2
+                Case CheckReason.Between
                     If Number > RuleID.Value And Number < RuleID.MaxValue Then ToEnhance = True Else ToEnhance = False
                 Case 5
-                    If RuleID.Focus = 1 Then
+                    If RuleID.Focus = RuleFocus.Width Then
                         If ImageWidth > ImageHeight Then ToEnhance = True Else ToEnhance = False
-                    ElseIf RuleID.Focus = 2 Then
+                    ElseIf RuleID.Focus = RuleFocus.Height Then
                         If ImageHeight > ImageWidth Then ToEnhance = True Else ToEnhance = False
                     End If
                 Case 6
-                    If RuleID.Focus = 1 Then
+                    If RuleID.Focus = RuleFocus.Width Then
                         If ImageWidth < ImageHeight Then ToEnhance = True Else ToEnhance = False
-                    ElseIf RuleID.Focus = 2 Then
+                    ElseIf RuleID.Focus = RuleFocus.Height Then
                         If ImageHeight < ImageWidth Then ToEnhance = True Else ToEnhance = False
                     End If
                 Case 7
@@ -480,7 +480,7 @@ JustReloadMe:
         On Error GoTo Gotimaerror
 
         If CheckRule(RuleToUse, TrueWidth, TrueHeight, PageNum) = True Then ''changed from currentrule
-            If RuleToUse.RuleType = 0 Then ''changed from currentrule
+            If RuleToUse.RuleType = RuleType.FileEnhancement Then ''changed from currentrule
                 ScanfixApp.SetToDefault()
                 ScanfixApp.LoadSettings(Trim((RuleToUse.FileName))) ''changed from currentrule
                 ' The temp name is fixed, so only one enhancement may run at a time. The original
