@@ -42,10 +42,10 @@ Public Class SmartListbox
             ' 30-pixel status bar gives a list height of 426 - 30 - 2 = 394.
             If Value = False Then
                 StatusBar1.Visible = Value
-                myListBox.Height = CInt(MyBase.Height) - 2
+                myListBox.Height = MyBase.Height - 2
             ElseIf Value = True Then
                 StatusBar1.Visible = Value
-                myListBox.Height = CInt(MyBase.Height) - CInt(StatusBar1.Height) - 2
+                myListBox.Height = MyBase.Height - StatusBar1.Height - 2
             End If
         End Set
     End Property
