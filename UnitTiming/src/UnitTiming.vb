@@ -63,8 +63,7 @@ Partial Public Class UnitTiming
    Public Sub StopAllUnits()
       ' Each EndUnit call removes one active entry, so this loop ends.
       While _ActiveUnits.Count > 0
-         Dim UnitName = _ActiveUnits(0).UnitName
-         EndUnit(UnitName)
+         EndUnit(_ActiveUnits(0).UnitName)
       End While
    End Sub
 
