@@ -177,7 +177,7 @@ Public Class ExportStatus
             End If
 
             ' Errors and exceptions switch to bold red once above zero.
-            If CInt(DocsSkippedViaError) > 0 Then
+            If DocsSkippedViaError > 0 Then
                 g.DrawString("Skipped Due to Error: " & DocsSkippedViaError.ToString("#,##0"), Font2, Brushes.Red, 300, SourceStartHeight)
             Else
                 g.DrawString("Skipped Due to Error: " & DocsSkippedViaError.ToString("#,##0"), Font3, Brushes.Black, 300, SourceStartHeight)
