@@ -72,7 +72,7 @@ Public Class ExportStatus
     Private Sub ExportStatus_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         ' Every row step comes from this: the body font's line height plus 2 pixels.
         Dim Offset As Integer = Font3.Height + 2
-        Dim SourceStartHeight As Integer = 0
+        Dim CurrentHeight As Integer = 0
         Dim DestStartHeight As Integer = 0
         Dim SectionEndHeight As Integer = 0
         Dim g As Graphics
@@ -80,23 +80,23 @@ Public Class ExportStatus
         Try
             g = e.Graphics
             g.Clear(Color.White)
-            g.DrawString("Migration Master Export Status", Font1, Brushes.DarkBlue, 1, SourceStartHeight)
-            SourceStartHeight = SourceStartHeight + 16
+            g.DrawString("Migration Master Export Status", Font1, Brushes.DarkBlue, 1, CurrentHeight)
+            CurrentHeight = CurrentHeight + 16
 
             'Put in "currently" line
-            g.DrawString("Currently " & CurrentStage, Font2, Brushes.Black, 10, SourceStartHeight)
-            SourceStartHeight = CInt(SourceStartHeight + Offset * 1.5)
+            g.DrawString("Currently " & CurrentStage, Font2, Brushes.Black, 10, CurrentHeight)
+            CurrentHeight = CInt(CurrentHeight + Offset * 1.5)
 
 
-            g.DrawString("Started at " & StartTime.ToShortDateString & " " & StartTime.ToLongTimeString, Font3, Brushes.Black, 10, SourceStartHeight)
-            SourceStartHeight = SourceStartHeight + Offset
+            g.DrawString("Started at " & StartTime.ToShortDateString & " " & StartTime.ToLongTimeString, Font3, Brushes.Black, 10, CurrentHeight)
+            CurrentHeight = CurrentHeight + Offset
 
             If Not IsNothing(EstimatedEndTime) Then
-                g.DrawString("Should Finish Around " & EstimatedEndTime.ToShortDateString & " " & EstimatedEndTime.ToLongTimeString, Font3, Brushes.Black, 10, SourceStartHeight)
+                g.DrawString("Should Finish Around " & EstimatedEndTime.ToShortDateString & " " & EstimatedEndTime.ToLongTimeString, Font3, Brushes.Black, 10, CurrentHeight)
             Else
-                g.DrawString("Unable to compute estimated end time.", Font3, Brushes.Black, 10, SourceStartHeight)
+                g.DrawString("Unable to compute estimated end time.", Font3, Brushes.Black, 10, CurrentHeight)
             End If
-            SourceStartHeight = CInt(SourceStartHeight + Offset * 1.5)
+            CurrentHeight = CInt(CurrentHeight + Offset * 1.5)
 
             Dim PercentComplete As Single
             ' With no total the percent stays at 0, rather than becoming NaN or infinity from a
@@ -107,22 +107,22 @@ Public Class ExportStatus
                 PercentComplete = 0
             End If
             g.DrawString("Processing Result " & ExportProgress.ToString("#,##0") & " of " & TotalDocs.ToString("#,##0") & _
-                         "  (" & PercentComplete.ToString("0.00") & "%)", Font3, Brushes.Black, 10, SourceStartHeight)
-            SourceStartHeight = SourceStartHeight + Offset
-            g.DrawRectangle(Pens.Black, New Rectangle(20, SourceStartHeight, 200, 10))
+                         "  (" & PercentComplete.ToString("0.00") & "%)", Font3, Brushes.Black, 10, CurrentHeight)
+            CurrentHeight = CurrentHeight + Offset
+            g.DrawRectangle(Pens.Black, New Rectangle(20, CurrentHeight, 200, 10))
             ' At 0% only the empty outline is drawn.
             If PercentComplete > 0 And PercentComplete < 100 Then
                 ' The fill sits one pixel inside the 200-wide outline and scales to 194 pixels.
                 ' For example, 25% gives CInt(48.5) = 48 pixels, since CInt rounds half to even.
-                Dim myRectangle As New Rectangle(21, SourceStartHeight + 1, CInt(194 * (PercentComplete / 100)), 9)
+                Dim myRectangle As New Rectangle(21, CurrentHeight + 1, CInt(194 * (PercentComplete / 100)), 9)
                 g.FillRectangle(Brushes.Blue, myRectangle)
                 myRectangle = Nothing
             ElseIf PercentComplete >= 100 Then
-                Dim myRectangle As New Rectangle(20, SourceStartHeight, 200, 10)
+                Dim myRectangle As New Rectangle(20, CurrentHeight, 200, 10)
                 g.FillRectangle(Brushes.Blue, myRectangle)
                 myRectangle = Nothing
             End If
-            SourceStartHeight = SourceStartHeight + Offset
+            CurrentHeight = CurrentHeight + Offset
 
             If TotalPages > 0 Then
                 PercentComplete = CSng((RecordStatus / TotalPages) * 100)
@@ -130,83 +130,83 @@ Public Class ExportStatus
                 PercentComplete = 0
             End If
             g.DrawString("Processing Page " & RecordStatus.ToString("#,##0") & " of " & TotalPages.ToString("#,##0") & _
-                         "  (" & PercentComplete.ToString("0.00") & "%)", Font3, Brushes.Black, 10, SourceStartHeight)
-            SourceStartHeight = SourceStartHeight + Offset
+                         "  (" & PercentComplete.ToString("0.00") & "%)", Font3, Brushes.Black, 10, CurrentHeight)
+            CurrentHeight = CurrentHeight + Offset
 
-            g.DrawRectangle(Pens.Black, New Rectangle(20, SourceStartHeight, 200, 10))
+            g.DrawRectangle(Pens.Black, New Rectangle(20, CurrentHeight, 200, 10))
             If PercentComplete > 0 And PercentComplete < 100 Then
-                Dim myRectangle As New Rectangle(21, SourceStartHeight + 1, CInt(194 * (PercentComplete / 100)), 9)
+                Dim myRectangle As New Rectangle(21, CurrentHeight + 1, CInt(194 * (PercentComplete / 100)), 9)
                 g.FillRectangle(Brushes.Blue, myRectangle)
                 myRectangle = Nothing
             ElseIf PercentComplete >= 100 Then
-                Dim myRectangle As New Rectangle(20, SourceStartHeight, 200, 10)
+                Dim myRectangle As New Rectangle(20, CurrentHeight, 200, 10)
                 g.FillRectangle(Brushes.Blue, myRectangle)
                 myRectangle = Nothing
             End If
-            SourceStartHeight = SourceStartHeight + Offset
+            CurrentHeight = CurrentHeight + Offset
             ' The left column's bottom is kept as the start of the stats section. The right column
             ' then restarts at the top, at x 300.
-            DestStartHeight = SourceStartHeight
-            SourceStartHeight = 0
+            DestStartHeight = CurrentHeight
+            CurrentHeight = 0
 
 
-            g.DrawString("Total Docs Processed: " & TotalDocsProcessed.ToString("#,##0"), Font1, Brushes.DarkBlue, 300, SourceStartHeight)
-            SourceStartHeight = SourceStartHeight + Offset
+            g.DrawString("Total Docs Processed: " & TotalDocsProcessed.ToString("#,##0"), Font1, Brushes.DarkBlue, 300, CurrentHeight)
+            CurrentHeight = CurrentHeight + Offset
 
-            g.DrawString("Total Images Processed: " & TotalPagesProcessed.ToString("#,##0"), Font1, Brushes.DarkBlue, 300, SourceStartHeight)
-            SourceStartHeight = CInt(SourceStartHeight + (Offset * 1.2))
+            g.DrawString("Total Images Processed: " & TotalPagesProcessed.ToString("#,##0"), Font1, Brushes.DarkBlue, 300, CurrentHeight)
+            CurrentHeight = CInt(CurrentHeight + (Offset * 1.2))
 
-            g.DrawString("Docs per Minute: " & DocsPerMin.ToString("#,##0.00") & "  - Pages: " & PagesPerMin.ToString("#,##0"), Font3, Brushes.DarkBlue, 300, SourceStartHeight)
-            SourceStartHeight = SourceStartHeight + Offset
+            g.DrawString("Docs per Minute: " & DocsPerMin.ToString("#,##0.00") & "  - Pages: " & PagesPerMin.ToString("#,##0"), Font3, Brushes.DarkBlue, 300, CurrentHeight)
+            CurrentHeight = CurrentHeight + Offset
 
             ' Converted files are image pages plus non-image files together.
-            g.DrawString("Files Converted: " & (PagesConverted + NonImageConverted).ToString("#,##0"), Font3, Brushes.Black, 300, SourceStartHeight)
-            SourceStartHeight = SourceStartHeight + Offset
+            g.DrawString("Files Converted: " & (PagesConverted + NonImageConverted).ToString("#,##0"), Font3, Brushes.Black, 300, CurrentHeight)
+            CurrentHeight = CurrentHeight + Offset
 
-            g.DrawString("Image Enhancements Ran: " & PagesEnhanced.ToString("#,##0"), Font3, Brushes.Black, 300, SourceStartHeight)
-            SourceStartHeight = SourceStartHeight + Offset
+            g.DrawString("Image Enhancements Ran: " & PagesEnhanced.ToString("#,##0"), Font3, Brushes.Black, 300, CurrentHeight)
+            CurrentHeight = CurrentHeight + Offset
 
 
             ' Any history skip turns the line orange.
             If DocsSkippedViaHistory = 0 Then
-                g.DrawString("Skipped Due to History: " & DocsSkippedViaHistory.ToString("#,##0"), Font3, Brushes.Black, 300, SourceStartHeight)
-                SourceStartHeight = SourceStartHeight + Offset
+                g.DrawString("Skipped Due to History: " & DocsSkippedViaHistory.ToString("#,##0"), Font3, Brushes.Black, 300, CurrentHeight)
+                CurrentHeight = CurrentHeight + Offset
             Else
-                g.DrawString("Skipped Due to History: " & DocsSkippedViaHistory.ToString("#,##0"), Font3, Brushes.DarkOrange, 300, SourceStartHeight)
-                SourceStartHeight = SourceStartHeight + Offset
+                g.DrawString("Skipped Due to History: " & DocsSkippedViaHistory.ToString("#,##0"), Font3, Brushes.DarkOrange, 300, CurrentHeight)
+                CurrentHeight = CurrentHeight + Offset
             End If
 
             ' Errors and exceptions switch to bold red once above zero.
             If DocsSkippedViaError > 0 Then
-                g.DrawString("Skipped Due to Error: " & DocsSkippedViaError.ToString("#,##0"), Font2, Brushes.Red, 300, SourceStartHeight)
+                g.DrawString("Skipped Due to Error: " & DocsSkippedViaError.ToString("#,##0"), Font2, Brushes.Red, 300, CurrentHeight)
             Else
-                g.DrawString("Skipped Due to Error: " & DocsSkippedViaError.ToString("#,##0"), Font3, Brushes.Black, 300, SourceStartHeight)
+                g.DrawString("Skipped Due to Error: " & DocsSkippedViaError.ToString("#,##0"), Font3, Brushes.Black, 300, CurrentHeight)
             End If
-            SourceStartHeight = SourceStartHeight + Offset
+            CurrentHeight = CurrentHeight + Offset
 
 
             If Exceptions > 0 Then
-                g.DrawString("Exceptions: " & Exceptions.ToString("#,##0"), Font2, Brushes.Red, 300, SourceStartHeight)
+                g.DrawString("Exceptions: " & Exceptions.ToString("#,##0"), Font2, Brushes.Red, 300, CurrentHeight)
             Else
-                g.DrawString("Exceptions: " & Exceptions.ToString("#,##0"), Font3, Brushes.Black, 300, SourceStartHeight)
+                g.DrawString("Exceptions: " & Exceptions.ToString("#,##0"), Font3, Brushes.Black, 300, CurrentHeight)
             End If
-            SourceStartHeight = SourceStartHeight + Offset
+            CurrentHeight = CurrentHeight + Offset
 
             ' The collector may not be loaded yet, so its count is shown only when present.
             If Not clsStartup.myGc Is Nothing Then
-                g.DrawString("GC File Count: " & clsStartup.myGc.FileCount.ToString("#,##0"), Font3, Brushes.DarkGray, 300, SourceStartHeight)
+                g.DrawString("GC File Count: " & clsStartup.myGc.FileCount.ToString("#,##0"), Font3, Brushes.DarkGray, 300, CurrentHeight)
             Else
-                g.DrawString("GC not loaded. ", Font3, Brushes.DarkGray, 300, SourceStartHeight)
+                g.DrawString("GC not loaded. ", Font3, Brushes.DarkGray, 300, CurrentHeight)
             End If
 
             ' The stats section starts at the bottom of the left column only. The right column's
             ' height is not measured.
-            SourceStartHeight = DestStartHeight
+            CurrentHeight = DestStartHeight
 
-            g.DrawLine(LinePen, 0, SourceStartHeight, Me.Width, SourceStartHeight)
+            g.DrawLine(LinePen, 0, CurrentHeight, Me.Width, CurrentHeight)
 
             'Build column height requirements
-            SourceStartHeight = CInt(SourceStartHeight + Offset / 2)
+            CurrentHeight = CInt(CurrentHeight + Offset / 2)
 
             'figure out which side has more lines
             Dim lines As Integer = ((SourceStats.Split(vbCrLf).Length) * Offset)
@@ -215,11 +215,11 @@ Public Class ExportStatus
                 lines = (((DestStats.Split(vbCrLf).Length)) + 2) * Offset
             End If
             'BUILD SOURCE SIDE
-            Dim r As New Rectangle((1), CInt(SourceStartHeight - (Offset / 2)), 285, CInt(lines + 5 + (Offset / 2)))
+            Dim r As New Rectangle((1), CInt(CurrentHeight - (Offset / 2)), 285, CInt(lines + 5 + (Offset / 2)))
             g.DrawString("Current Source Stats:", Font1, Brushes.DarkBlue, r)
 
             'Build column height requirements
-            SourceStartHeight = CInt(SourceStartHeight + (Offset * 1.5))
+            CurrentHeight = CInt(CurrentHeight + (Offset * 1.5))
 
             'MOVE THROUGH SOURCE Stats
             For Each s As String In SourceStats.Split(vbCrLf)
@@ -228,41 +228,41 @@ Public Class ExportStatus
                 ' trimmed here.
                 s = s.TrimStart(vbLf)
 
-                g.DrawString(s, Font3, Brushes.Black, 10, SourceStartHeight)
-                SourceStartHeight = SourceStartHeight + Offset
+                g.DrawString(s, Font3, Brushes.Black, 10, CurrentHeight)
+                CurrentHeight = CurrentHeight + Offset
             Next
             r = Nothing
 
             'NOW BUILD DESTINATION SIDE
-            SectionEndHeight = SourceStartHeight
+            SectionEndHeight = CurrentHeight
             ' The destination column starts at the same height as the source column.
-            SourceStartHeight = DestStartHeight
+            CurrentHeight = DestStartHeight
 
 
-            g.DrawString("Current Destination Stats:", Font1, Brushes.DarkBlue, 300, SourceStartHeight)
-            SourceStartHeight = CInt(SourceStartHeight + (Offset * 1.5))
+            g.DrawString("Current Destination Stats:", Font1, Brushes.DarkBlue, 300, CurrentHeight)
+            CurrentHeight = CInt(CurrentHeight + (Offset * 1.5))
 
             'Move through
             For Each d As String In DestStats.Split(vbCrLf)
                 d = d.TrimStart(vbLf)
-                g.DrawString(d, Font3, Brushes.Black, 310, SourceStartHeight)
-                SourceStartHeight = SourceStartHeight + Offset
+                g.DrawString(d, Font3, Brushes.Black, 310, CurrentHeight)
+                CurrentHeight = CurrentHeight + Offset
             Next d
 
             ' The section ends below whichever column ran longer.
-            If SourceStartHeight > SectionEndHeight Then SectionEndHeight = SourceStartHeight
-            SourceStartHeight = SectionEndHeight
+            If CurrentHeight > SectionEndHeight Then SectionEndHeight = CurrentHeight
+            CurrentHeight = SectionEndHeight
 
-            g.DrawLine(LinePen, 0, SourceStartHeight, Me.Width, SourceStartHeight)
+            g.DrawLine(LinePen, 0, CurrentHeight, Me.Width, CurrentHeight)
             ' This vertical divider at x 290 falls between the source column (x 1 to 286) and the
             ' destination column (x 300 and on).
-            g.DrawLine(LinePen, 290, DestStartHeight, 290, SourceStartHeight)
-            SourceStartHeight = CInt(SourceStartHeight + (Offset / 2))
-            g.DrawString("This report was last updated at " & Now.ToShortDateString & " " & Now.ToLongTimeString, Font3, Brushes.DarkBlue, 1, SourceStartHeight)
-            SourceStartHeight = SourceStartHeight + Offset
+            g.DrawLine(LinePen, 290, DestStartHeight, 290, CurrentHeight)
+            CurrentHeight = CInt(CurrentHeight + (Offset / 2))
+            g.DrawString("This report was last updated at " & Now.ToShortDateString & " " & Now.ToLongTimeString, Font3, Brushes.DarkBlue, 1, CurrentHeight)
+            CurrentHeight = CurrentHeight + Offset
             ' The control's height follows the drawn content on every paint, so an enclosing
             ' container can scroll it.
-            Me.Height = SourceStartHeight
+            Me.Height = CurrentHeight
             g = Nothing
         Catch ex As Exception
             ' Later failures are swallowed without logging.
