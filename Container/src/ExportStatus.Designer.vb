@@ -8,9 +8,9 @@ Partial Class ExportStatus
         Try
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
-                Font1.Dispose()
-                Font2.Dispose()
-                Font3.Dispose()
+                HeadingFont.Dispose()
+                BoldFont.Dispose()
+                BodyFont.Dispose()
             End If
         Finally
             MyBase.Dispose(disposing)

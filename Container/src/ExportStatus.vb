@@ -62,16 +62,16 @@ Public Class ExportStatus
 #End Region
 #Region "Definitions"
     ''' <summary>
-    ''' Font1 and Font2 are built in the constructor from the control's Font. Font3 is that Font
+    ''' HeadingFont and BoldFont are built in the constructor from the control's Font. BodyFont is that Font
     ''' object itself.
     ''' </summary>
-    Dim Font1, Font2, Font3 As Font
+    Dim HeadingFont, BoldFont, BodyFont As Font
     Dim LinePen = New Pen(Color.Blue, 2)
 #End Region
 
     Private Sub ExportStatus_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         ' Every row step comes from this: the body font's line height plus 2 pixels.
-        Dim Offset As Integer = Font3.Height + 2
+        Dim Offset As Integer = BodyFont.Height + 2
         Dim CurrentHeight As Integer = 0
         Dim DestStartHeight As Integer = 0
         Dim SectionEndHeight As Integer = 0
@@ -80,21 +80,21 @@ Public Class ExportStatus
         Try
             g = e.Graphics
             g.Clear(Color.White)
-            g.DrawString("Migration Master Export Status", Font1, Brushes.DarkBlue, 1, CurrentHeight)
+            g.DrawString("Migration Master Export Status", HeadingFont, Brushes.DarkBlue, 1, CurrentHeight)
             CurrentHeight = CurrentHeight + 16
 
             'Put in "currently" line
-            g.DrawString("Currently " & CurrentStage, Font2, Brushes.Black, 10, CurrentHeight)
+            g.DrawString("Currently " & CurrentStage, BoldFont, Brushes.Black, 10, CurrentHeight)
             CurrentHeight = CInt(CurrentHeight + Offset * 1.5)
 
 
-            g.DrawString("Started at " & StartTime.ToShortDateString & " " & StartTime.ToLongTimeString, Font3, Brushes.Black, 10, CurrentHeight)
+            g.DrawString("Started at " & StartTime.ToShortDateString & " " & StartTime.ToLongTimeString, BodyFont, Brushes.Black, 10, CurrentHeight)
             CurrentHeight = CurrentHeight + Offset
 
             If Not IsNothing(EstimatedEndTime) Then
-                g.DrawString("Should Finish Around " & EstimatedEndTime.ToShortDateString & " " & EstimatedEndTime.ToLongTimeString, Font3, Brushes.Black, 10, CurrentHeight)
+                g.DrawString("Should Finish Around " & EstimatedEndTime.ToShortDateString & " " & EstimatedEndTime.ToLongTimeString, BodyFont, Brushes.Black, 10, CurrentHeight)
             Else
-                g.DrawString("Unable to compute estimated end time.", Font3, Brushes.Black, 10, CurrentHeight)
+                g.DrawString("Unable to compute estimated end time.", BodyFont, Brushes.Black, 10, CurrentHeight)
             End If
             CurrentHeight = CInt(CurrentHeight + Offset * 1.5)
 
@@ -107,7 +107,7 @@ Public Class ExportStatus
                 PercentComplete = 0
             End If
             g.DrawString("Processing Result " & ExportProgress.ToString("#,##0") & " of " & TotalDocs.ToString("#,##0") & _
-                         "  (" & PercentComplete.ToString("0.00") & "%)", Font3, Brushes.Black, 10, CurrentHeight)
+                         "  (" & PercentComplete.ToString("0.00") & "%)", BodyFont, Brushes.Black, 10, CurrentHeight)
             CurrentHeight = CurrentHeight + Offset
             g.DrawRectangle(Pens.Black, New Rectangle(20, CurrentHeight, 200, 10))
             ' At 0% only the empty outline is drawn.
@@ -130,7 +130,7 @@ Public Class ExportStatus
                 PercentComplete = 0
             End If
             g.DrawString("Processing Page " & RecordStatus.ToString("#,##0") & " of " & TotalPages.ToString("#,##0") & _
-                         "  (" & PercentComplete.ToString("0.00") & "%)", Font3, Brushes.Black, 10, CurrentHeight)
+                         "  (" & PercentComplete.ToString("0.00") & "%)", BodyFont, Brushes.Black, 10, CurrentHeight)
             CurrentHeight = CurrentHeight + Offset
 
             g.DrawRectangle(Pens.Black, New Rectangle(20, CurrentHeight, 200, 10))
@@ -150,53 +150,53 @@ Public Class ExportStatus
             CurrentHeight = 0
 
 
-            g.DrawString("Total Docs Processed: " & TotalDocsProcessed.ToString("#,##0"), Font1, Brushes.DarkBlue, 300, CurrentHeight)
+            g.DrawString("Total Docs Processed: " & TotalDocsProcessed.ToString("#,##0"), HeadingFont, Brushes.DarkBlue, 300, CurrentHeight)
             CurrentHeight = CurrentHeight + Offset
 
-            g.DrawString("Total Images Processed: " & TotalPagesProcessed.ToString("#,##0"), Font1, Brushes.DarkBlue, 300, CurrentHeight)
+            g.DrawString("Total Images Processed: " & TotalPagesProcessed.ToString("#,##0"), HeadingFont, Brushes.DarkBlue, 300, CurrentHeight)
             CurrentHeight = CInt(CurrentHeight + (Offset * 1.2))
 
-            g.DrawString("Docs per Minute: " & DocsPerMin.ToString("#,##0.00") & "  - Pages: " & PagesPerMin.ToString("#,##0"), Font3, Brushes.DarkBlue, 300, CurrentHeight)
+            g.DrawString("Docs per Minute: " & DocsPerMin.ToString("#,##0.00") & "  - Pages: " & PagesPerMin.ToString("#,##0"), BodyFont, Brushes.DarkBlue, 300, CurrentHeight)
             CurrentHeight = CurrentHeight + Offset
 
             ' Converted files are image pages plus non-image files together.
-            g.DrawString("Files Converted: " & (PagesConverted + NonImageConverted).ToString("#,##0"), Font3, Brushes.Black, 300, CurrentHeight)
+            g.DrawString("Files Converted: " & (PagesConverted + NonImageConverted).ToString("#,##0"), BodyFont, Brushes.Black, 300, CurrentHeight)
             CurrentHeight = CurrentHeight + Offset
 
-            g.DrawString("Image Enhancements Ran: " & PagesEnhanced.ToString("#,##0"), Font3, Brushes.Black, 300, CurrentHeight)
+            g.DrawString("Image Enhancements Ran: " & PagesEnhanced.ToString("#,##0"), BodyFont, Brushes.Black, 300, CurrentHeight)
             CurrentHeight = CurrentHeight + Offset
 
 
             ' Any history skip turns the line orange.
             If DocsSkippedViaHistory = 0 Then
-                g.DrawString("Skipped Due to History: " & DocsSkippedViaHistory.ToString("#,##0"), Font3, Brushes.Black, 300, CurrentHeight)
+                g.DrawString("Skipped Due to History: " & DocsSkippedViaHistory.ToString("#,##0"), BodyFont, Brushes.Black, 300, CurrentHeight)
                 CurrentHeight = CurrentHeight + Offset
             Else
-                g.DrawString("Skipped Due to History: " & DocsSkippedViaHistory.ToString("#,##0"), Font3, Brushes.DarkOrange, 300, CurrentHeight)
+                g.DrawString("Skipped Due to History: " & DocsSkippedViaHistory.ToString("#,##0"), BodyFont, Brushes.DarkOrange, 300, CurrentHeight)
                 CurrentHeight = CurrentHeight + Offset
             End If
 
             ' Errors and exceptions switch to bold red once above zero.
             If DocsSkippedViaError > 0 Then
-                g.DrawString("Skipped Due to Error: " & DocsSkippedViaError.ToString("#,##0"), Font2, Brushes.Red, 300, CurrentHeight)
+                g.DrawString("Skipped Due to Error: " & DocsSkippedViaError.ToString("#,##0"), BoldFont, Brushes.Red, 300, CurrentHeight)
             Else
-                g.DrawString("Skipped Due to Error: " & DocsSkippedViaError.ToString("#,##0"), Font3, Brushes.Black, 300, CurrentHeight)
+                g.DrawString("Skipped Due to Error: " & DocsSkippedViaError.ToString("#,##0"), BodyFont, Brushes.Black, 300, CurrentHeight)
             End If
             CurrentHeight = CurrentHeight + Offset
 
 
             If Exceptions > 0 Then
-                g.DrawString("Exceptions: " & Exceptions.ToString("#,##0"), Font2, Brushes.Red, 300, CurrentHeight)
+                g.DrawString("Exceptions: " & Exceptions.ToString("#,##0"), BoldFont, Brushes.Red, 300, CurrentHeight)
             Else
-                g.DrawString("Exceptions: " & Exceptions.ToString("#,##0"), Font3, Brushes.Black, 300, CurrentHeight)
+                g.DrawString("Exceptions: " & Exceptions.ToString("#,##0"), BodyFont, Brushes.Black, 300, CurrentHeight)
             End If
             CurrentHeight = CurrentHeight + Offset
 
             ' The collector may not be loaded yet, so its count is shown only when present.
             If Not clsStartup.myGc Is Nothing Then
-                g.DrawString("GC File Count: " & clsStartup.myGc.FileCount.ToString("#,##0"), Font3, Brushes.DarkGray, 300, CurrentHeight)
+                g.DrawString("GC File Count: " & clsStartup.myGc.FileCount.ToString("#,##0"), BodyFont, Brushes.DarkGray, 300, CurrentHeight)
             Else
-                g.DrawString("GC not loaded. ", Font3, Brushes.DarkGray, 300, CurrentHeight)
+                g.DrawString("GC not loaded. ", BodyFont, Brushes.DarkGray, 300, CurrentHeight)
             End If
 
             ' The stats section starts at the bottom of the left column only. The right column's
@@ -216,7 +216,7 @@ Public Class ExportStatus
             End If
             'BUILD SOURCE SIDE
             Dim r As New Rectangle((1), CInt(CurrentHeight - (Offset / 2)), 285, CInt(lines + 5 + (Offset / 2)))
-            g.DrawString("Current Source Stats:", Font1, Brushes.DarkBlue, r)
+            g.DrawString("Current Source Stats:", HeadingFont, Brushes.DarkBlue, r)
 
             'Build column height requirements
             CurrentHeight = CInt(CurrentHeight + (Offset * 1.5))
@@ -228,7 +228,7 @@ Public Class ExportStatus
                 ' trimmed here.
                 s = s.TrimStart(vbLf)
 
-                g.DrawString(s, Font3, Brushes.Black, 10, CurrentHeight)
+                g.DrawString(s, BodyFont, Brushes.Black, 10, CurrentHeight)
                 CurrentHeight = CurrentHeight + Offset
             Next
             r = Nothing
@@ -239,13 +239,13 @@ Public Class ExportStatus
             CurrentHeight = DestStartHeight
 
 
-            g.DrawString("Current Destination Stats:", Font1, Brushes.DarkBlue, 300, CurrentHeight)
+            g.DrawString("Current Destination Stats:", HeadingFont, Brushes.DarkBlue, 300, CurrentHeight)
             CurrentHeight = CInt(CurrentHeight + (Offset * 1.5))
 
             'Move through
             For Each d As String In DestStats.Split(vbCrLf)
                 d = d.TrimStart(vbLf)
-                g.DrawString(d, Font3, Brushes.Black, 310, CurrentHeight)
+                g.DrawString(d, BodyFont, Brushes.Black, 310, CurrentHeight)
                 CurrentHeight = CurrentHeight + Offset
             Next d
 
@@ -258,7 +258,7 @@ Public Class ExportStatus
             ' destination column (x 300 and on).
             g.DrawLine(LinePen, 290, DestStartHeight, 290, CurrentHeight)
             CurrentHeight = CInt(CurrentHeight + (Offset / 2))
-            g.DrawString("This report was last updated at " & Now.ToShortDateString & " " & Now.ToLongTimeString, Font3, Brushes.DarkBlue, 1, CurrentHeight)
+            g.DrawString("This report was last updated at " & Now.ToShortDateString & " " & Now.ToLongTimeString, BodyFont, Brushes.DarkBlue, 1, CurrentHeight)
             CurrentHeight = CurrentHeight + Offset
             ' The control's height follows the drawn content on every paint, so an enclosing
             ' container can scroll it.
@@ -280,14 +280,14 @@ Public Class ExportStatus
 
     ''' <summary>
     ''' The fonts are derived after InitializeComponent, from the Font in effect at that moment. A
-    ''' later Font change does not reach Font1 or Font2.
+    ''' later Font change does not reach HeadingFont or BoldFont.
     ''' </summary>
     Public Sub New()
         InitializeComponent()
 
         'Set up fonts
-        Font1 = New Font(Font.Name, 10, FontStyle.Bold)
-        Font2 = New Font(Font, FontStyle.Bold)
-        Font3 = Font
+        HeadingFont = New Font(Font.Name, 10, FontStyle.Bold)
+        BoldFont = New Font(Font, FontStyle.Bold)
+        BodyFont = Font
     End Sub
 End Class
