@@ -860,7 +860,7 @@ Module NonImagePrinting
     ''' looks like no change.
     ''' </summary>
     Private Function GetPrinterJobCount(ByVal PrinterName As String) As Integer
-        Dim hWnd As IntPtr
+        Dim hPrinter As IntPtr
         Dim tPrinterInfo() As Byte
         Dim tagDefaults As PRINTER_DEFAULTS
         Dim tPrinInfo As PRINTER_INFO_2
@@ -873,7 +873,7 @@ Module NonImagePrinting
         Try
             clsStartup.LogEvent("DEBUG: GetPrinterJobCount called for printer: " & PrinterName, clsStartup.LogLevel.Debugging)
             tagDefaults.DesiredAccess = 8
-            lng = WINAPI.OpenPrinter(PrinterName, hWnd, tagDefaults)
+            lng = WINAPI.OpenPrinter(PrinterName, hPrinter, tagDefaults)
             If lng = 0 Then
                 Return -1
             End If
@@ -882,11 +882,11 @@ Module NonImagePrinting
 
             ' Size query: a zero-length buffer is expected to fail with error 122 and fill
             ' bytesNeeded. Any other error means the printer cannot be read.
-            lng = WINAPI.GetPrinter(hWnd, 2, Nothing, 0, bytesNeeded)
+            lng = WINAPI.GetPrinter(hPrinter, 2, Nothing, 0, bytesNeeded)
             clsStartup.LogEvent("DEBUG:    GetPrinter returned: " & lng.ToString, clsStartup.LogLevel.Debugging)
             clsStartup.LogEvent("DEBUG:    GetLastWin32Error: " & System.Runtime.InteropServices.Marshal.GetLastWin32Error.ToString, clsStartup.LogLevel.Debugging)
             If Not (System.Runtime.InteropServices.Marshal.GetLastWin32Error = 122) Then
-                WINAPI.ClosePrinter(hWnd)
+                WINAPI.ClosePrinter(hPrinter)
                 Return -1
             End If
 
@@ -894,10 +894,10 @@ Module NonImagePrinting
             ' GetPrinter asked for.
             ReDim tPrinterInfo(bytesNeeded)
             bytesUsed = bytesNeeded
-            lng = WINAPI.GetPrinter(hWnd, 2, tPrinterInfo(0), bytesUsed, bytesNeeded)
+            lng = WINAPI.GetPrinter(hPrinter, 2, tPrinterInfo(0), bytesUsed, bytesNeeded)
             clsStartup.LogEvent("DEBUG:    GetPrinter Info returned: " & lng.ToString, clsStartup.LogLevel.Debugging)
             If lng = 0 Then
-                WINAPI.ClosePrinter(hWnd)
+                WINAPI.ClosePrinter(hPrinter)
                 Return -1
             End If
 
@@ -905,8 +905,8 @@ Module NonImagePrinting
             strPrinterStatus = CheckPrinterStatus(tPrinInfo.Status)
             ' The EnumJobs result feeds only the log and the -1 check; the count returned still
             ' comes from cJobs.
-            lng = WINAPI.EnumJobs(hWnd, 0, &HFFFFFFFF, 2, bytes, 0, bytesNeeded, intJobsNum)
-            WINAPI.ClosePrinter(hWnd)
+            lng = WINAPI.EnumJobs(hPrinter, 0, &HFFFFFFFF, 2, bytes, 0, bytesNeeded, intJobsNum)
+            WINAPI.ClosePrinter(hPrinter)
 
             clsStartup.LogEvent("DEBUG:    EnumJobs returned: " & lng.ToString, clsStartup.LogLevel.Debugging)
             clsStartup.LogEvent("DEBUG:       PrinterStr: " & strPrinterStatus.ToString, clsStartup.LogLevel.Debugging)
@@ -939,7 +939,7 @@ Module NonImagePrinting
 
             UnloadObject(tagDefaults)
             UnloadObject(lng)
-            UnloadObject(hWnd)
+            UnloadObject(hPrinter)
             UnloadObject(bytesNeeded)
             UnloadObject(tPrinInfo)
             UnloadObject(strPrinterStatus)
