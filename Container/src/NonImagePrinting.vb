@@ -395,12 +395,12 @@ Module NonImagePrinting
         'define registry keys to be used
         Dim regHKCURoot As RegistryKey = Registry.CurrentUser
 
-        Dim regHKCUSffwre As RegistryKey = regHKCURoot.OpenSubKey("Software")
-        regHKCUSffwre = regHKCUSffwre.OpenSubKey("Microsoft")
-        regHKCUSffwre = regHKCUSffwre.OpenSubKey("Windows NT")
-        regHKCUSffwre = regHKCUSffwre.OpenSubKey("CurrentVersion")
+        Dim regHKCUSoftware As RegistryKey = regHKCURoot.OpenSubKey("Software")
+        regHKCUSoftware = regHKCUSoftware.OpenSubKey("Microsoft")
+        regHKCUSoftware = regHKCUSoftware.OpenSubKey("Windows NT")
+        regHKCUSoftware = regHKCUSoftware.OpenSubKey("CurrentVersion")
 
-        Dim regHKCUCurVerWin As RegistryKey = regHKCUSffwre.OpenSubKey("Windows", True)
+        Dim regHKCUCurVerWin As RegistryKey = regHKCUSoftware.OpenSubKey("Windows", True)
         ' Overwrites the user's default printer; nothing in this module puts the previous value
         ' back.
         regHKCUCurVerWin.SetValue("Device", prtName & ",winspool,FILE:")
