@@ -185,13 +185,13 @@ On Error GoTo OnError
         ' brute force code to try to solve the problem of trying to open a file
         ' keeps trying for 100 milliseconds before saying we can't open it
 
-        Dim q As Boolean, Y As Single
-        Y = Environment.TickCount + 100
-        q = CanOpenFile(filepath)
-        While Y > Environment.TickCount And q = False
-            q = CanOpenFile(filepath)
+        Dim CanOpen As Boolean, Deadline As Single
+        Deadline = Environment.TickCount + 100
+        CanOpen = CanOpenFile(filepath)
+        While Deadline > Environment.TickCount And CanOpen = False
+            CanOpen = CanOpenFile(filepath)
         End While
-        CheckIfCanOpen = q
+        CheckIfCanOpen = CanOpen
 
 OnError:
         Debug.WriteLine(Err.Number & vbTab & Err.Description)
