@@ -250,7 +250,7 @@ Public Class clsHistory
         If Keys Is Nothing = False AndAlso Keys.ContainsKey(ItemKey.ToUpper) = True Then
             Return Keys(ItemKey.ToUpper)
         End If
-        Dim d As ItemDetails
+        Dim NotFound As ItemDetails
         ' Rows come newest history first, and only the first row is read, which is the latest
         ' export of this document. The key is upper-cased and single quotes are doubled to match
         ' how SaveItem stores ids.
@@ -260,19 +260,19 @@ Public Class clsHistory
             rs = Nothing
             ' When nothing is found a default item is returned: Id is Nothing and the counts are
             ' 0.
-            Return d
+            Return NotFound
         Else
-            Dim d2 As New ItemDetails
+            Dim Found As New ItemDetails
             ' DocUniqueID is char(50), so the padding is trimmed.
-            d2.Id = rs.Fields("DocUniqueID").Value.ToString.TrimEnd.ToUpper
-            d2.HistoryID = CInt(rs.Fields("HistoryID").Value)
-            d2.LastExported = CStr(rs.Fields("ExportDate").Value)
-            d2.NumIndexes = CInt(rs.Fields("NumIndexes").Value)
-            d2.NumPages = CInt(rs.Fields("NumPages").Value)
-            d2.NumVersions = CInt(rs.Fields("NumVersion").Value)
+            Found.Id = rs.Fields("DocUniqueID").Value.ToString.TrimEnd.ToUpper
+            Found.HistoryID = CInt(rs.Fields("HistoryID").Value)
+            Found.LastExported = CStr(rs.Fields("ExportDate").Value)
+            Found.NumIndexes = CInt(rs.Fields("NumIndexes").Value)
+            Found.NumPages = CInt(rs.Fields("NumPages").Value)
+            Found.NumVersions = CInt(rs.Fields("NumVersion").Value)
             rs.Close()
             rs = Nothing
-            Return d2
+            Return Found
         End If
     End Function
     '----------------------------------------------------------------'
@@ -631,18 +631,18 @@ Public Class clsHistory
             ' This replaces any earlier cache and leaves KeysCache as is.
             Keys = New Dictionary(Of String, ItemDetails)
             Do Until rs.EOF = True
-                Dim tmp As String = rs.Fields("DocUniqueID").Value.ToString.TrimEnd.ToUpper
+                Dim DocId As String = rs.Fields("DocUniqueID").Value.ToString.TrimEnd.ToUpper
                 ' Rows arrive newest RecordID first, so the first row seen for each document is
                 ' its latest export and older rows are skipped.
-                If Keys.ContainsKey(tmp) = False Then
+                If Keys.ContainsKey(DocId) = False Then
                     Dim d As New ItemDetails
                     d.HistoryID = CInt(rs.Fields("HistoryId").Value)
-                    d.Id = tmp
+                    d.Id = DocId
                     d.LastExported = CStr(rs.Fields("ExportDate").Value)
                     d.NumIndexes = CInt(rs.Fields("NumIndexes").Value)
                     d.NumPages = CInt(rs.Fields("NumPages").Value)
                     d.NumVersions = CInt(rs.Fields("NumVersion").Value)
-                    Keys.Add(tmp, d)
+                    Keys.Add(DocId, d)
                 End If
                 rs.MoveNext()
                 ' The status display refreshes when the count is 1, 201, 401 and so on. The count
