@@ -134,12 +134,12 @@ Public Class clsStartup
                 LogCache = New List(Of String)
             End If
             If EventDesc.Length = 0 = False Then
-                Dim o As New System.Text.StringBuilder(3)
-                o.Append(Now.ToString("MM/dd/yyyy hh:mm:ss.ffff tt"))
-                o.Append(":   ")
-                o.Append(EventDesc)
-                LogCache.Add(o.ToString)
-                o = Nothing
+                Dim CachedLine As New System.Text.StringBuilder(3)
+                CachedLine.Append(Now.ToString("MM/dd/yyyy hh:mm:ss.ffff tt"))
+                CachedLine.Append(":   ")
+                CachedLine.Append(EventDesc)
+                LogCache.Add(CachedLine.ToString)
+                CachedLine = Nothing
             Else
                 LogCache.Add("")
             End If
