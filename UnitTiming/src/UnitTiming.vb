@@ -130,7 +130,7 @@ Partial Public Class UnitTiming
          Try
             Item = _AllUnits(CInt(UnitID))
          Catch ex As Exception
-
+            Throw
          End Try
          Return Item
       End Get
