@@ -75,7 +75,7 @@ Partial Class frmConnect
             Me.Enabled = True
             Me.Cursor = Cursors.Default
         End If
-        adoCon.Close()
+        If adoCon.State <> 0 Then adoCon.Close()
         adoCon = Nothing
         Exit Sub
 ' The control was disabled before connecting, so it must be re-enabled here or the panel stays
@@ -83,6 +83,8 @@ Partial Class frmConnect
 ErrorHandler:
         MsgBox("Failed to optain list of databases on specified server." & vbNewLine & _
                "Error: " & Err.Description)
+        If Not adoRS Is Nothing AndAlso adoRS.State <> 0 Then adoRS.Close()
+        If Not adoCon Is Nothing AndAlso adoCon.State <> 0 Then adoCon.Close()
         Me.Enabled = True
         Me.Cursor = Cursors.Default
     End Sub
