@@ -82,9 +82,11 @@ Public Class clsHistory
                 Try
                     CreateTables()
                 Catch ex As Exception
+                    Dispose()
                     Throw New Exception("Failed to create history database tables. Error: " & ex.Message)
                 End Try
             Else
+                Dispose()
                 Throw New Exception("Failed to connect to history database.")
             End If
         End If
@@ -340,7 +342,7 @@ Public Class clsHistory
 
         Dt = Now
 
-        ' Completed starts at 0 and is set to 1 by CompleteHistory.
+        ' Completed starts as NULL and is set by CompleteHistory.
         SQL = "insert into MM_History(Name,WhenRan,SourceModel,ExportModel,Completed) Values('"
         Try
             SQL = SQL & Name.Replace("'", "''") & "',"
@@ -354,7 +356,7 @@ Public Class clsHistory
             End If
             SQL = SQL & ",'" & SourceModel.Replace("'", "''") & "','"
             SQL = SQL & ExportModel.Replace("'", "''")
-            SQL = SQL & "',0)"
+            SQL = SQL & "',NULL)"
             _Con.Execute(SQL)
 
             ' The insert does not return the new ExportID, so the row is found again by the
@@ -388,11 +390,11 @@ Public Class clsHistory
         SQL = "update mm_history set "
         Try
             ' The stored stats become the earlier stats, a line break, then the stats passed
-            ' in. Totals are added to the values already in the row.
+            ' in. Totals replace the stored values, which AppendToHistory preloads.
             SQL = SQL & "Completed=1, SourceStats='" & _SourceStats.Replace("'", "''") & vbNewLine & SourceStats.Replace("'", "''")
             SQL = SQL & "', DestStats='" & _DestStats.Replace("'", "''") & vbNewLine & DestStats.Replace("'", "''") & "',"
-            SQL = SQL & "TotalDocs=TotalDocs+" & _TotalDocs.ToString
-            SQL = SQL & ",TotalPages=TotalPages+" & _TotalPages.ToString
+            SQL = SQL & "TotalDocs=" & _TotalDocs.ToString
+            SQL = SQL & ",TotalPages=" & _TotalPages.ToString
             SQL = SQL & " where ExportId=" & _HistoryId.ToString
             _Con.Execute(SQL)
         Catch ex As Exception
@@ -408,7 +410,7 @@ Public Class clsHistory
     End Sub
 
     Public Sub DeleteHistory(ByVal HistoryId As Integer, ByVal UndoIndexChanges As Boolean)
-        Dim Rs As ADODB.Recordset
+        Dim Rs As ADODB.Recordset = Nothing
         Dim SQL As String
         Dim Cancel As Boolean
 
@@ -439,6 +441,10 @@ Public Class clsHistory
             _Con.Execute("delete from mm_history where exportid=" & HistoryId.ToString)
         Catch ex As Exception
             RaiseEvent LogEvent("Failed to delete history. Error: " & ex.Message & vbNewLine & ex.StackTrace)
+        Finally
+            If Not Rs Is Nothing AndAlso Rs.State <> 0 Then
+                Rs.Close()
+            End If
         End Try
     End Sub
 
@@ -550,10 +556,10 @@ Public Class clsHistory
                 Keys = New Dictionary(Of String, clsHistory.ItemDetails)
                 Keys.Add(ItemData.Id, ItemData)
             ElseIf Keys.Count < 20000000 Then
-                Keys.Add(ItemData.Id, ItemData)
+                Keys(ItemData.Id) = ItemData
             End If
 
-            ' These totals are added to the MM_History row by CompleteHistory.
+            ' These totals are written to the MM_History row by CompleteHistory.
             _TotalDocs += 1
             _TotalPages += ItemData.NumPages
         Catch ex As Exception
