@@ -16,6 +16,7 @@ Public Class GarbageCollector
    Private myTimer As Timers.Timer
    Private InLoop As Boolean = False
    Private LoadedMessageSent As Boolean = False
+   Private SyncRoot As New Object
 #End Region
 
 Private Structure FileData
@@ -65,7 +66,14 @@ End Property
 
 #Region " Public Sub Dispose() "
 Public Sub Dispose()
+   SyncLock SyncRoot
    Try
+      If Not myTimer Is Nothing Then
+         myTimer.Enabled = False
+         RemoveHandler myTimer.Elapsed, AddressOf HandleTimer
+         myTimer.Dispose()
+         myTimer = Nothing
+      End If
       ' Deletes every tracked file now, whatever its age. Entries that fail to delete are still
       ' saved, so they are retried after a restart.
       For Each FD As FileData In myFiles
@@ -83,11 +91,13 @@ Public Sub Dispose()
    Catch ex As Exception
       LogError(ex.Message, "Dispose()")
    End Try
+   End SyncLock
 End Sub
 #End Region
 
 #Region " Public Sub AddFile(ByVal strPath as String) "
 Public Sub AddFile(ByVal strPath As String)
+   SyncLock SyncRoot
    Try
       Dim myFD As FileData
       If Not (myFiles.Contains(strPath.ToUpper)) Then
@@ -104,9 +114,11 @@ Public Sub AddFile(ByVal strPath As String)
    Catch ex As Exception
       LogError(ex.Message, "AddFile()")
    End Try
+   End SyncLock
 End Sub
 
 Public Sub AddFile(ByVal strPath As String, ByVal MinimumHours As Integer)
+   SyncLock SyncRoot
    Try
       Dim myFD As FileData
       If Not (myFiles.Contains(strPath.ToUpper)) Then
@@ -125,6 +137,7 @@ Public Sub AddFile(ByVal strPath As String, ByVal MinimumHours As Integer)
    Catch ex As Exception
       LogError(ex.Message, "AddFile()")
    End Try
+   End SyncLock
 End Sub
 #End Region
 
@@ -133,6 +146,7 @@ End Sub
 ''' The path must already be tracked, because Item throws on a missing key.
 ''' </summary>
 Public Sub PingFile(ByVal strPath As String)
+   SyncLock SyncRoot
    Dim myFD As FileData = myFiles.Item(strPath.ToUpper)
    myFD.DateTime = Now
    ' FileData is a Structure, so changing the copy leaves the stored entry as it was. The entry
@@ -141,6 +155,7 @@ Public Sub PingFile(ByVal strPath As String)
    myFiles.Add(myFD, strPath.ToUpper)
    SaveFiles()
    RaiseEvent StatusUpdate("PingFile [" & strPath & "] called.", StatusLevel.Debugging)
+   End SyncLock
 End Sub
 #End Region
 
@@ -166,19 +181,23 @@ Private Sub LoadFiles()
       Try
          FileClose(intHandle)
       Catch exx As Exception
-         LogError(ex.Message, "LoadFiles().FileClose()")
+         LogError(exx.Message, "LoadFiles().FileClose()")
       End Try
    End Try
 End Sub
 
 Private Sub SaveFiles()
-   ' The old file is deleted first, so an empty list leaves no data file.
-   If (My.Computer.FileSystem.FileExists(_DataFile)) Then My.Computer.FileSystem.DeleteFile(_DataFile)
-   If (myFiles Is Nothing) Then Exit Sub
-   If (myFiles.Count = 0) Then Exit Sub
+   ' The list is written to a separate file that then replaces the old one, so a failed write
+   ' keeps the old file, and an empty list leaves no data file.
+   Dim strTempFile As String = _DataFile & ".tmp"
+   If (myFiles Is Nothing) OrElse (myFiles.Count = 0) Then
+      If (My.Computer.FileSystem.FileExists(_DataFile)) Then My.Computer.FileSystem.DeleteFile(_DataFile)
+      Exit Sub
+   End If
    Try
+      If (My.Computer.FileSystem.FileExists(strTempFile)) Then My.Computer.FileSystem.DeleteFile(strTempFile)
       intHandle = FreeFile()
-      FileOpen(intHandle, _DataFile, OpenMode.Binary, OpenAccess.Write, OpenShare.LockReadWrite)
+      FileOpen(intHandle, strTempFile, OpenMode.Binary, OpenAccess.Write, OpenShare.LockReadWrite)
       For Each FD As FileData In myFiles
          ' LoadFiles reads these records back with FileGet, so the field order of FileData must
          ' stay as it is.
@@ -186,12 +205,13 @@ Private Sub SaveFiles()
 
       Next
       FileClose(intHandle)
+      My.Computer.FileSystem.MoveFile(strTempFile, _DataFile, True)
    Catch ex As Exception
       LogError(ex.Message, "SaveFiles()")
       Try
          FileClose(intHandle)
       Catch exx As Exception
-         LogError(ex.Message, "SaveFiles().FileClose()")
+         LogError(exx.Message, "SaveFiles().FileClose()")
       End Try
    End Try
 End Sub
@@ -213,6 +233,7 @@ Private Sub HandleTimer(ByVal sender As Object, ByVal e As ElapsedEventArgs)
    Dim intRemoved As Integer = 0
 
    sender.enabled = False
+   SyncLock SyncRoot
    InLoop = True
    Try
       For Each FD As FileData In myFiles
@@ -223,8 +244,8 @@ Private Sub HandleTimer(ByVal sender As Object, ByVal e As ElapsedEventArgs)
                myFiles.Remove(FD.Path.ToUpper)
                intRemoved += 1
             Catch exx As Exception
-               ' Only a message starting with this text counts as a missing file.
-               If exx.Message.StartsWith("No files found matching", StringComparison.CurrentCultureIgnoreCase) Then
+               ' Only a FileNotFoundException counts as a missing file.
+               If TypeOf exx Is FileNotFoundException Then
                   myFiles.Remove(FD.Path.ToUpper)
                   RaiseEvent StatusUpdate("File [" & FD.Path & "] removed from GC because it was not found.", StatusLevel.Info)
                   intRemoved += 1
@@ -249,7 +270,8 @@ Private Sub HandleTimer(ByVal sender As Object, ByVal e As ElapsedEventArgs)
       LogError(ex.Message, "HandleTimer()")
    End Try
    InLoop = False
-   sender.enabled = True
+   If Not myTimer Is Nothing Then sender.enabled = True
+   End SyncLock
 End Sub
 #End Region
 
