@@ -62,19 +62,18 @@ Public Class ListViewComparer
         If NumericFields(m_ColumnNumber) Then
             ' Descending order swaps the arguments rather than negating the result.
             If m_SortOrder = SortOrder.Ascending Then
-                ' Values are padded to 18 integer and 8 decimal digits so that text comparison
-                ' follows numeric order; 5 becomes "000000000000000005.00000000" and sorts before
-                ' 12, whereas plain text would put "5" after "12".
-                Return String.Compare(Format(GetValue(string_x), "000000000000000000.00000000"), Format(GetValue(string_y), "000000000000000000.00000000"))
+                ' Values are compared as numbers so that the comparison follows numeric order;
+                ' 5 sorts before 12, whereas plain text would put "5" after "12".
+                Return CDbl(GetValue(string_x)).CompareTo(CDbl(GetValue(string_y)))
             Else
-                Return String.Compare(Format(GetValue(string_y), "000000000000000000.00000000"), Format(GetValue(string_x), "000000000000000000.00000000"))
+                Return CDbl(GetValue(string_y)).CompareTo(CDbl(GetValue(string_x)))
             End If
         ElseIf DateFields(m_ColumnNumber) Then
             If m_SortOrder = SortOrder.Ascending Then
-                ' Both cells must convert with CDate, or the comparison raises an error.
-                Return DateTime.Compare(CDate(string_x), CDate(string_y))
+                ' Empty cells count as the earliest date; other cells must convert with CDate, or the comparison raises an error.
+                Return DateTime.Compare(If(string_x = "", Date.MinValue, CDate(string_x)), If(string_y = "", Date.MinValue, CDate(string_y)))
             Else
-                Return DateTime.Compare(CDate(string_y), CDate(string_x))
+                Return DateTime.Compare(If(string_y = "", Date.MinValue, CDate(string_y)), If(string_x = "", Date.MinValue, CDate(string_x)))
             End If
         Else
             'Compare them.
