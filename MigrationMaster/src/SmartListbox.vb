@@ -103,10 +103,11 @@ Public Class SmartListbox
 
 #Region "Methods"
     Public Sub Remove(ByVal intItemId As Integer)
-        ' The key must be removed first, because it is looked up by the text at intItemId, and
+        ' The text must be read first, because the key is looked up by the text at intItemId, and
         ' that index points at a different item once this one is gone.
-        colKeys.Remove(CStr(myListBox.Items.Item(intItemId)))
-        myListBox.Items.Remove(myListBox.Items.Item(intItemId))
+        Dim strText As String = CStr(myListBox.Items.Item(intItemId))
+        myListBox.Items.RemoveAt(intItemId)
+        If Not myListBox.Items.Contains(strText) Then colKeys.Remove(strText)
         ' "#,##0" groups thousands using the current culture, for example 1234 becomes "1,234
         ' items".
         StatusBar1.Text = myListBox.Items.Count.ToString("#,##0") & " items"
@@ -120,7 +121,7 @@ Public Class SmartListbox
 
     Public Sub Add(ByVal strItem As String, Optional ByVal intKey As Integer = -1)
         myListBox.Items.Add(strItem)
-        colKeys.Add(strItem, CStr(intKey))
+        colKeys.Set(strItem, CStr(intKey))
         StatusBar1.Text = myListBox.Items.Count.ToString("#,##0") & " items"
     End Sub
 
@@ -142,9 +143,8 @@ Public Class SmartListbox
     End Sub
 
     Public Sub MoveItemDown(ByVal intItemIndex As String)
-        ' The last item cannot move down. An empty list also exits here, since -1 equals Count -
-        ' 1.
-        If myListBox.SelectedIndex = myListBox.Items.Count - 1 Then
+        ' Nothing selected (-1) and the last item cannot move down.
+        If myListBox.SelectedIndex < 0 OrElse myListBox.SelectedIndex = myListBox.Items.Count - 1 Then
             Exit Sub
         End If
 
