@@ -239,8 +239,8 @@ ExitProc:
                 ReDim Preserve Values(NumFields + 32)
             End If
 
-            CurPos = NextPos + 1
-            NextPos = InStr(NextPos + 1, InString, Delimiter)
+            CurPos = NextPos + Len(Delimiter)
+            NextPos = InStr(CurPos, InString, Delimiter)
         End While
 
         If CurPos <= Len(InString) Then
@@ -350,6 +350,7 @@ ExitProc:
             Exit Function
         End If
 
+        StringPosition = 1
         Do While IsNumeric(Left(InNumber, StringPosition))
             StringPosition = StringPosition + 1
         Loop
@@ -380,8 +381,8 @@ ExitProc:
     End Function
 
     ''' <summary>
-    ''' Keeps only digits and dots, so "1,234.5 MB" gives 1234.5. Val stops at a second dot, and
-    ''' empty input gives 0.
+    ''' Keeps only digits and dots, up to a K that follows them, so "1,234.5 MB" gives 1234.5 and
+    ''' "1.5K" gives 1.5. Val stops at a second dot, and empty input gives 0.
     ''' </summary>
     <DebuggerStepThrough()>
     Public Function GetValue(ByVal InString As String) As Double
@@ -398,8 +399,7 @@ ExitProc:
 
             If (a >= 48 And a <= 57) Or (a = 46) Then
                 tmpString = tmpString & Chr(a)
-            ElseIf (a = 107) Or (a = 75) And tmpString <> "" Then
-                tmpString = tmpString & "000"
+            ElseIf ((a = 107) Or (a = 75)) And tmpString <> "" Then
                 Exit For
             End If
         Next
@@ -424,6 +424,7 @@ ExitProc:
         tFileInfo.OriginalFileName = oFileVersion.OriginalFilename
         tFileInfo.ProductName = oFileVersion.ProductName
         tFileInfo.ProductVersion = oFileVersion.ProductVersion
+        GetFileVersionInformation = VersionReturnValue.eOK
     End Function
 
     <DebuggerStepThrough()>
@@ -492,7 +493,7 @@ ExitProc:
                                 Case "L"
                                     tmpReturnValue = InValue.Substring(0, InValue.IndexOf(tmpDataArray(2)))
                                 Case "R"
-                                    tmpReturnValue = InValue.Substring(InValue.IndexOf(tmpDataArray(2)) + 1)
+                                    tmpReturnValue = InValue.Substring(InValue.IndexOf(tmpDataArray(2))).Substring(tmpDataArray(2).Length)
                             End Select
 
                         Case "-1"
@@ -500,7 +501,7 @@ ExitProc:
                                 Case "L"
                                     tmpReturnValue = InValue.Substring(0, InValue.LastIndexOf(tmpDataArray(2)))
                                 Case "R"
-                                    tmpReturnValue = InValue.Substring(InValue.LastIndexOf(tmpDataArray(2)) + 1)
+                                    tmpReturnValue = InValue.Substring(InValue.LastIndexOf(tmpDataArray(2))).Substring(tmpDataArray(2).Length)
                             End Select
                     End Select
 
