@@ -157,6 +157,7 @@ Partial Class frmSettings
         '
         'txtDuplexFilm_SizeVariance
         '
+        Me.txtDuplexFilm_SizeVariance.DecimalPlaces = 2
         Me.txtDuplexFilm_SizeVariance.Increment = New Decimal(New Integer() {25, 0, 0, 131072})
         Me.txtDuplexFilm_SizeVariance.Location = New System.Drawing.Point(163, 56)
         Me.txtDuplexFilm_SizeVariance.Maximum = New Decimal(New Integer() {10, 0, 0, 0})
