@@ -133,7 +133,7 @@ Friend Class frmConnections
             If FB.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Dim thePath As String = FB.SelectedPath
                 'CHECK IF THERE'S ALREADY THE APP PATH THERE
-                If thePath.ToUpper.EndsWith(lstApplication.Text) Then
+                If thePath.ToUpper.EndsWith(lstApplication.Text.ToUpper) Then
                     ' This strips the application folder so the root is its parent, e.g.
                     ' "D:\IMAGES\CLAIMS" with application "CLAIMS" gives "D:\IMAGES\".
                     thePath = thePath.Substring(0, thePath.Length - lstApplication.Text.Length)
