@@ -6,11 +6,11 @@ Partial Class ExportStatus
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
-            If disposing AndAlso components IsNot Nothing Then
-                components.Dispose()
+            If disposing Then
+                If components IsNot Nothing Then components.Dispose()
                 HeadingFont.Dispose()
                 BoldFont.Dispose()
-                BodyFont.Dispose()
+                LinePen.Dispose()
             End If
         Finally
             MyBase.Dispose(disposing)
