@@ -91,7 +91,7 @@ Public Class ExportStatus
             g.DrawString("Started at " & StartTime.ToShortDateString & " " & StartTime.ToLongTimeString, BodyFont, Brushes.Black, 10, CurrentHeight)
             CurrentHeight = CurrentHeight + Offset
 
-            If Not IsNothing(EstimatedEndTime) Then
+            If EstimatedEndTime <> Date.MinValue Then
                 g.DrawString("Should Finish Around " & EstimatedEndTime.ToShortDateString & " " & EstimatedEndTime.ToLongTimeString, BodyFont, Brushes.Black, 10, CurrentHeight)
             Else
                 g.DrawString("Unable to compute estimated end time.", BodyFont, Brushes.Black, 10, CurrentHeight)
