@@ -128,21 +128,21 @@ OnError:
 
     ''' <summary>
     ''' A value without a decimal point, or with no more than NumDecimals decimals, is returned as
-    ''' is. Otherwise it is cut to two decimals and raised by one unit of the last place when the
-    ''' third decimal is 5 or more. Example: 2.675 gives 2.67 + 0.01 = 2.68.
+    ''' is. Otherwise it is cut to NumDecimals decimals and, when UseRounding is set, raised by one
+    ''' unit of the last place when the next decimal is 5 or more. Example: 2.675 gives 2.67 + 0.01 = 2.68.
     ''' </summary>
     Public Function FixNumber(ByVal InNumber As Double, Optional ByVal NumDecimals As Short = 2, Optional ByVal UseRounding As Boolean = True) As Double
         Dim Temp As String
         Dim Truncated As String
         Dim X, Y As Short
 On Error GoTo OnError
-        Temp = InNumber
+        Temp = InNumber.ToString(System.Globalization.CultureInfo.InvariantCulture)
         X = InStr(1, Temp, ".")
         If X = 0 Then Temp = Temp & "." & New String("0"c, NumDecimals) : FixNumber = Val(Temp) : Exit Function
         If X >= Len(Temp) - NumDecimals Then FixNumber = Val(Temp) : Exit Function
-        Truncated = Left$(Temp, X + 2)
+        Truncated = Left$(Temp, X + NumDecimals)
         FixNumber = Val(Truncated)
-        If Val(Mid$(Temp, X + 3, 1)) >= 5 Then
+        If UseRounding AndAlso Val(Mid$(Temp, X + NumDecimals + 1, 1)) >= 5 Then
             ' add the 1/10 of the decimal, because we could still round in case next digit is 5 to up'
             FixNumber = FixNumber + Val("." & New String("0"c, NumDecimals - 1) & "1")
         End If
