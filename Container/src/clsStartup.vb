@@ -271,7 +271,7 @@ Public Class clsStartup
             ' If even the report fails, a last box is shown and Application.Exit runs from
             ' Finally, whether or not that box appeared.
             Try
-                MessageBox.Show("Fatal Non-UI Error", "Fatal Non-UI Error. Could not write the error to the event log. Reason: " & exc.Message, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+                MessageBox.Show("Fatal Non-UI Error. Could not write the error to the event log. Reason: " & exc.Message, "Fatal Non-UI Error", MessageBoxButtons.OK, MessageBoxIcon.Stop)
             Finally
                 Application.Exit()
             End Try
@@ -404,7 +404,7 @@ Public Class clsStartup
             Dim RegistryThird As Microsoft.Win32.RegistryKey
             Try
                 RegistryMain = Microsoft.Win32.Registry.LocalMachine
-                RegistryPrimary = RegistryMain.OpenSubKey("Software")
+                RegistryPrimary = RegistryMain.OpenSubKey("Software", True)
                 RegistrySecondary = RegistryPrimary.CreateSubKey("BelmeTec")
                 RegistryThird = RegistrySecondary.CreateSubKey("Migration Master Premium")
                 RegistryThird.SetValue("Path", My.Application.Info.DirectoryPath)
