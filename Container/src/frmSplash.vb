@@ -22,7 +22,7 @@ Friend Class frmSplash
 
     Private Sub frmSplash_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim currentVersion As System.Version = (My.Application.Info.Version)
-        lblVersion.Text = "Version " & currentVersion.Major.ToString & "." & currentVersion.Minor.ToString & "." & currentVersion.Revision.ToString
+        lblVersion.Text = "Version " & currentVersion.Major.ToString & "." & currentVersion.Minor.ToString & "." & currentVersion.Build.ToString
         currentVersion = Nothing
     End Sub
 
