@@ -390,6 +390,13 @@ Check4History:
                     msg = Nothing
                 End Try
 
+                If tmpStatus IsNot Nothing AndAlso Not tmpStatus.IsDisposed Then
+                    tmpStatus.StopAutoMode()
+                    tmpStatus.StopUpdates()
+                    tmpStatus.Hide()
+                    tmpStatus.Dispose()
+                End If
+
                 btnFinish.Text = "Start Export"
                 cmdBack.Enabled = True
             End Try
