@@ -589,21 +589,27 @@ start:
         Try
             'sort enhancements.
             lstEnhancementRules.BeginUpdate()
-            ' enh(field) serves both as the tag compared against and as the target index for the
-            ' reinsert. A rule tagged 4 found at position 0 is moved to index 4. A failure here
-            ' only shows a message; the load still goes on and returns True.
+            ' enh(field) is the tag of the rule that belongs at position field. The rule with
+            ' that tag is searched for from position field on and moved to position field. A
+            ' failure here only shows a message; the load still goes on and returns True.
             For field = 0 To enhcount - 1
                 With lstEnhancementRules
                     If CInt(.Items(field).Tag) <> enh(field) Then
-                        Dim lstTempItem As ListViewItem = .Items(field)
-                        .Items.RemoveAt(field)
-                        .Items.Insert(enh(field), lstTempItem)
-                        UnloadObject(lstTempItem)
+                        For enhpos As Integer = field + 1 To .Items.Count - 1
+                            If CInt(.Items(enhpos).Tag) = enh(field) Then
+                                Dim lstTempItem As ListViewItem = .Items(enhpos)
+                                .Items.RemoveAt(enhpos)
+                                .Items.Insert(field, lstTempItem)
+                                UnloadObject(lstTempItem)
+                                Exit For
+                            End If
+                        Next
                     End If
                 End With
             Next
             lstEnhancementRules.EndUpdate()
         Catch ex As Exception
+            lstEnhancementRules.EndUpdate()
             MsgBox("There was an error while trying to arrange the enhancement rules to the same order they where saved as.  Error: " & ex.Message)
         End Try
 
