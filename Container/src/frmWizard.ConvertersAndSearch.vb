@@ -220,7 +220,7 @@ Partial Public Class frmWizard
     End Sub
 
     Private Sub CutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CutToolStripMenuItem.Click
-        Clipboard.SetText(DataGridView1.CurrentCell.Value)
+        If DataGridView1.CurrentCell.Value IsNot Nothing AndAlso DataGridView1.CurrentCell.Value.ToString.Length > 0 Then Clipboard.SetText(DataGridView1.CurrentCell.Value.ToString)
         ' Column 0 is still copied to the clipboard but is never cleared.
         If DataGridView1.CurrentCell.ColumnIndex = 0 Then ' If it's the left side we avoid over-writing...
             Exit Sub
@@ -231,7 +231,7 @@ Partial Public Class frmWizard
     End Sub
 
     Private Sub CopyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyToolStripMenuItem.Click
-        Clipboard.SetText(DataGridView1.CurrentCell.Value)
+        If DataGridView1.CurrentCell.Value IsNot Nothing AndAlso DataGridView1.CurrentCell.Value.ToString.Length > 0 Then Clipboard.SetText(DataGridView1.CurrentCell.Value.ToString)
     End Sub
 
     Private Sub PasteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasteToolStripMenuItem.Click
@@ -349,8 +349,8 @@ Partial Public Class frmWizard
 
                 ' Testing this...
                 If _AvgExportTime > 2147483647 Then
-                    Dim mDays As Integer = CInt(Fix(CLng(_AvgExportTime) / 86400))
-                    Dim leftSeconds As Integer = CInt(_AvgExportTime - (mDays * 86400.0))
+                    Dim mDays As Integer = CInt(Fix(CLng(_AvgExportTime) / 86400000))
+                    Dim leftSeconds As Integer = CInt(_AvgExportTime - (mDays * 86400000.0))
                     .EstimatedEndTime = Now.Add(New TimeSpan(mDays, 0, 0, 0, leftSeconds))
                 Else
                     .EstimatedEndTime = Now.Add(New TimeSpan(0, 0, 0, 0, CInt(CLng(_AvgExportTime))))
@@ -358,10 +358,10 @@ Partial Public Class frmWizard
                 .Invalidate()
             End With
         Catch ex As Exception
-            ' A TimeSpan overflow shows as an open-ended estimate (DateTime.MaxValue). Any other
-            ' failure clears the estimate. Every exception is swallowed here so the timer keeps
+            ' An estimate too long for a TimeSpan or a date shows as open-ended (DateTime.MaxValue).
+            ' Any other failure clears the estimate. Every exception is swallowed here so the timer keeps
             ' ticking.
-            If ex.Message.ToLower = "timespan overflowed because the duration is too long" Then
+            If TypeOf ex Is OverflowException OrElse TypeOf ex Is ArgumentOutOfRangeException Then
                 ExportStatus1.EstimatedEndTime = DateTime.MaxValue
             Else
                 ExportStatus1.EstimatedEndTime = Nothing
@@ -426,7 +426,10 @@ Partial Public Class frmWizard
         LogEvent("SafeRename called. Source file = [" + SourceFile + "], Destination = [" + NewName + "].", LogLevel.Debugging)
         If _UnitTiming = True Then UnitTimer.StartUnit("RenameFile", True)
 
-        If My.Computer.FileSystem.FileExists(SourceFile) = False Then Exit Sub
+        If My.Computer.FileSystem.FileExists(SourceFile) = False Then
+            If _UnitTiming = True Then UnitTimer.EndUnit("RenameFile")
+            Exit Sub
+        End If
         ' An existing target is removed first so the move does not collide with it. If it cannot
         ' be removed, the rename fails with an exception wrapping the cause.
         If My.Computer.FileSystem.FileExists(NewName) = True Then
@@ -442,7 +445,12 @@ Partial Public Class frmWizard
             My.Computer.FileSystem.MoveFile(SourceFile, NewName)
         Catch ex As Exception ' Move failed, try copying Then deleting...
             LogEvent("Failed to move file [" + SourceFile + "] to [" + NewName + "]. Trying copy process.", LogLevel.Debugging)
-            My.Computer.FileSystem.CopyFile(SourceFile, NewName)
+            Try
+                My.Computer.FileSystem.CopyFile(SourceFile, NewName)
+            Catch copyEx As Exception
+                If _UnitTiming = True Then UnitTimer.EndUnit("RenameFile")
+                Throw
+            End Try
             LogEvent(vbTab + " Copy process was a success. Deleting source file.", LogLevel.Debugging)
             SafeDelete(SourceFile)
         End Try
@@ -462,9 +470,9 @@ Partial Public Class frmWizard
                 If ImportControl.SupportsMultiFieldSorting = True Then
                     ' And we can do them all at once!
                     ImportControl.Sort(SortData)
+                Else
+                    ImportControl.Sort(SortData(0).FieldName, SortData(0).Direction)
                 End If
-            Else
-                ImportControl.Sort(SortData(0).FieldName, SortData(0).Direction)
             End If
         End If
 
@@ -629,6 +637,7 @@ Partial Public Class frmWizard
             GC.Collect()
             ' Recreate it:
             ExportStatus1 = New ExportStatus
+            RemoveHandler ExportStatus1.PaintFailure, AddressOf ExportStatus1_PaintFailure
             ' Initialize it first:
             ExportStatus1.TotalDocs = ImportControl.GetResultCount
             ExportStatus1.Size = mySize
