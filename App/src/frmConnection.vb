@@ -83,6 +83,9 @@ Public Class frmConnection
                 _lvi = Nothing
             End If
             _Folders = Nothing
+            If _File IsNot Nothing Then
+                _File.Close()
+            End If
             _File = Nothing
         End Try
 
