@@ -91,9 +91,11 @@ Public Class clsHistory
                 Try
                     CreateTables()
                 Catch ex As Exception
+                    Dispose()
                     Throw New Exception("Failed to create history database tables. Error: " & ex.Message)
                 End Try
             Else
+                Dispose()
                 Throw New Exception("Failed to connect to history database.")
             End If
         End If
@@ -442,6 +444,7 @@ Public Class clsHistory
                         rs.MoveNext()
                     Loop
                 End If
+                rs.Close()
             End If
             ' Deletes go in this order: change rows, then document rows, then the history row
             ' itself, all keyed by the same ID.
