@@ -156,9 +156,9 @@ Partial Public Class frmWizard
                 If ImportControl.SupportsSorting = True Then
                     If ImportControl.SupportsMultiFieldSorting = True Then
                         ImportControl.Sort(SortData)
+                    Else
+                        ImportControl.Sort(SortData(0).FieldName, SortData(0).Direction)
                     End If
-                Else
-                    ImportControl.Sort(SortData(0).FieldName, SortData(0).Direction)
                 End If
             End If
 
