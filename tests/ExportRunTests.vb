@@ -365,6 +365,34 @@ Public Class ExportRunTests
     End Sub
 
     ''' <summary>
+    ''' Rules ticked in a definition come back in the order they were saved in, which is the order
+    ''' the run applies them, whatever their order in the rule file.
+    ''' </summary>
+    <Fact>
+    Public Sub LoadedDefinitionKeepsTheOrderOfItsEnhancementRules()
+        Dim RulesFile = Path.Combine(Folder, "enhancements.data")
+        Dim SavedRules = If(File.Exists(RulesFile), File.ReadAllBytes(RulesFile), Nothing)
+        modImageConversionAndEnhancements.TotalRules = 0
+        Dim Engine As New ImageEnhancementEngine("")
+        For Width = 1001 To 1004
+            Engine.AddRule(New EnhancementRule With {.Focus = BelmeTec.RuleFocus.Width, .Reason = BelmeTec.CheckReason.MoreThan, .Value = Width, .bIsActive = True})
+        Next
+        Engine.SaveRules(RulesFile)
+        Dim Order = {3, 0, 1, 2}
+        Dim Name = Define(ScanFileSourceTests.MakeArchive(), {"EnhancementRules:4"}.Concat(Order.Select(Function(R) "EnhancementRule:" & R & ":" & Engine.CreateDescription(CShort(R)))).ToArray)
+        Dim Wizard = ExportHistoryTests.NewWizard()
+        Try
+            Wizard.Show()
+            WizardPagesTests.Answering(Sub(Dialog) Dialog.DialogResult = DialogResult.OK, Sub() Assert.True(Wizard.LoadExportDefinition(Name)))
+            Assert.Equal(Order, CType(WizardPagesTests.Part(Wizard, "lstEnhancementRules"), ListView).CheckedItems.Cast(Of ListViewItem).Select(Function(I) CInt(I.Tag)))
+        Finally
+            Wizard.Close()
+            RemoveDefinition(Name)
+            If SavedRules Is Nothing Then File.Delete(RulesFile) Else File.WriteAllBytes(RulesFile, SavedRules)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The program as started is not registered (the licence server refuses): of 101 documents
     ''' the run exports 100, and its log says the evaluation stopped it there.
     ''' </summary>

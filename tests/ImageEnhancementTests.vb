@@ -8,7 +8,10 @@ Imports LibTiff = BitMiracle.LibTiff.Classic
 ''' <summary>
 ''' Image-enhancement rules through ImageEnhancementEngine as the host's wizard and export run use
 ''' it: the rule dialog, the rule file, checking a page against a rule, and applying the rule.
+''' The rules are the module's, which a wizard loading a definition fills too, so these run apart
+''' from the export-run tests.
 ''' </summary>
+<Collection("Export run")>
 Public Class ImageEnhancementTests
     Private ReadOnly Root As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "ie" & Guid.NewGuid.ToString("N"))).FullName
     Private ReadOnly ProgramFolder As String = AppDomain.CurrentDomain.BaseDirectory
