@@ -350,7 +350,7 @@ Public Class ExportRunTests
         Dim Name = Define(Root, "SourceModel:ApplicationXtender-Database Direct", "ExportField:Name", "ExportField:Number", "ExportFieldFormat:",
             "NamingPartCount:2", "NamingPart:0|Type|3", "NamingPart:0|FieldID|Source: Number", "NamingPart:0|FormatString|",
             "NamingPart:1|Type|1", "NamingPart:1|Format|1", "NamingPart:1|FormatString|_0",
-            "FolderPartCount:1", "FolderPart:0|Type|3", "FolderPart:0|FieldID|Source: Name", "FolderPart:0|FormatString|")
+            "FolderPartCount:1", "FolderPart:0|Type|3", "FolderPart:0|FieldID|Source: Name", "FolderPart:0|FormatString|Instr(1,R,AC)")
         Dim Source = ApplicationXtenderSourceTests.ConnectDirect(Db, Panel)
         Assert.True(Source.SaveSettings(Path.Combine(Folder, "definitions", Name & ".source")))
         Source.Disconnet()
@@ -360,7 +360,8 @@ Public Class ExportRunTests
                                      Ids.Add("APP1:1:3")
                                      Ids.Add("APP1:1:1")
                                  End Sub)
-        Assert.Equal({"ACME/1001_1.png", "Cog/2003_1.png", "Cog/2003_2.png"}, Listed(Path.Combine(Root, "Out")))
+        ' The folder is what follows "AC" in the name, or the whole name without it.
+        Assert.Equal({"Cog/2003_1.png", "Cog/2003_2.png", "ME/1001_1.png"}, Listed(Path.Combine(Root, "Out")))
         Assert.Equal({"Cog|2003", "ACME|1001"}, File.ReadAllLines(Path.Combine(Root, "index.txt")).Where(Function(L) L.Length > 0))
     End Sub
 
