@@ -350,8 +350,8 @@ Partial Public Class frmWizard
                 ' Testing this...
                 If _AvgExportTime > 2147483647 Then
                     Dim mDays As Integer = CInt(Fix(CLng(_AvgExportTime) / 86400000))
-                    Dim leftSeconds As Integer = CInt(_AvgExportTime - (mDays * 86400000.0))
-                    .EstimatedEndTime = Now.Add(New TimeSpan(mDays, 0, 0, 0, leftSeconds))
+                    Dim leftMilliseconds As Integer = CInt(_AvgExportTime - (mDays * 86400000.0))
+                    .EstimatedEndTime = Now.Add(New TimeSpan(mDays, 0, 0, 0, leftMilliseconds))
                 Else
                     .EstimatedEndTime = Now.Add(New TimeSpan(0, 0, 0, 0, CInt(CLng(_AvgExportTime))))
                 End If
