@@ -198,6 +198,10 @@ Public Class WizardPagesTests
             Part(Wizard, "txtFolderNaming_CustomValue").Text = Value
             Click(Wizard, "lnkFolderNaming_UpdatePart")
         Next
+        ' Number boxes cleared to type a new value read as 0.
+        For Each Box In {"txtFolderNaming_PadNumber", "txtFolderNaming_LTrimValue", "txtFolderNaming_RtrimValue"}
+            Part(Wizard, Box).Text = ""
+        Next
         Folders.SelectedIndex = 1
         Click(Wizard, "lnkMoveFolderNamingPartDown")
         Assert.Equal({"Fixed Value: X", "Fixed Value: Y"}, Items(Folders))
@@ -206,6 +210,12 @@ Public Class WizardPagesTests
         Assert.Equal({"Fixed Value: Y", "Fixed Value: X"}, Items(Folders))
         Click(Wizard, "lnkRemoveFolderNamingPart")
         Assert.Equal({"Fixed Value: Y"}, Items(Folders))
+
+        ' Back on the first frame only Next leads on.
+        Do
+            Click(Wizard, "cmdBack")
+        Loop Until CShort(Part(Wizard, "CurrentFrame")) = 0
+        Assert.False(Part(Wizard, "btnFinish").Enabled)
         Wizard.Close()
     End Sub
 

@@ -343,8 +343,8 @@ Partial Public Class frmWizard
   End Sub
 
   Private Sub txtFolderNaming_PadNumber_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFolderNaming_PadNumber.TextChanged
-    ' CInt throws on empty or non-numeric text.
-    nsCurrentFolderPart.intPaddingLength = CInt(txtFolderNaming_PadNumber.Text)
+    ' Empty or non-numeric text counts as 0, as when the part is saved.
+    nsCurrentFolderPart.intPaddingLength = GetValue(txtFolderNaming_PadNumber.Text)
     bFolderPartDirty = True
   End Sub
 
@@ -354,12 +354,12 @@ Partial Public Class frmWizard
   End Sub
 
   Private Sub txtFolderNaming_RtrimValue_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFolderNaming_RtrimValue.TextChanged
-    nsCurrentFolderPart.intRtrim = CInt(txtFolderNaming_RtrimValue.Text)
+    nsCurrentFolderPart.intRtrim = GetValue(txtFolderNaming_RtrimValue.Text)
     bFolderPartDirty = True
   End Sub
 
   Private Sub txtFolderNaming_LTrimValue_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFolderNaming_LTrimValue.TextChanged
-    nsCurrentFolderPart.intLTrim = CInt(txtFolderNaming_LTrimValue.Text)
+    nsCurrentFolderPart.intLTrim = GetValue(txtFolderNaming_LTrimValue.Text)
     bFolderPartDirty = True
   End Sub
 

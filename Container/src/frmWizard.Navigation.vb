@@ -251,7 +251,7 @@ Partial Public Class frmWizard
 
       ' Back is disabled at the first frame, since another click would be ignored anyway.
       If CurrentFrame = 0 Then
-         btnFinish.Enabled = True
+         btnFinish.Enabled = False
          CurrentFrame = 0
          cmdBack.Enabled = False
       End If
