@@ -38,12 +38,12 @@ Partial Public Class frmWizard
 
         Dim ffFieldInfo As FieldFormat
 
-        ' When optCreateMediaFolders is checked no disc folder is added; when it is unchecked
-        ' every path starts with "Disc " and MediaFolderID padded to three digits, e.g. 7 gives
-        ' "Disc 007\".
+        ' When optCreateMediaFolders is checked every path starts with "Disc " and MediaFolderID
+        ' padded to three digits, e.g. 7 gives "Disc 007\"; when it is unchecked no disc folder is
+        ' added.
         bCreateMediaFolders = optCreateMediaFolders.Checked
 
-        If bCreateMediaFolders = True Then
+        If bCreateMediaFolders = False Then
             strMediaFolder = ""
         Else
             strMediaFolder = "Disc " + Format(MediaFolderID, "000") + "\"
