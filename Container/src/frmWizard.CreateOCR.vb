@@ -65,8 +65,10 @@ Partial Public Class frmWizard
                 .ShowErrorMessages = False
 
                 _HostInterface.SplitImage(Filename, sFileNames, MigrationMaster.HostInterface.FileFormat.Tiff)
-                LogEvent("   Splitting of file created " & sFileNames.Length.ToString & " files.", LogLevel.Debugging)
+                LogEvent("   Splitting of file created " & If(sFileNames Is Nothing, 0, sFileNames.Length).ToString & " files.", LogLevel.Debugging)
 
+                ' Machine print unless the chosen source format says otherwise.
+                .TextType = TEXT_TYPE.TEXT_MACHINEPRINTED
                 Select Case txtOcr_SourceFormat.Text.ToLower
                     Case "standard" : .TextType = TEXT_TYPE.TEXT_REGULAR
 
@@ -81,7 +83,6 @@ Partial Public Class frmWizard
                 ' Catch.
                 .RecognitionLanguage = CType(CInt(txtOcr_Language.Text.Substring(0, txtOcr_Language.Text.IndexOf(","))), RECOGNITION_LANGUAGE)
                 .LayoutType = PAGE_LAYOUT_TYPE.PLT_COLUMN
-                .TextType = TEXT_TYPE.TEXT_MACHINEPRINTED
                 .EmptyLineBetweenParagraphs = True
                 .ShowErrorMessages = False
 
@@ -258,8 +259,9 @@ Partial Public Class frmWizard
                                                 SafeDelete(sTemp_OCR_File)
 
                                                 ' The old output is removed so the merged temp file
-                                                ' can take its name.
-                                                If System.IO.File.Exists(sOCR_File) = True Then My.Computer.FileSystem.DeleteFile(sOCR_File)
+                                                ' can take its name. When combining failed there is
+                                                ' no merged file, and the old output stays.
+                                                If System.IO.File.Exists(sMergedPDF_File) = True Then My.Computer.FileSystem.DeleteFile(sOCR_File)
                                                 SafeRename(sMergedPDF_File, sOCR_File)
                                                 SafeDelete(sMergedPDF_File)
                                             Catch ex
