@@ -546,7 +546,7 @@ Public Class clsHistory
             LogEvent("DEBUG: Storing index change.", LogLevel.Debugging)
             LogEvent("DEBUG: " & vbTab & "FieldID: " & IndexData.FieldID, LogLevel.Debugging)
             LogEvent("DEBUG: " & vbTab & "Field Name: " & IndexData.Name, LogLevel.Debugging)
-            LogEvent("DEBUG: " & vbTab & "Value: " & IndexData.Value.ToString, LogLevel.Debugging)
+            LogEvent("DEBUG: " & vbTab & "Value: " & IndexData.Value, LogLevel.Debugging)
             LogEvent("DEBUG: " & vbTab & "ItemID: " & ItemUniqueID, LogLevel.Debugging)
             ' Rows are tied to the current history, so StartNewHistory or AppendToHistory must
             ' have set it first.

@@ -508,11 +508,11 @@ Public Class clsHistory
         Dim SQL As String
         SQL = "insert into MM_Fields(HistoryID,DocUniqueID,FieldID,FieldName,PrevValue) Values("
         Try
-            ' A Nothing id is stored as an empty string. IndexData.Value is kept as PrevValue
-            ' and is handed back through UndoIndexChange when the run is deleted with undo.
+            ' A Nothing id or value is stored as an empty string. IndexData.Value is kept as
+            ' PrevValue and is handed back through UndoIndexChange when the run is deleted with undo.
             SQL = SQL & _HistoryId.ToString & ",'" & If(ItemUniqueID, String.Empty).Replace("'", "''") & "',"
             SQL = SQL & IndexData.FieldID.ToString & ",'" & IndexData.Name.ToString.Replace("'", "''") & "','"
-            SQL = SQL & IndexData.Value.ToString.Replace("'", "''") & "')"
+            SQL = SQL & If(IndexData.Value, String.Empty).ToString.Replace("'", "''") & "')"
             _Con.Execute(SQL)
         Catch ex As Exception
             RaiseEvent LogEvent("Failed to store index change in history. Error: " & ex.Message & vbNewLine & ex.StackTrace)
