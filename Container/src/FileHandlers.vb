@@ -201,9 +201,9 @@ OnError:
 
     ''' <summary>
     ''' Creates each missing folder of the destination one level at a time, in order, since MkDir
-    ''' makes only one level. The first part is taken as the drive and the last as the file name.
-    ''' Example: D:\out\x\f.tif creates D:\out and D:\out\x, then copies. An error while creating
-    ''' folders is logged and the copy is not attempted.
+    ''' makes only one level. The first part is taken as the drive, or \\server\share for a network
+    ''' path, and the last as the file name. Example: D:\out\x\f.tif creates D:\out and D:\out\x,
+    ''' then copies. An error while creating folders is logged and the copy is not attempted.
     ''' </summary>
     Public Sub CopyFile(ByVal SourceFile As String, ByVal DestFile As String)
 On Error GoTo OnError
@@ -212,12 +212,17 @@ On Error GoTo OnError
         Dim ParsedFile() As String
         Dim FolderString As String
         Dim sX As Short
+        Dim FirstFolder As Short = 1
 
         ParsedFile = ParseDelimitedString(DestFile, "\")
 
         FolderString = ParsedFile(0) ' the drive
+        If Left(DestFile, 2) = "\\" Then
+            FolderString = "\\" & ParsedFile(2) & "\" & ParsedFile(3) ' the share
+            FirstFolder = 4
+        End If
 
-        For sX = 1 To UBound(ParsedFile) - 1 Step 1
+        For sX = FirstFolder To UBound(ParsedFile) - 1 Step 1
             FolderString &= "\" & ParsedFile(sX)
             If Not IsDirectory(FolderString) Then
                 MkDir(FolderString)

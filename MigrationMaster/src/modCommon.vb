@@ -311,13 +311,19 @@ ExitProc2:
         Dim I As Integer
         Dim FullDirectory As String
         Dim Folders() As String
+        Dim FirstFolder As Integer = 1
 
         Folders = ParseDelimitedString(DestFile, "\")
         FullDirectory = Folders(0)
+        If Left(DestFile, 2) = "\\" Then
+            FullDirectory = "\\" & Folders(2) & "\" & Folders(3)
+            FirstFolder = 4
+        End If
 
-        ' The loop starts after element 0, which is the drive part, and stops before the last
-        ' element, the file name. "C:\a\b\f.txt" creates "C:\a" and then "C:\a\b".
-        For I = 1 To UBound(Folders) - 1
+        ' The loop starts after the drive part (element 0, or \\server\share for a network path)
+        ' and stops before the last element, the file name. "C:\a\b\f.txt" creates "C:\a" and
+        ' then "C:\a\b".
+        For I = FirstFolder To UBound(Folders) - 1
             FullDirectory = FullDirectory & "\" & Folders(I)
 
             If Not System.IO.Directory.Exists(FullDirectory) Then
