@@ -53,7 +53,7 @@ Public Class ScanFileSourceTests
         Dim Root = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "scf" & Guid.NewGuid.ToString("N"))).FullName
         Dim Scf = Directory.CreateDirectory(Path.Combine(Root, "Accounts.scf")).FullName
         IO.File.WriteAllLines(Path.Combine(Scf, "scfdata.ini"), {"[General]", "Longname=Accounts", "Used Size=4096",
-            "Name Field0=Invoice", "Length Field0=10", "Attribut Field0=0", "Name Field1=Customer", "Length Field1=30", "Attribut Field1=0"})
+            "Name Field0=Invoice", "Length Field0=10", "Attribut Field0=0", "MustExist Field0=1", "Name Field1=Customer", "Length Field1=30", "Attribut Field1=0", "MustExist Field1=0"})
         Dim Con As New ADODB.Connection
         Con.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Scf & "\scfdata.mdb")
         Con.Execute("CREATE TABLE Search ([Connect] COUNTER CONSTRAINT PrimaryKey PRIMARY KEY, Field1 text(10), Field2 text(30), ScanDateTime datetime, UserName text(30), LastChangeDateTime datetime)")
@@ -121,6 +121,8 @@ Public Class ScanFileSourceTests
         Assert.True(Source.Connect(), Source.LastError)
         Assert.Equal(5, Source.GetFieldCount)
         Assert.Equal("Customer", Source.GetFieldProperties(1).Name)
+        ' Invoice must exist, so only Customer allows nulls.
+        Assert.Equal({False, True}, {Source.GetFieldProperties(0).AllowsNulls, Source.GetFieldProperties(1).AllowsNulls})
 
         ' Criteria on a field go to that field's column: Customer like Smith*, Invoice from 1001 to 1002.
         Dim Criteria = {Criterion(1, QueryType.IsExactly, "Smith*"), Criterion(0, QueryType.RangeExcusive, "1001", "1002")}
@@ -146,6 +148,14 @@ Public Class ScanFileSourceTests
         Assert.True(Source.SetFieldValue("Customer", "Jones"))
         Assert.True(Source.OpenResult(1))
         Assert.Equal("Jones", Source.GetIndexValues()(1))
+
+        ' An empty (NULL) value reads as "" and keeps the values after it.
+        Dim Con As New ADODB.Connection
+        Con.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Root & "\Accounts.scf\scfdata.mdb")
+        Con.Execute("update Search set Field2 = NULL")
+        Con.Close()
+        Assert.True(Source.OpenResult(1))
+        Assert.Equal({"1001", "", "anna", ""}, Source.GetIndexValues().Where(Function(V, I) I <> 2))
         Source.Disconnet()
         Wizard.Close()
     End Sub

@@ -153,7 +153,7 @@ Public Class ScanFileSource
                                     FieldProperties(i).FieldType = FieldValue
                             End Select
                         ElseIf Left(Temp, 15) = "MustExist Field" Then
-                            FieldProperties(i).AllowsNulls = FieldValue
+                            FieldProperties(i).AllowsNulls = Not CBool(FieldValue)
                         End If
                     Else
                         Select Case Left(Temp, 9)
@@ -539,11 +539,12 @@ Public Class ScanFileSource
     Public Function GetIndexValues(Optional ByVal VersionID As Long = 1) As String() Implements SourceModel.GetIndexValues
         Dim retVal() As String
         Try
-            ' There is one entry per field, in field order, as GetFieldCount counts them.
-            ' After an exception the partly filled array, or Nothing, is returned.
+            ' There is one entry per field, in field order, as GetFieldCount counts them. An
+            ' empty (NULL) value gives "". After an exception the partly filled array, or Nothing,
+            ' is returned.
             ReDim retVal(_FieldCount - 1)
             For i As Integer = 0 To _FieldCount - 1
-                retVal(i) = FieldProperties(i).Value
+                retVal(i) = "" & FieldProperties(i).Value
             Next
         Catch ex As Exception
         End Try
