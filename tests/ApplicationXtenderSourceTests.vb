@@ -73,9 +73,14 @@ Public Class ApplicationXtenderSourceTests
     Public Sub DbaseDirectReadsDocumentsPagesAndValues()
         Dim ObjDir As String = Nothing, Panel As Panel = Nothing
         Dim Db = MakeDatabase(ObjDir)
+        Dim Con = AxDatabase.Open(Db)
+        Con.Execute("update ae_adefs set required = 1 where colnum = 1")
+        Con.Close()
         Dim Source = ConnectDirect(Db, Panel)
         Assert.Equal(5, Source.GetFieldCount)
         Assert.Equal({"Name", "Number", "{DOCID}", "{NUMPAGES}", "{COMFLAG}"}, Enumerable.Range(0, 5).Select(Function(i) Source.GetFieldProperties(CShort(i)).Name).ToArray)
+        ' Name is required, Number is not.
+        Assert.Equal({False, True}, {Source.GetFieldProperties(0).AllowsNulls, Source.GetFieldProperties(1).AllowsNulls})
 
         Assert.True(Source.Query({Criterion("Name", 0, Objects.QueryType.ExactMatch, "Bolt")}))
         Assert.Equal(1L, Source.GetResultCount)
@@ -190,7 +195,8 @@ Public Class ApplicationXtenderSourceTests
     <Fact>
     Public Sub BridgeReadsDocumentsPagesAndValues()
         Dim ObjDir As String = Nothing, Panel As Panel = Nothing
-        Dim Source = ConnectBridge(MakeDatabase(ObjDir), Panel)
+        Dim Db = MakeDatabase(ObjDir)
+        Dim Source = ConnectBridge(Db, Panel)
         Assert.Equal({"Name", "Number", "DocID", "Page Count"}, Enumerable.Range(0, 4).Select(Function(i) Source.GetFieldProperties(CShort(i)).Name).ToArray)
 
         Assert.True(Source.Query({Criterion("Name", 0, Objects.QueryType.ExactMatch, "Bolt")}))
@@ -208,6 +214,13 @@ Public Class ApplicationXtenderSourceTests
         Assert.True(Source.SetFieldValue("number", "2222"), Source.LastError)
         Assert.True(Source.ConnectToDocument(Source.GetDocUniqueID))
         Assert.Equal("2222", Source.GetIndexValues(1)(1))
+
+        ' A result whose document is gone by the time it is opened does not open.
+        Assert.True(Source.Query({}))
+        Dim Con = AxDatabase.Open(Db)
+        Con.Execute("delete from ae_dt1 where docid = 3")
+        Con.Close()
+        Assert.False(Source.OpenResult(3))
         Assert.True(Source.Disconnet)
     End Sub
 

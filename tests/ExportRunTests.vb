@@ -144,7 +144,15 @@ Public Class ExportRunTests
     Public Sub CommandLineExportsFromApplicationXtenderDatabaseDirect()
         Dim ObjDir As String = Nothing, Panel As Panel = Nothing
         Dim Db = ApplicationXtenderSourceTests.MakeDatabase(ObjDir)
-        Assert.Equal(AxExported, ExportAx(ApplicationXtenderSourceTests.ConnectDirect(Db, Panel), Db))
+        Dim Source = ApplicationXtenderSourceTests.ConnectDirect(Db, Panel)
+        ' For the run, Number becomes the KeyRef field and Name a DataRef field, so Bolt's name comes from the reference table.
+        Dim Con = AxDatabase.Open(Db)
+        Con.Execute("update ae_adefs set flags = 128 where colnum = 1")
+        Con.Execute("update ae_adefs set flags = 64 where colnum = 2")
+        Con.Execute("create table ae_rf1 (field1 varchar(64), field2 varchar(64))")
+        Con.Execute("insert into ae_rf1 values ('Bolt Ltd', '1002')")
+        Con.Close()
+        Assert.Equal(AxExported.Select(Function(L) L.Replace("Bolt|", "Bolt Ltd|")), ExportAx(Source, Db))
     End Sub
 
     <Fact>

@@ -211,7 +211,7 @@ Public Class ApplicationXtender_DbaseDirect
                 'NextNum		LAYOUT	15		102		E	4	Black				512					N		N	102		N		N	N	N	LAYOUT.EDEFAULT	0	1	
                 'NextNum		AMT AVAILABLE	14		102		N	41	Black				32					N		N	102		N		N	N	N	CMLIST.NEXTNUM	0	2	"
                 tField.Name = tRS.Fields("coldesc").Value.ToString.TrimEnd()
-                tField.AllowsNulls = tRS.Fields("Required").Value.ToString()
+                tField.AllowsNulls = Not CBool(tRS.Fields("Required").Value.ToString())
                 tField.FieldID = tRS.Fields("colnum").Value
                 Dim tFlags As Long = tRS.Fields("flags").Value
                 ' If several columns carry the KeyRef flag, the last one read wins.
@@ -775,6 +775,23 @@ Public Class ApplicationXtender_DbaseDirect
             For i As Int16 = 1 To FieldCount - 3
                 CurrentIndex(i - 1) = dtTable.Fields("field" & i.ToString).value.ToString()
             Next
+
+            ' As in ConnectToDocument, the DataRef fields take their values from the reference
+            ' table row of the KeyRef value, when there is one.
+            If UsesKeyRef Then
+                Dim tCmd As New Command
+                tCmd.ActiveConnection = adoCon
+                tCmd.CommandText = "select * from " & DbSchema & KeyRefTableName & " where field" & KeyRefFieldId & "=?"
+                Dim tRS As Recordset = tCmd.Execute(, New Object() {CurrentIndex(KeyRefFieldId - 1)})
+                If Not tRS.EOF Then
+                    For i As Integer = 0 To FieldCount - 2
+                        If FieldIsDataRef(i) Then
+                            CurrentIndex(i) = tRS.Fields("field" & (i + 1).ToString).Value.ToString
+                        End If
+                    Next
+                End If
+                tRS.Close()
+            End If
 
             'Add the DocId, NumPages and ComFlag values to the index (assumes they are the last 3 fields)
             CurrentIndex(FieldCount - 3) = dtTable.Fields("docid").Value.ToString
