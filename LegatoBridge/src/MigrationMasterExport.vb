@@ -391,6 +391,9 @@ Public Class MigrationMasterExport
                 End If
             End Try
 
+            ' When no attempt above opened the document, the Catch below reports the failure.
+            If Me._Doc Is Nothing Then Throw New Exception("The document could not be opened.")
+
             ' A failure here only means index values cannot be updated; the open still reports
             ' success.
             Try
@@ -684,6 +687,7 @@ Public Class MigrationMasterExport
                                                 Me._AxViewForm.AxAEXView1.Dispose()
                                             End If
                                             Me._AxViewForm.Dispose()
+                                            Me._AxViewForm = Nothing
                                             SuccessfulExport = False
                                         End If
                                     End If
@@ -1285,11 +1289,11 @@ Public Class MigrationMasterExport
     ''' </summary>
     Public Function GetRecordID(ByVal resultID As Long) As Long Implements SourceModel.GetRecordID
 
-        Dim myItem As DOC
+        Dim myItem As QUERYRESULT
 
         Try
 
-            myItem = CType(Me._Results.Item(resultID), DOC)
+            myItem = Me._Results.Item(resultID)
             Return CLng(CObj(myItem).docid)
 
         Catch ex As Exception

@@ -289,17 +289,11 @@ End Class
 
 ''' <summary>A document found by a query.</summary>
 Public Class QUERYRESULT
-    Inherits DOC
-
-    Friend Sub New(ByVal App As APP, ByVal Id As Long)
-        MyBase.New(App, Id)
+    Friend Sub New(ByVal Id As Long)
+        DocId = Id
     End Sub
 
     Public ReadOnly Property DocId As Object
-        Get
-            Return Id
-        End Get
-    End Property
 End Class
 
 ''' <summary>The document keeps no revisions.</summary>
@@ -530,7 +524,7 @@ Public Class QUERY
         Dim Found As New List(Of QUERYRESULT)
         Dim Rs = _App.Connection.Run(_Sql, _Values.ToArray)
         While Not Rs.EOF
-            Found.Add(New QUERYRESULT(_App, CLng(Rs.Fields(0).Value)))
+            Found.Add(New QUERYRESULT(CLng(Rs.Fields(0).Value)))
             Rs.MoveNext()
         End While
         _ResultSet = New QueryResults(Found)
