@@ -100,6 +100,18 @@ Public Class ConvertersTests
         End Using
     End Sub
 
+    ''' <summary>Settings that name no resolution, as a definition may hold them, convert at 200 dpi.</summary>
+    <Fact>
+    Public Sub PdfToTifConvertsAt200DpiWhenTheSettingsNameNone()
+        Dim Tif = NewFile(".tif")
+        Dim Converter = LoadConverter("PdfToTifConverter")
+        Converter.SetSettings("Color=BW|Compression=G4|")
+        Assert.True(Converter.ConvertFile(MakeTwoPages("pdfwrite", ".pdf", 72), 0, Tif, "TIF"), Converter.LastError)
+        Using Page = Image.FromFile(Tif)
+            Assert.Equal(200.0F, Page.HorizontalResolution)
+        End Using
+    End Sub
+
     ''' <summary>The wizard's Properties button: old settings go into the panel, and Apply hands them back.</summary>
     <Theory>
     <InlineData("PdfToTifConverter", "PDF", "TIF", "DPI_X=150|DPI_Y=300|Color=GRAYSCALE|Compression=LZW|")>

@@ -227,10 +227,10 @@ Public Class Pdf2Image_Converter
 
             If _Settings IsNot Nothing Then
                 Try
-                    ' A value that cannot be converted to Integer throws and resets both axes
-                    ' to 200. A bad DPI_Y therefore also discards a valid DPI_X.
-                    XDPI = _Settings("DPI_X")
-                    YDPI = _Settings("DPI_Y")
+                    ' A missing value or one that cannot be converted to Integer throws and resets
+                    ' both axes to 200. A bad DPI_Y therefore also discards a valid DPI_X.
+                    XDPI = Integer.Parse(_Settings("DPI_X"))
+                    YDPI = Integer.Parse(_Settings("DPI_Y"))
                 Catch ex As Exception
                     XDPI = 200
                     YDPI = 200
