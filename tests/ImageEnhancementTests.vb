@@ -54,7 +54,10 @@ Public Class ImageEnhancementTests
 
         ' The rule file the wizard keeps beside the exe, read back by a new engine.
         Dim RulesFile = Path.Combine(Root, "enhancements.data")
+        Engine.SaveRules(Path.Combine(Root, "missing", "enhancements.data"))
+        Assert.True(Engine.HasUnsavedChanges)
         Engine.SaveRules(RulesFile)
+        Assert.False(Engine.HasUnsavedChanges)
         Engine.RemoveRule(0)
         Assert.Equal(0, Engine.RuleCount)
         ' A tag rule is described with the tag's name and value label from tags.dat beside the program.
@@ -126,8 +129,9 @@ Public Class ImageEnhancementTests
 
     <Fact>
     Public Sub FormatRuleConvertsFormatColorAndCompression()
-        Dim Page = Tiff("page.tif", 300, 150, 100, 1)
+        Dim Page = Tiff("page.tif", 300, 150, 100, 2)
         Assert.True(Engine.EnhanceImage(Page, New EnhancementRule With {.RuleType = RuleType.FormatChange, .NewFormat = "TIFF|Black and White|CCITT Group 4"}))
+        Assert.Equal(2, PixTools.PixImaging.PixImageStorage.Open(Page).Images.Count)
         Assert.True(Matches(Page, Rule(RuleFocus.ColorFormat, CheckReason.Equals, "BlackWhite")))
         Assert.True(Matches(Page, Rule(RuleFocus.Compression, CheckReason.Equals, "CcittGroup4")))
         Assert.True(Engine.EnhanceImage(Page, New EnhancementRule With {.RuleType = RuleType.FormatChange, .NewFormat = "PNG|24-bit Color|Deflate"}))

@@ -520,12 +520,14 @@ L0:
     Public Sub SaveRules(ByVal Path As String)
         Dim intFile As Integer, ctr As Short
 
-        ' Any error below is skipped, so a failed open or write still clears the dirty flag.
+        ' Any error below is skipped. Only an error after the old file is erased, such as a failed
+        ' open or write, keeps the dirty flag.
         On Error Resume Next
         ' kill (erase) the file if it exists
         If FileLen(Path) > 0 Then
             Kill(Path)
         End If
+        Err.Clear()
         intFile = FreeFile()
         FileOpen(intFile, Path, OpenMode.Binary, OpenAccess.Write, OpenShare.LockReadWrite)
 
@@ -534,7 +536,7 @@ L0:
         Next ctr
         FileClose(intFile)
 
-        _RulesDirty = False
+        If Err.Number = 0 Then _RulesDirty = False
     End Sub
     Public Sub LoadRules(ByVal Path As String)
         Dim intFile As Integer, ctr As Short
@@ -1286,9 +1288,13 @@ L2:
 
                     Using f As PixImageStorage = PixImageStorage.Open(inFileName)
                         ' should send EOFON usually, though we could be consistent and match the export style
-                        PixImageStorage.Save(f.Images(0), LookupFiletype(frmtNew(0)), OutFileName, 0, _
+                        ' Page 0 starts the output file with EOFON, and every later page is
+                        ' appended to it, as in the transform below.
+                        For Each bmp In f.Images
+                            PixImageStorage.Save(bmp, LookupFiletype(frmtNew(0)), OutFileName, 0, _
                                                 New PixImaging.PixCompressionSettings(LookupColorFormat(frmtNew(0), frmtNew(1)), LookupCompression(frmtNew(2))), _
-                                                OpenFileMode.EOFON Or OpenFileMode.NoPromptSettings, PageInsertMode.Insert)
+                                                If(bmp.StorageInformation.PageNumber = 0, OpenFileMode.EOFON, OpenFileMode.Append) Or OpenFileMode.NoPromptSettings, If(bmp.StorageInformation.PageNumber = 0, PageInsertMode.Insert, PageInsertMode.Append))
+                        Next
                         f.CloseFile()
                     End Using
 

@@ -52,8 +52,8 @@ Public Module modImageConversionAndEnhancements
     End Structure
 
     ''' <summary>
-    ''' Writes the rules in slots 0 to TotalRules - 1 as records. Errors are skipped, so a failed
-    ''' write still clears _Dirty.
+    ''' Writes the rules in slots 0 to TotalRules - 1 as records. Errors are skipped, and _Dirty is
+    ''' cleared only when none occurred after the old file was removed.
     ''' </summary>
     Public Sub SaveRules(ByVal Path As String)
         On Error Resume Next
@@ -64,6 +64,7 @@ Public Module modImageConversionAndEnhancements
         ' so leftover records from a longer set would come back on the next load. A missing file
         ' makes FileLen fail, which On Error Resume Next skips.
         If FileLen(Path) > 0 Then Kill((Path))
+        Err.Clear()
 
         FileNum = FreeFile()
         FileOpen(FileNum, Path, OpenMode.Binary, OpenAccess.Write, , Len(RuleRecord))
@@ -71,7 +72,7 @@ Public Module modImageConversionAndEnhancements
             FilePut(FileNum, EnhancementRules(C))
         Next C
         FileClose(FileNum)
-        _Dirty = False
+        If Err.Number = 0 Then _Dirty = False
     End Sub
 
     ''' <summary>
@@ -479,7 +480,12 @@ JustReloadMe:
         Dim ScanfixApp As New SCANFIXLib.ScanFix
         On Error GoTo Gotimaerror
 
-        If CheckRule(RuleToUse, TrueWidth, TrueHeight, PageNum) = True Then ''changed from currentrule
+        ' The rule is checked against the file's size and its first page's measures.
+        Using Img As PixTools.PixImaging.PixImageStorage = PixTools.PixImaging.PixImageStorage.Open(inFileName)
+            TrueWidth = Img.Images(0).Width
+            TrueHeight = Img.Images(0).Height
+        End Using
+        If CheckRule(RuleToUse, FileLen(inFileName), TrueWidth, TrueHeight) = True Then ''changed from currentrule
             If RuleToUse.RuleType = RuleType.FileEnhancement Then ''changed from currentrule
                 ScanfixApp.SetToDefault()
                 ScanfixApp.LoadSettings(Trim((RuleToUse.FileName))) ''changed from currentrule
@@ -524,11 +530,10 @@ JustReloadMe:
         End If
         ScanfixApp = Nothing
         Exit Sub
-' Removes any leftover temp file. Resume Next then carries on with the statement after the one
-' that failed.
+' Removes any leftover temp file and stops, so no step after the one that failed runs.
 Gotimaerror:
         If My.Computer.FileSystem.FileExists(Path.GetTempPath() & "\tmp.tif") Then Kill(Path.GetTempPath() & "\tmp.tif")
-        Resume Next
+        Exit Sub
     End Sub
 
 
