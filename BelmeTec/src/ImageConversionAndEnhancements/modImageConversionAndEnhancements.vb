@@ -466,7 +466,6 @@ JustReloadMe:
     ''' FileName.
     ''' </summary>
     Private Sub EnhanceImage(ByVal inFileName As String, ByRef RuleToUse As EnhancementRule)
-        Dim PageNum As Single
         Dim ResultVal As Integer
         Dim NewName As String
         Dim FullCommand As String
