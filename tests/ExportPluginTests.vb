@@ -78,6 +78,12 @@ Public Class ExportPluginTests
         Assert.False(Export.ExportDocument(Fields("TOOLONG1"), Pages("a.tif")))
         Assert.NotEmpty(Export.LastError)
         Assert.Equal({"AB    CDE   "}, File.ReadAllLines(OutFile.Replace("\", "/")))
+        ' Per page, each page file gives one line and no blank line; the file is kept and added to.
+        File.WriteAllLines(Settings, {"::BelmeTec::BasicIndexExport", "1.1.0", "", "1", "0", "0", "1", "(COMMA)", OutFile, "True"})
+        Answer(DialogResult.No)
+        Assert.True(Export.LoadSettings(Settings))
+        Assert.True(Export.ExportDocument(Fields("AB", "a.tif"), Pages("a.tif", "b.tif")))
+        Assert.Equal({"AB    CDE   ", "AB    a.tif ", "AB    b.tif "}, File.ReadAllLines(OutFile.Replace("\", "/")))
         ' A file of another plug-in, or of a newer version, is refused.
         File.WriteAllLines(Settings, {"::BelmeTec::BasicIndexExport", "1.2.0", "", "1", "0", "0", "1", ",", OutFile, "False"})
         Assert.False(Export.LoadSettings(Settings))
@@ -187,6 +193,12 @@ Public Class ExportPluginTests
         Answer(DialogResult.OK)
         Assert.True(Export.LoadSettings(KodakSettings(Root, False)))
         Assert.True(Export.Connect())
+        ' A list file that can't be written fails the document, and the frame stays.
+        Directory.CreateDirectory(Path.Combine(Root, "film.lst"))
+        Assert.False(Export.ExportDocument(Fields("X0"), Pages(Page(Path.Combine(Root, "0.tif")))))
+        Assert.StartsWith("Error updating list file.", Export.LastError)
+        Assert.Equal(5, Export.FieldValue(2))
+        Directory.Delete(Path.Combine(Root, "film.lst"))
         ' Front and back share a frame: of three sides only the one back side adds film.
         Dim Sides = Pages(Page(Path.Combine(Root, "1.tif")), Page(Path.Combine(Root, "2.tif")), Page(Path.Combine(Root, "3.tif")))
         Assert.True(Export.ExportDocument(Fields("X1"), Sides))

@@ -212,8 +212,6 @@ Public Class BasicIndexExport
                                     IndexLine.Append(New String(" "c, fieldIndex.FieldLength - fieldIndex.Value.ToString.Length))
                                 Next
 
-                                IndexLine.AppendLine()
-
                                 strLastFile = fsFileInfo.ImageFileName
                             End If
                         Next

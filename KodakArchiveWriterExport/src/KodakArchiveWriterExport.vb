@@ -304,8 +304,8 @@ Public Class KodakArchiveWriterExport
             End Try
         End If
 
-        ' A failure opening or writing the list file only records LastError. The export still
-        ' returns True, and roll length and frame still advance.
+        ' A failure opening or writing the list file records LastError, closes the file and
+        ' returns False, so roll length and frame don't advance.
         Try
             ListFileHandle = FreeFile()
             ' An existing list file is appended to, so entries from earlier documents and runs
@@ -331,6 +331,8 @@ Public Class KodakArchiveWriterExport
             ListFileHandle = Nothing
         Catch ex As Exception
             _LastError = "Error updating list file. Description: " & ex.Message & " - Stack: " & ex.StackTrace
+            FileClose(ListFileHandle)
+            Return False
         End Try
 
         If frmSettings.optSaveIndexFile.Checked Then
