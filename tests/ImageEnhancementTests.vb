@@ -60,7 +60,9 @@ Public Class ImageEnhancementTests
         Assert.False(Engine.HasUnsavedChanges)
         Engine.RemoveRule(0)
         Assert.Equal(0, Engine.RuleCount)
-        ' A tag rule is described with the tag's name and value label from tags.dat beside the program.
+        ' A tag rule is described with the tag's name and value label from tags.dat beside the program,
+        ' whose every entry is a tag of the file.
+        Assert.All(Tags.Cast(Of TagData), Sub(T) Assert.NotEmpty(T.TagName))
         Dim TagRule = Rule(RuleFocus.Tag, CheckReason.Equals, 4)
         TagRule.TagId1 = 259
         Engine.AddRule(TagRule)
@@ -161,6 +163,9 @@ Public Class ImageEnhancementTests
         Dim Flip As New EnhancementRule With {.RuleType = RuleType.ImageTransform, .bMirror = True, .ResizeType = 1, .ResizeWidth = 25, .ResizeHeight = 50}
         Assert.True(Engine.EnhanceImage(Page, Flip))
         Assert.True(Matches(Page, Join(Rule(RuleFocus.Width, CheckReason.Equals, 25), 1, RuleFocus.Height, CheckReason.Equals, 50)))
+        ' A fixed size larger than a side keeps that side.
+        Assert.True(Engine.EnhanceImage(Page, New EnhancementRule With {.RuleType = RuleType.ImageTransform, .ResizeType = 1, .ResizeWidth = 100, .ResizeHeight = 25}))
+        Assert.True(Matches(Page, Join(Rule(RuleFocus.Width, CheckReason.Equals, 25), 1, RuleFocus.Height, CheckReason.Equals, 25)))
     End Sub
 
     Private Function Matches(ByVal FileName As String, ByVal Condition As EnhancementRule) As Boolean

@@ -1351,9 +1351,10 @@ L2:
                                     Case 1 ' resize fixed
                                         ' The fixed size becomes a whole-number reduction factor.
                                         ' For example, a page 2400 px wide with a target of 800
-                                        ' gives Fix(3) = 3, so the scale is 1/3.
-                                        Dim scaleWidth As Integer = Fix(bmp.Width / RuleToUse.ResizeWidth)
-                                        Dim scaleHeight As Integer = Fix(bmp.Height / RuleToUse.ResizeHeight)
+                                        ' gives Fix(3) = 3, so the scale is 1/3. A target larger
+                                        ' than the page gives 1 and keeps that side.
+                                        Dim scaleWidth As Integer = Math.Max(1, Fix(bmp.Width / RuleToUse.ResizeWidth))
+                                        Dim scaleHeight As Integer = Math.Max(1, Fix(bmp.Height / RuleToUse.ResizeHeight))
                                         Dim WidthRatio As New PixCore.Rational(1, scaleWidth)
                                         Dim HeightRatio As New PixCore.Rational(1, scaleHeight)
                                         Dim scaling As New Scaling(WidthRatio, HeightRatio, True)
@@ -1420,8 +1421,10 @@ L2:
         Dim ctr As Short
         For ctr = 0 To UBound(FileNames)
             Kill(FileNames(ctr))
-            ' Breaks into the debugger when a delete fails.
-            If Err.Number > 0 Then Stop
+            ' Breaks into an attached debugger when a delete fails; the error is then cleared so
+            ' the next file is judged on its own.
+            If Err.Number > 0 AndAlso System.Diagnostics.Debugger.IsAttached Then Stop
+            Err.Clear()
             Application.DoEvents()
         Next ctr
     End Sub
@@ -1531,7 +1534,9 @@ L0:
                 If fromfile.StartsWith("*") Then
                     Taginfo.TagList &= fromfile.Remove(0, 1) & Chr(4)
                 ElseIf fromfile <> "" Then
-                    Tags.Add(Taginfo, Taginfo.TagName)
+                    ' The tag read so far is added when the next header starts; at the first
+                    ' header there is none yet.
+                    If Taginfo.TagName <> "" Then Tags.Add(Taginfo, Taginfo.TagName)
                     Taginfo = New TagData
                     parts = Split(fromfile, " ")
                     Taginfo.TagName = parts(0)

@@ -559,7 +559,8 @@ Gotimaerror:
 
         For C = 0 To UBound(FileNames)
             Kill(FileNames(C))
-            If Err.Number > 0 Then System.Diagnostics.Debugger.Break()
+            If Err.Number > 0 AndAlso System.Diagnostics.Debugger.IsAttached Then System.Diagnostics.Debugger.Break()
+            Err.Clear()
             System.Windows.Forms.Application.DoEvents()
         Next C
     End Sub
@@ -642,11 +643,11 @@ Gotimaerror:
     End Sub
 
     ''' <summary>
-    ''' The step is 5% of InSize rounded to a whole number, so 1,000 uses 50. For InSize under 10
-    ''' the step is 0.
+    ''' The step is 5% of InSize rounded to a whole number, so 1,000 uses 50. It is at least 1,
+    ''' so sizes of 10 or less are compared as they are.
     ''' </summary>
     Public Function RoundSize(ByVal InSize As Integer) As Integer
-        Return RoundSize(InSize, InSize * 0.05)
+        Return RoundSize(InSize, Math.Max(1, CInt(InSize * 0.05)))
     End Function
 
     ''' <summary>
