@@ -196,7 +196,12 @@ Public Class ApplicationXtenderSourceTests
     Public Sub BridgeReadsDocumentsPagesAndValues()
         Dim ObjDir As String = Nothing, Panel As Panel = Nothing
         Dim Db = MakeDatabase(ObjDir)
+        ' Name is a long text field (AX type 2).
+        Dim Types = AxDatabase.Open(Db)
+        Types.Execute("update ae_adefs set datatypeid = 2 where coldesc = 'Name'")
+        Types.Close()
         Dim Source = ConnectBridge(Db, Panel)
+        Assert.Equal(Objects.FieldType.Text, Source.GetFieldProperties(0).FieldType)
         Assert.Equal({"Name", "Number", "DocID", "Page Count"}, Enumerable.Range(0, 4).Select(Function(i) Source.GetFieldProperties(CShort(i)).Name).ToArray)
 
         Assert.True(Source.Query({Criterion("Name", 0, Objects.QueryType.ExactMatch, "Bolt")}))
@@ -231,6 +236,7 @@ Public Class ApplicationXtenderSourceTests
         Dim Ids = Function(Criteria() As Objects.QueryData) Found(Source, Criteria)
         Assert.Equal("2", Ids({Criterion("Name", 0, Objects.QueryType.ExactMatch, "B*")}))
         Assert.Equal("1,3", Ids({Criterion("Name", 0, Objects.QueryType.List, "ACME", "Cog")}))
+        Assert.Equal("1", Ids({Criterion("Name", 0, Objects.QueryType.List, "ACME")}))
         Assert.Equal("3", Ids({Criterion("Number", 1, Objects.QueryType.ExpressionGreaterThan, "1002")}))
         Assert.Equal("1", Ids({Criterion("Number", 1, Objects.QueryType.ExpressionLessThan, "1002")}))
         Assert.Equal("1,2", Ids({Criterion("Number", 1, Objects.QueryType.ExpressionBetween, "1001", "1002"), Criterion("Name", 0, Objects.QueryType.ExactMatch, "*")}))

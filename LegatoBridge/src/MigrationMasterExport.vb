@@ -1561,7 +1561,7 @@ Public Class MigrationMasterExport
                     ' List values come from FormatString and are separated by tabs.
                     FormatInfo.ListValues = MyField.FormatString.ToString.Split(Chr(9))
                 Case AX_DB_FIELDTYPES.AX_DB_FIELDTYPE_LONG_TEXT
-                    FormatInfo.FieldType = FieldType.fldShortInteger
+                    FormatInfo.FieldType = FieldType.fldText
                 Case AX_DB_FIELDTYPES.AX_DB_FIELDTYPE_DATE
                     FormatInfo.FieldType = FieldType.fldDate
                 Case AX_DB_FIELDTYPES.AX_DB_FIELDTYPE_SHORT_INTEGER
@@ -1775,10 +1775,11 @@ checkloop:  If EOF(FileId) = False Then GoTo mainloop
                             MyQ &= "'" & MyOpt & "',"
                         Next
                         MyQ = MyQ.TrimEnd(","c)
-                        ' A list with one entry has no comma and is sent as an equality; two or
-                        ' more entries use IN. Values a and b give "LIST: 'a','b'".
+                        ' A list with one entry has no comma and its value is sent as an
+                        ' equality; two or more entries use IN. Values a and b give "LIST:
+                        ' 'a','b'".
                         If MyQ.IndexOf(",") <= 0 Then
-                            If MyQ <> "*" Then Me._Query.CriteriaSet(1, QueryData.FieldID + 1, MyQ, axQueryFieldTypes.axQueryFieldTypeEQ)
+                            If QueryData.QueryData(0) <> "*" Then Me._Query.CriteriaSet(1, QueryData.FieldID + 1, QueryData.QueryData(0), axQueryFieldTypes.axQueryFieldTypeEQ)
                         Else
                             Me._Query.CriteriaSet(1, QueryData.FieldID + 1, MyQ, axQueryFieldTypes.axQueryFieldTypeIN)
                         End If
