@@ -68,4 +68,18 @@ Public Class NonImagePrintingTests
         Next
         Assert.Contains("Bits/Sample: 1", Run("tiffinfo", """" & Path.Combine(Out, "1_1.tif") & """"))
     End Sub
+
+    ''' <summary>A PDF print counts as spooled when the printer's job count rises: a job already queued counts too.</summary>
+    <Fact>
+    Public Sub JobCountCountsTheJobsQueued()
+        Dim Count = Function() CInt(GetType(Container.frmWizard).Assembly.GetType("Container.NonImagePrinting").GetMethod("GetPrinterJobCount", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {"TIFF Image Printer"}))
+        Assert.Equal(0, Count())
+        Dim Job = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "TIFF Image Printer")).FullName, "waiting.job")
+        File.WriteAllText(Job, "")
+        Try
+            Assert.Equal(1, Count())
+        Finally
+            File.Delete(Job)
+        End Try
+    End Sub
 End Class

@@ -303,8 +303,9 @@ Module NonImagePrinting
                     clsStartup.LogEvent("DEBUG:    Thread started. ID: " & objSumatraProcess.Id.ToString, clsStartup.LogLevel.Debugging)
                 End With
 
-                ' No timeout here: a viewer that never exits blocks this call.
-                Do Until objSumatraProcess.HasExited
+                ' A viewer that hasn't exited by the time set at the start of the print is no
+                ' longer waited for.
+                Do Until objSumatraProcess.HasExited Or dtTimeOut < Now
                     System.Windows.Forms.Application.DoEvents() ' this is a faux message pump, if you will.
                 Loop
                 clsStartup.LogEvent("DEBUG:    Converter thread has exited.", clsStartup.LogLevel.Debugging)
@@ -904,8 +905,10 @@ Module NonImagePrinting
             tPrinInfo = DatatoDeserial(tPrinterInfo, GetType(PRINTER_INFO_2), 1)
             strPrinterStatus = CheckPrinterStatus(tPrinInfo.Status)
             ' The EnumJobs result feeds only the log and the -1 check; the count returned still
-            ' comes from cJobs.
+            ' comes from cJobs. With jobs queued, the empty buffer fails with error 122, which is
+            ' no failure here.
             lng = WINAPI.EnumJobs(hPrinter, 0, &HFFFFFFFF, 2, bytes, 0, bytesNeeded, intJobsNum)
+            Dim EnumJobsError As Integer = System.Runtime.InteropServices.Marshal.GetLastWin32Error
             WINAPI.ClosePrinter(hPrinter)
 
             clsStartup.LogEvent("DEBUG:    EnumJobs returned: " & lng.ToString, clsStartup.LogLevel.Debugging)
@@ -922,7 +925,7 @@ Module NonImagePrinting
                 clsStartup.LogEvent("DEBUG:       PI2.cJobs: (Error: " & ex.Message & ")", clsStartup.LogLevel.Debugging)
             End Try
 
-            If lng = 0 Then
+            If lng = 0 AndAlso EnumJobsError <> 122 Then
                 Return -1
             End If
 
