@@ -78,7 +78,14 @@ Public Class ExportHistoryTests
             Customer.Value = Source.GetIndexValues()(1)
             History.StoreIndexChange(DocId, Customer)
             Assert.True(Source.SetFieldValue("Customer", "Exported"))
-            History.SaveItem(New clsHistory.ItemDetails With {.Id = DocId, .NumPages = 2, .NumIndexes = 5, .NumVersions = 1})
+            ' Under a culture that writes the day first, the export date is still stored as it is.
+            Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+            Try
+                History.SaveItem(New clsHistory.ItemDetails With {.Id = DocId, .NumPages = 2, .NumIndexes = 5, .NumVersions = 1})
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = Culture
+            End Try
             History.CompleteHistory("1 document", "1 index line")
 
             ' At the next start the wizard reconnects and finds the document exported before.
@@ -87,6 +94,7 @@ Public Class ExportHistoryTests
             Assert.NotNull(Again)
             Assert.Equal({"Accounts run"}, CType(Part(Restarted, "txtHistoryName"), ComboBox).Items.Cast(Of String))
             Assert.Equal(2, Again.LookupItem(DocId).NumPages)
+            Assert.Equal(Today, CDate(Again.LookupItem(DocId).LastExported).Date)
             Restarted.Close()
 
             ' Manage History lists it; deleting it with undo writes the old value back.
@@ -147,6 +155,12 @@ Public Class ExportHistoryTests
         History.DeleteHistory(Item.ID, False)
         Assert.Null(History.LookupItem("APP:1").Id)
         Assert.Null(History.GetHistoryItems()(0).Name)
+        ' A history that can't be made is reported to the run.
+        Dim Con As New ADODB.Connection
+        Con.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Db & ";")
+        Con.Execute("drop table MM_History")
+        Con.Close()
+        Assert.ThrowsAny(Of Exception)(Sub() History.StartNewHistory("Weekly", "Source", "Export"))
         History.Dispose()
     End Sub
 

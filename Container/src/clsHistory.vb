@@ -339,9 +339,9 @@ Public Class clsHistory
         Try
             SQL &= Name.Replace("'", "''") & "',"
             If IsAccess = True Then
-                SQL &= "#" & t.ToString("MM/dd/yyyy hh:mm:ss tt") & "#"
+                SQL &= "#" & t.ToString("MM/dd/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture) & "#"
             Else
-                SQL &= "'" & t.ToString("MM/dd/yyyy hh:mm:ss tt") & "'"
+                SQL &= "'" & t.ToString("MM/dd/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture) & "'"
             End If
             SQL &= ",'" & SourceModel.Replace("'", "''") & "','"
             SQL &= ExportModel.Replace("'", "''")
@@ -350,16 +350,18 @@ Public Class clsHistory
             _Con.Execute(SQL)
             SQL = "select * from mm_history where whenran="
             If IsAccess = True Then
-                SQL &= "#" & t.ToString("MM/dd/yyyy hh:mm:ss tt") & "#"
+                SQL &= "#" & t.ToString("MM/dd/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture) & "#"
             Else
-                SQL &= "'" & t.ToString("MM/dd/yyyy hh:mm:ss tt") & "'"
+                SQL &= "'" & t.ToString("MM/dd/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture) & "'"
             End If
             SQL &= " and Name='" & Name.Replace("'", "''") & "'"
             Dim rs As Recordset = _Con.Execute(SQL)
             _HistoryId = CInt(rs.Fields("ExportID").Value)
             rs.Close()
         Catch ex As Exception
+            ' The run is told, so no document is stored under a history that doesn't exist.
             LogEvent("Failed to create history. Error: " & ex.Message & vbCrLf & ex.StackTrace, LogLevel.Standard)
+            Throw
         Finally
             _SourceStats = ""
             _DestStats = ""
@@ -581,16 +583,16 @@ Public Class clsHistory
             ItemData.Id = ItemData.Id.ToUpper
             ' The cached item belongs to the history in progress, so DeleteHistory can drop it.
             ItemData.HistoryID = _HistoryId
-            ' The date is stored in the current culture's format, and the same string becomes the
-            ' SQL date literal.
+            ' The date is kept in the current culture's format; the SQL date literal is written
+            ' month first, whatever the culture, as in StartNewHistory.
             ItemData.LastExported = CStr(Now)
             SQL = "insert into mm_docs (HistoryID,DocUniqueID,ExportDate,NumIndexes,NumPages,NumVersion) Values("
             SQL &= _HistoryId.ToString & ",'"
             SQL &= ItemData.Id.ToUpper.TrimEnd.Replace("'", "''") & "',"
             If IsAccess = True Then
-                SQL &= "#" & ItemData.LastExported.ToString & "#,"
+                SQL &= "#" & CDate(ItemData.LastExported).ToString("MM/dd/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture) & "#,"
             Else
-                SQL &= "'" & ItemData.LastExported.ToString & "',"
+                SQL &= "'" & CDate(ItemData.LastExported).ToString("MM/dd/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture) & "',"
             End If
             SQL &= ItemData.NumIndexes.ToString & ","
             SQL &= ItemData.NumPages.ToString & ","

@@ -350,9 +350,9 @@ Public Class clsHistory
                 ' The date has a 12-hour clock with an AM/PM marker. Access needs #
                 ' delimiters, while SQL Server takes a quoted string. The select below must
                 ' build the same literal to find the row.
-                SQL = SQL & "#" & Dt.ToString("MM/dd/yyyy hh:mm:ss tt") & "#"
+                SQL = SQL & "#" & Dt.ToString("MM/dd/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture) & "#"
             Else
-                SQL = SQL & "'" & Dt.ToString("MM/dd/yyyy hh:mm:ss tt") & "'"
+                SQL = SQL & "'" & Dt.ToString("MM/dd/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture) & "'"
             End If
             SQL = SQL & ",'" & SourceModel.Replace("'", "''") & "','"
             SQL = SQL & ExportModel.Replace("'", "''")
@@ -364,9 +364,9 @@ Public Class clsHistory
             ' one returned is used.
             SQL = "select * from mm_history where whenran="
             If IsAccess Then
-                SQL = SQL & "#" & Dt.ToString("MM/dd/yyyy hh:mm:ss tt") & "#"
+                SQL = SQL & "#" & Dt.ToString("MM/dd/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture) & "#"
             Else
-                SQL = SQL & "'" & Dt.ToString("MM/dd/yyyy hh:mm:ss tt") & "'"
+                SQL = SQL & "'" & Dt.ToString("MM/dd/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture) & "'"
             End If
             SQL = SQL & " and Name='" & Name.Replace("'", "''") & "'"
             Rs = _Con.Execute(SQL)
@@ -534,11 +534,11 @@ Public Class clsHistory
             SQL = SQL & _HistoryId.ToString & ",'"
             SQL = SQL & ItemData.Id.ToUpper.TrimEnd.Replace("'", "''") & "',"
             If IsAccess Then
-                ' LastExported holds Now converted to a string in the current culture. That
-                ' string is then written as a date literal.
-                SQL = SQL & "#" & ItemData.LastExported.ToString & "#,"
+                ' The date literal is written month first, whatever the culture, as in
+                ' StartNewHistory.
+                SQL = SQL & "#" & CDate(ItemData.LastExported).ToString("MM/dd/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture) & "#,"
             Else
-                SQL = SQL & "'" & ItemData.LastExported.ToString & "',"
+                SQL = SQL & "'" & CDate(ItemData.LastExported).ToString("MM/dd/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture) & "',"
             End If
             SQL = SQL & ItemData.NumIndexes.ToString & ","
             SQL = SQL & ItemData.NumPages.ToString & ","

@@ -123,8 +123,9 @@ Public Class Connection
         Dim pieces() As String = Literals.Split(Sql)
         For i As Integer = 0 To pieces.Length - 1 Step 2
             Dim s As String = pieces(i)
-            ' #date# literals (Jet) become the ISO text SQLite compares and Mono.Data.Sqlite reads back as dates.
-            s = Regex.Replace(s, "#([^#]+)#", Function(m) "'" & Date.Parse(m.Groups(1).Value).ToString("yyyy-MM-dd HH:mm:ss") & "'")
+            ' #date# literals (Jet) are read month first, as Jet reads them whatever the culture, and become the ISO text
+            ' SQLite compares and Mono.Data.Sqlite reads back as dates.
+            s = Regex.Replace(s, "#([^#]+)#", Function(m) "'" & Date.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture).ToString("yyyy-MM-dd HH:mm:ss") & "'")
             ' A SQL Server IDENTITY column or a Jet COUNTER becomes SQLite's own row number.
             s = Regex.Replace(s, "(\[\w+\]|\w+)(\s*\(\s*\d+\s*(,\s*\d+\s*)?\))?\s+IDENTITY\s*(\(\s*\d+\s*,\s*\d+\s*\))?", "INTEGER PRIMARY KEY AUTOINCREMENT", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "(?<![\[\w])COUNTER(?![\]\w])", "INTEGER", RegexOptions.IgnoreCase)
