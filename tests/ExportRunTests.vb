@@ -358,7 +358,8 @@ Public Class ExportRunTests
         Dim Name = Define(Root, "SourceModel:ApplicationXtender-Database Direct", "ExportField:Name", "ExportField:Number", "ExportFieldFormat:",
             "NamingPartCount:2", "NamingPart:0|Type|3", "NamingPart:0|FieldID|Source: Number", "NamingPart:0|FormatString|",
             "NamingPart:1|Type|1", "NamingPart:1|Format|1", "NamingPart:1|FormatString|_0",
-            "FolderPartCount:1", "FolderPart:0|Type|3", "FolderPart:0|FieldID|Source: Name", "FolderPart:0|FormatString|Instr(1,R,AC)")
+            "FolderPartCount:2", "FolderPart:0|Type|3", "FolderPart:0|FieldID|Source: Name", "FolderPart:0|FormatString|Instr(1,R,AC)",
+            "FolderPart:1|Type|3", "FolderPart:1|FieldID|Source: Region", "FolderPart:1|FormatString|")
         Dim Source = ApplicationXtenderSourceTests.ConnectDirect(Db, Panel)
         Assert.True(Source.SaveSettings(Path.Combine(Folder, "definitions", Name & ".source")))
         Source.Disconnet()
@@ -368,9 +369,32 @@ Public Class ExportRunTests
                                      Ids.Add("APP1:1:3")
                                      Ids.Add("APP1:1:1")
                                  End Sub)
-        ' The folder is what follows "AC" in the name, or the whole name without it.
+        ' The folder is what follows "AC" in the name, or the whole name without it; the part of a
+        ' field the source doesn't have adds nothing.
         Assert.Equal({"Cog/2003_1.png", "Cog/2003_2.png", "ME/1001_1.png"}, Listed(Path.Combine(Root, "Out")))
         Assert.Equal({"Cog|2003", "ACME|1001"}, File.ReadAllLines(Path.Combine(Root, "index.txt")).Where(Function(L) L.Length > 0))
+    End Sub
+
+    ''' <summary>
+    ''' Smith's two TIFF pages, named alike, go into one file, whose OCR text, Unicode, is made anew
+    ''' over the text file an earlier run left, its pages all in the one encoding.
+    ''' </summary>
+    <Fact>
+    Public Sub MultiPageFileGetsNewOcrTextInOneEncoding()
+        Dim Archive = ScanFileSourceTests.MakeArchive()
+        Dim Name = "RunTest" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        SaveDefinition(Name, Archive, Path.Combine(Archive, "Out"), Path.Combine(Archive, "index.txt"), Nothing, "StoreHistory:False", "EnhancementRules:", "EnhancementRule:",
+            "ConverterOption:", "OCRExportFormat:Text - Unicode", "NamingPartCount:1", "NamingPart:0|Type|3", "NamingPart:0|FieldID|Source: Invoice", "NamingPart:0|FormatString|")
+        Dim OcrText = Path.Combine(Directory.CreateDirectory(Path.Combine(Archive, "Out", "Smith_2_1")).FullName, "1001.txt")
+        File.WriteAllText(OcrText, "STALE")
+        RunWizard(Name, Nothing, Sub(Wizard)
+                                 End Sub)
+        Assert.Equal(2, PixTools.PixImaging.PixImageStorage.Open(Path.ChangeExtension(OcrText, "tif")).Images.Count)
+        Dim Bytes = File.ReadAllBytes(OcrText)
+        Assert.Equal({&HFF, &HFE}, Bytes.Take(2).Select(Function(B) CInt(B)))
+        Dim Read = System.Text.Encoding.Unicode.GetString(Bytes, 2, Bytes.Length - 2)
+        Assert.DoesNotContain("STALE", Read)
+        Assert.True(Read.All(Function(C) AscW(C) < 128), Read)
     End Sub
 
     ''' <summary>

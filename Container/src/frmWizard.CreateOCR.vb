@@ -53,6 +53,8 @@ Partial Public Class frmWizard
             ' throws and the outer Catch returns Nothing.
             sOCR_File = Filename.Substring(0, Filename.LastIndexOf("."))
             sOCR_File &= txtOcrExtension.Text
+            ' An output left by an earlier run is removed, so the first page starts a new file.
+            If My.Computer.FileSystem.FileExists(sOCR_File) = True Then My.Computer.FileSystem.DeleteFile(sOCR_File)
             ' TempFolder is joined without a separator, so it must end with one. For example,
             ' process 4120 and Rnd() = 0.12345678 give "4120.12345678.temp".
             sTemp_OCR_File = TempFolder & ProcessID.ToString & "." & Format(Rnd() * 100000000, "00000000") & ".temp"
@@ -125,8 +127,6 @@ Partial Public Class frmWizard
                         .ImageFileName = ""
                     End If
 
-                    ' CopyFile does not overwrite here, so an existing output file makes this
-                    ' throw and the run return Nothing.
                     My.Computer.FileSystem.CopyFile(sTemp_OCR_File, sOCR_File)
                     My.Computer.FileSystem.DeleteFile(sTemp_OCR_File)
                 Else
@@ -286,15 +286,16 @@ Partial Public Class frmWizard
                                             ' 	Combine the Pages onto the OCR File
                                             ' ==========================================================
                                             sReadText = New String(vbNullChar, FileLen(sTemp_OCR_File)) 'allocate 
-                                            ' The page text is read as UTF-8 with byte-order-mark
-                                            ' detection off. It is then appended to the output in
-                                            ' UTF-8.
-                                            Dim objSR As StreamReader = New StreamReader(sTemp_OCR_File, False)
+                                            ' The page text is read in the encoding its byte-order
+                                            ' mark names, or byte for byte (Latin-1) without one,
+                                            ' and appended to the output in that same encoding.
+                                            Dim objSR As StreamReader = New StreamReader(sTemp_OCR_File, Encoding.GetEncoding(28591), True)
                                             sReadText = objSR.ReadToEnd()
+                                            Dim PageEncoding As Encoding = objSR.CurrentEncoding
                                             objSR.Close()
                                             objSR.Dispose()
 
-                                            Dim objSW As StreamWriter = New StreamWriter(sOCR_File, True)
+                                            Dim objSW As StreamWriter = New StreamWriter(sOCR_File, True, PageEncoding)
                                             objSW.Write(sReadText)
                                             objSW.Close()
                                             objSW.Dispose()

@@ -77,7 +77,7 @@ Partial Public Class frmWizard
                         If strSrchTerm.StartsWith("Source: ") Then 'Import Field
                             strSrchTerm = strSrchTerm.Substring(8)
                             ' The first field with a matching name wins. If no name matches, this
-                            ' part's output is left unchanged.
+                            ' part's output stays empty.
                             For j = 0 To SourceFields.Length - 1
                                 If SourceFields(j).Name = strSrchTerm Then
                                     If FolderNames(i).FormatString.Trim.Length > 0 Then
@@ -148,6 +148,9 @@ Partial Public Class frmWizard
                 End If
                 'next apply the Prefix and the suffix.
                 strResult = strResult & FolderNames(i).strPrefix & strOutput & FolderNames(i).strSuffix
+                ' Reset after every part, as in GenerateFilename, so a part whose field name is
+                ' not found adds an empty string instead of repeating the previous part's value.
+                strOutput = ""
             Next
             LogEvent("  -> Generated Folder name= " & strResult, LogLevel.Debugging)
             ' FixBadPath runs on the fully assembled path, so the values of all parts, including
