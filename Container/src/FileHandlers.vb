@@ -203,7 +203,8 @@ OnError:
     ''' Creates each missing folder of the destination one level at a time, in order, since MkDir
     ''' makes only one level. The first part is taken as the drive, or \\server\share for a network
     ''' path, and the last as the file name. Example: D:\out\x\f.tif creates D:\out and D:\out\x,
-    ''' then copies. An error while creating folders is logged and the copy is not attempted.
+    ''' then copies. An error while creating folders or copying is logged and raised to the
+    ''' caller, and after a folder error the copy is not attempted.
     ''' </summary>
     Public Sub CopyFile(ByVal SourceFile As String, ByVal DestFile As String)
 On Error GoTo OnError
@@ -234,6 +235,7 @@ On Error GoTo OnError
 
 OnError:
         Debug.WriteLine(Err.Number & vbTab & Err.Description)
+        If Err.Number <> 0 Then Err.Raise(Err.Number, Err.Source, Err.Description)
         Exit Sub
         Resume
     End Sub

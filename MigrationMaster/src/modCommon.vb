@@ -304,7 +304,7 @@ ExitProc2:
 
     ''' <summary>
     ''' Creates every missing parent folder of DestFile, then copies the file. Any failure,
-    ''' including an existing DestFile, is only written to debug output.
+    ''' including an existing DestFile, is written to debug output and raised to the caller.
     ''' </summary>
     Public Sub CopyFile(ByVal Sourcefile As String, ByVal DestFile As String)
         On Error GoTo ExitProc
@@ -336,6 +336,7 @@ ExitProc2:
         Exit Sub
 ExitProc:
         Debug.Print(CStr(Err.Number), Err.Description)
+        Err.Raise(Err.Number, Err.Source, Err.Description)
     End Sub
 
     ''' <summary>
